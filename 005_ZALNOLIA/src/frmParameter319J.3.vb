@@ -1,0 +1,353 @@
+Imports ADODB
+Imports ZALNOLIA.modFunctions
+
+Partial Public Class frmParameter319J
+    Inherits System.Windows.Forms.Form
+
+#Region " Windows Form Designer generated code "
+#End Region
+
+    Private Sub getParameters()
+        Dim ds As New DataSet
+        Dim i As Integer
+        Dim arrValue(200) As String
+        Dim vtLimit(200) As String
+        Try
+            ' All lists are reset before loading. If an exception stops loading, lists filled so
+            ' far keep their items and later ones stay at a single empty slot.
+            ReDim programs(0) : ReDim programTypes(0) : ReDim programLimits(0) : ReDim programLimits0(0) : ReDim programLimits1(0) : ReDim programLimits2(0) : ReDim programUnits(0)
+            ReDim programUnits0(0) : ReDim programUnits1(0) : ReDim programUnits2(0) : ReDim generalCounters(0) : ReDim relayDefinitions(0) : ReDim programsOnlyPC(0) : ReDim programTypesOnlyPC(0)
+            ReDim programLimitsOnlyPC(0) : ReDim programUnitsOnlyPC(0)
+
+            ' Each list starts at one slot, stores item i, then grows by one. After loading,
+            ' UBound equals the item count and the last slot is an empty Nothing. Three items give
+            ' slots 0 to 3.
+            arrValue = Split(LangBufferHash("programs_319j"), ",") : For i = 0 To UBound(arrValue) : programs(i) = arrValue(i) : ReDim Preserve programs(UBound(programs) + 1) : Next
+            arrValue = Split(LangBufferHash("programtypesStr_319j"), ",") : For i = 0 To UBound(arrValue) : programTypes(i) = arrValue(i) : ReDim Preserve programTypes(UBound(programTypes) + 1) : Next
+            arrValue = Split(LangBufferHash("programlimitsStr_319j"), ",") : For i = 0 To UBound(arrValue) : programLimits(i) = arrValue(i) : ReDim Preserve programLimits(UBound(programLimits) + 1) : Next
+
+            arrValue = Split(LangBufferHash("generalcounters_319j"), ",") : For i = 0 To UBound(arrValue) : generalCounters(i) = arrValue(i) : ReDim Preserve generalCounters(UBound(generalCounters) + 1) : Next
+            arrValue = Split(LangBufferHash("reldef_319J"), ",") : For i = 0 To UBound(arrValue) : relayDefinitions(i) = arrValue(i) : ReDim Preserve relayDefinitions(UBound(relayDefinitions) + 1) : Next
+            arrValue = Split(LangBufferHash("units_319j"), ",") : For i = 0 To UBound(arrValue) : programUnits(i) = arrValue(i) : ReDim Preserve programUnits(UBound(programUnits) + 1) : Next
+
+            '-------------------------------------------------
+            arrValue = Split(LangBufferHash("programs_OnlyPC_319j"), ",") : For i = 0 To UBound(arrValue) : programsOnlyPC(i) = arrValue(i) : ReDim Preserve programsOnlyPC(UBound(programsOnlyPC) + 1) : Next
+            arrValue = Split(LangBufferHash("programtypesOnlyPCStr_319j"), ",") : For i = 0 To UBound(arrValue) : programTypesOnlyPC(i) = arrValue(i) : ReDim Preserve programTypesOnlyPC(UBound(programTypesOnlyPC) + 1) : Next
+            arrValue = Split(LangBufferHash("programlimitsOnlyPCStr_319j"), ",") : For i = 0 To UBound(arrValue) : programLimitsOnlyPC(i) = arrValue(i) : ReDim Preserve programLimitsOnlyPC(UBound(programLimitsOnlyPC) + 1) : Next
+            arrValue = Split(LangBufferHash("units_OnlyPC_319j"), ",") : For i = 0 To UBound(arrValue) : programUnitsOnlyPC(i) = arrValue(i) : ReDim Preserve programUnitsOnlyPC(UBound(programUnitsOnlyPC) + 1) : Next
+            '-------------------------------------------------
+
+            If chooseDevice = "547" Or chooseDevice = "557" Or chooseDevice = "543k" Then
+                ' Unlike the other lists, this one skips the grow step after the last item, so
+                ' programLimits0 has exactly one slot per entry and no trailing empty slot.
+                arrValue = Split(LangBufferHash("ProgramLimits547_0_319j"), ",") : For i = 0 To UBound(arrValue) : programLimits0(i) = arrValue(i) : If i <> UBound(arrValue) Then ReDim Preserve programLimits0(UBound(programLimits0) + 1)
+                Next
+                arrValue = Split(LangBufferHash("ProgramLimits547_1_319j"), ",") : For i = 0 To UBound(arrValue) : programLimits1(i) = arrValue(i) : ReDim Preserve programLimits1(UBound(programLimits1) + 1) : Next
+                arrValue = Split(LangBufferHash("ProgramLimits547_2_319j"), ",") : For i = 0 To UBound(arrValue) : programLimits2(i) = arrValue(i) : ReDim Preserve programLimits2(UBound(programLimits2) + 1) : Next
+
+                arrValue = Split(LangBufferHash("Units547_0_319j"), ",") : For i = 0 To UBound(arrValue) : programUnits0(i) = arrValue(i) : ReDim Preserve programUnits0(UBound(programUnits0) + 1) : Next
+                arrValue = Split(LangBufferHash("Units547_1_319j"), ",") : For i = 0 To UBound(arrValue) : programUnits1(i) = arrValue(i) : ReDim Preserve programUnits1(UBound(programUnits1) + 1) : Next
+
+                ' Only the third unit list has a second table key, picked by OSChooseDevice. The
+                ' other 547 lists use one key for every OS.
+                If OSChooseDevice = "319" Or OSChooseDevice = "317-MPU" Then
+                    arrValue = Split(LangBufferHash("Units547_2_319j"), ",")
+                Else
+                    arrValue = Split(LangBufferHash("UnitsEN547_2_J_319J"), ",")
+                End If
+
+
+                For i = 0 To UBound(arrValue) : programUnits2(i) = arrValue(i) : ReDim Preserve programUnits2(UBound(programUnits2) + 1) : Next
+            End If
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+    Private Sub createTabControl(ByVal controlName As String, ByVal title As String, ByVal unit As String, ByVal typeData As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal byteValue As String, Optional ByVal txtlength As Integer = 0, Optional ByVal paramLength As Integer = 0)
+        Dim lblTitle As New Label
+        Dim lblUnit As New Label
+        Dim Len As Integer
+        Dim strbytevalue As String
+        Dim TxtBox As New TextBox
+        strbytevalue = byteValue.ToString
+        With TxtBox
+            ' Order matters because titles can match several tests. "@" wins over everything. "PC"
+            ' with ":TEL" is checked before ":SITE", and both before plain "SITE". A "PC ... TEL
+            ' NO" title passes the PC tests and lands in the "TEL NO" branch.
+            If title.Contains("@") Then
+                .Name = "txtcalsaat" & controlName & Index
+                .Text = formatDataValue(byteValue, typeData)
+
+            ElseIf title.Contains("PC") And title.Contains(":TEL") Then
+                .Name = "txtTELPC" & controlName & Index
+                .Text = byteValue
+            ElseIf title.Contains("PC") And title.Contains(":SITE") Then
+                .Name = "txtPC" & controlName & Index
+                .Text = byteValue
+            ElseIf title.Contains("SITE") Then
+                .Name = "txtPC" & controlName & Index
+                .Text = byteValue
+            ElseIf title.Contains("PC") And Not title.Contains("TEL") Then
+                .Name = "txtPC" & controlName & Index
+                .Text = formatDataValue(byteValue, typeData)
+            ElseIf title.Contains("TEL NO") Then
+                .Name = "txtPC" & controlName & Index
+                .Text = byteValue
+            Else
+                .Name = "txt" & controlName & Index
+                If ownerTabIndex = 6 And Index = 1 Then
+                    If strbytevalue.Contains(",") Then
+                        strbytevalue = strbytevalue.Replace(",", ".")
+                    ElseIf Not strbytevalue.Contains(",") And Not strbytevalue.Contains(".") Then
+                        strbytevalue = strbytevalue + ".0"
+                    End If
+                    ' The value needs at least one digit after the separator. "12,345" becomes
+                    ' "12.3", "7" becomes "7.0", and "12." has too few characters for Substring(0,
+                    ' 4).
+                    Len = strbytevalue.IndexOf(".")
+                    strbytevalue = strbytevalue.Substring(0, Len + 2)
+                    .Text = strbytevalue
+                    .Width = 52
+                Else
+                    .Text = formatDataValue(byteValue, typeData).ToString
+                    .Width = 45
+                End If
+            End If
+            If title.Contains("PC1") Then .Height = 20
+            .Left = xPosition - 5
+            ' Boxes wrap every 25 indexes into one column, 22 px per row. Index 27 gives row 2 and
+            ' Top 54.
+            .Top = (Index Mod 25) * 22 + 10
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+
+            If title.Contains("PC") Then
+                getLimitsOnlyPC(controlName, .Name, Index, typeData)
+            Else
+                getLimits(controlName, .Name, Index, "1", ownerTabIndex)
+            End If
+
+            AddHandler .Leave, AddressOf textChanges
+            ' This width overrides the 45 or 52 set above. It must come before the unit label is
+            ' placed, because that label is positioned from the final width.
+            If txtlength > 0 And paramLength > 0 Then
+                .Width = 80 + txtlength
+                .MaxLength = paramLength
+            End If
+
+            ' Boxes start disabled. Only the pgm, con and op_mode groups can be enabled by their
+            ' access flags, so any other controlName stays read-only.
+            .Enabled = False
+            '-------------------------------------------------
+
+            .Visible = True
+
+            ' "pgm" matches anywhere in the name, but "con" and "op_mode" must match exactly.
+            If controlName.Contains("pgm") Then
+                .Enabled = showPGMParam
+            ElseIf controlName = "con" Then
+                .Enabled = showFactoryParam
+            ElseIf controlName = "op_mode" Then
+                .Enabled = showOperatingParam
+            ElseIf (controlName.Contains("modem")) Then
+                .Enabled = False
+            End If
+
+            .BringToFront()
+        End With
+
+        With lblTitle
+            .AutoSize = True
+            .Visible = True
+            .Text = title
+            .Left = xPosition - 175
+            .Top = TxtBox.Top + (TxtBox.Height - lblTitle.Height) / 2 + 5
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Pixel)
+            .ForeColor = Color.Black
+            .BringToFront()
+        End With
+
+        With lblUnit
+            .AutoSize = True
+            .Visible = True
+
+            If title.Contains("PC") Then
+                ' For PC titles the unit comes from programUnitsOnlyPC by Index, so Index must not
+                ' exceed that list's item count.
+                .Text = programUnitsOnlyPC(Index)
+            Else
+                ' Only tabs 0 to 2 show the passed unit. Other tabs leave the unit label empty.
+                If ownerTabIndex = 0 Then .Text = unit
+                If ownerTabIndex = 1 Then .Text = unit
+                If ownerTabIndex = 2 Then .Text = unit
+            End If
+
+            .ForeColor = Color.Black
+            .Left = TxtBox.Left + TxtBox.Width + 5
+            .Top = lblTitle.Top + 3
+            .Font = TxtBox.Font
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Pixel)
+            .ForeColor = Color.DarkBlue
+            .BringToFront()
+        End With
+
+        ' Bar and volt values are shown with one decimal and a dot separator. The check uses the
+        ' unit label, so it has to run after that label is filled.
+        If (lblUnit.Text = "bar" Or lblUnit.Text = "V") Then
+            TxtBox.Text = FormatNumber(TxtBox.Text, 1).Replace(",", ".")
+        End If
+
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(TxtBox)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblTitle)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblUnit)
+
+        ' Runs after the access checks and overrides them, so LCD Contrast stays read-only on the
+        ' CAN devices even with factory access.
+        If title = "LCD Contrast" And (OSChooseDevice = "317-CAN" Or OSChooseDevice = "517-CAN") Then
+            TxtBox.Enabled = False
+        End If
+    End Sub
+
+    Private Sub createTabControlSensor(ByVal controlName As String, ByVal title As String, ByVal label_title As String, ByVal typeData As String, ByVal unit As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal strValue As String, Optional ByVal Only As String = "")
+        Dim lblTitle As New Label
+        Dim lbl_hdr As Label
+        Dim lblUnit As New Label
+        Dim TxtBox As New TextBox
+
+        xPosition = xPosition + 40
+
+        With TxtBox
+            .Name = "txt" & controlName & Index
+            ' Int rounds the parsed value down before formatting, so "12.9" is shown as 12.
+            .Text = formatDataValue(Int(Trim(strValue)), typeData)
+            .Left = xPosition
+            ' Sensor boxes form six rows counted from index 131. Index 133 gives row 2 and Top 76.
+            ' An index below 131 gives a negative remainder and a row above the grid.
+            .Top = ((Index - 131) Mod 6) * 22 + 32
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .Width = 45
+            .TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+
+            AddHandler .Leave, AddressOf textChanges
+            .Visible = True
+            .Enabled = showSensorParam
+            .BringToFront()
+
+            ' Placed after the access flag so version 3 always disables the box.
+            If insideVersionSelect = 3 Then .Enabled = False
+        End With
+
+        With lblTitle
+            .AutoSize = True
+            .Visible = True
+            .Text = title
+            .Left = xPosition - 108
+
+            If title = "" Then .Left = xPosition
+
+            .Top = TxtBox.Top + (TxtBox.Height - lblTitle.Height) / 2
+            .Font = TxtBox.Font
+            .BringToFront()
+        End With
+
+        lbl_hdr = New Label
+
+        With lbl_hdr
+            .AutoSize = True
+            .Visible = True
+            .Text = label_title
+            .Left = TxtBox.Left + TxtBox.Width / 2 - (lbl_hdr.Width / 2) + 2 + 25
+            .Top = TxtBox.Top - 20
+            .Font = TxtBox.Font
+            .BringToFront()
+        End With
+
+        With lblUnit
+            .AutoSize = True
+            .Visible = True
+            .Text = unit
+            .Left = TxtBox.Left + TxtBox.Width + 5
+            .Top = lblTitle.Top
+            .Font = TxtBox.Font
+            .BringToFront()
+        End With
+
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(TxtBox)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblTitle)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lbl_hdr)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblUnit)
+    End Sub
+
+    Private Sub createTabControlSensor2(ByVal controlName As String, ByVal title As String, ByVal label_title As String, ByVal typeData As String, ByVal unit As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal strValue As String, Optional ByVal Only As String = "")
+        Dim lblTitle As New Label
+        Dim lbl_hdr As Label
+        Dim lblUnit As New Label
+        Dim TxtBox As New TextBox
+
+        xPosition = xPosition + 40
+
+        With TxtBox
+            .Name = "txt" & controlName & Index
+            .Text = formatDataValue(Int(Trim(strValue)), typeData)
+            .Left = xPosition
+            ' Same six-row grid as createTabControlSensor, drawn 178 px lower starting at Top 210.
+            ' Index 131 gives Top 210.
+            .Top = ((Index - 131) Mod 6) * 22 + 210
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .Width = 40
+            .TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+
+            AddHandler .Leave, AddressOf textChanges
+            .Visible = True
+
+            .Enabled = showSensorParam
+            .BringToFront()
+
+            ' Placed after the access flag so version 3 always disables the box.
+            If insideVersionSelect = 3 Then .Enabled = False
+        End With
+
+        With lblTitle
+            .AutoSize = True
+            .Visible = True
+            .Text = title
+            .Left = xPosition - 108
+
+            If title = "" Then .Left = xPosition
+
+            ' The title sits 20 px above the box row. The unit label adds those 20 px back, so it
+            ' lines up with the box.
+            .Top = TxtBox.Top + (TxtBox.Height - lblTitle.Height) / 2 - 20
+            .Font = TxtBox.Font
+            .BringToFront()
+        End With
+
+        lbl_hdr = New Label
+
+        With lbl_hdr
+            .AutoSize = True
+            .Visible = True
+            .Text = label_title
+            .Left = TxtBox.Left + TxtBox.Width / 2 - (lbl_hdr.Width / 2) + 30
+            .Top = TxtBox.Top - 40
+            .Font = TxtBox.Font
+            .BringToFront()
+        End With
+
+        With lblUnit
+            .AutoSize = True
+            .Visible = True
+            .Text = unit
+            .Left = TxtBox.Left + TxtBox.Width + 5
+            .Top = lblTitle.Top + 20
+            .Font = TxtBox.Font
+            .BringToFront()
+        End With
+
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(TxtBox)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblTitle)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lbl_hdr)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblUnit)
+    End Sub
+End Class

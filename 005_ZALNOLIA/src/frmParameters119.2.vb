@@ -1,0 +1,464 @@
+Partial Public Class frmParameters119
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Rebuilds all six tabs from scratch. Every page is emptied first so that calling this again
+    ''' does not stack a second set of rows over the old ones. The values shown are the ones
+    ''' getParameters leaves in the fields at the time of the call.
+    ''' </summary>
+    Private Sub initComponents()
+        MenuItem10.Enabled = False
+
+        'init componnets
+        TabControl1.TabPages(0).Controls.Clear()
+        TabControl1.TabPages(1).Controls.Clear()
+        TabControl1.TabPages(2).Controls.Clear()
+
+        TabControl1.TabPages(3).Controls.Clear() '3 - sensor/indef tabs
+        TabControl1.TabPages(4).Controls.Clear() '4 - relay Programming tab
+
+        TabControl1.TabPages(5).Controls.Clear()
+
+        ' Must run before any row is created, because each create call below is handed the field's
+        ' current value (lcd_contrast, OPMODE_1 and so on). Moving it later would build the rows
+        ' from whatever the fields held before.
+        getParameters()
+
+        'line position
+        Dim k As Integer = 0 'Values 0,1,2,3,4,...
+        Dim j As Integer  'indefinit array
+
+        ' Row pattern used throughout: prefix, translated label, unit, scale text, tab page index,
+        ' a number, row index k, value. The tab index must match the TabPages index cleared above,
+        ' and k must grow by one per row or two rows land on the same line.
+        createTabControl("pgm0", LangugaeManagment.LangBufferHash("Prm_lcd_contrast"), "", "1", 0, 200, k, lcd_contrast)
+        k = k + 1
+        createTabControl("pgm0", LangugaeManagment.LangBufferHash("Prm_secondaryLang"), "", "1", 0, 200, k, secondaryLang)
+        k += 1
+
+        ' Several option flags share one OPMODE byte, so each such row shows a single bit through
+        ' getNthBit rather than the whole field.
+        createTabControlNumeric("pgm0", LangugaeManagment.LangBufferHash("Prm_Line2lineVoltages"), "", "1", 0, 200, k, getNthBit(OPMODE_1, 4, 0))
+        k += 1
+
+        createTabControl("pgm0", LangugaeManagment.LangBufferHash("Prm_GensetdefaultDisp"), "", "1", 0, 200, k, getNthBit(OPMODE_4, 6, 7))
+        k += 1
+
+        createTabControl("pgm0", LangugaeManagment.LangBufferHash("Prm_HOLDOFF"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_sec"), "1", 0, 200, k, HOLDOFF)
+        k += 1
+        createTabControl("pgm0", LangugaeManagment.LangBufferHash("Prm_HORN_TIM"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_sec"), "1", 0, 200, k, HORN_TIM)
+        k += 1
+
+        createTabControlNumeric("pgm0", LangugaeManagment.LangBufferHash("Prm_IntermittentAlmRly"), "", "1", 0, 200, k, getNthBit(OPMODE_1, 7, 0))
+        k += 1
+        createTabControlNumeric("pgm0", LangugaeManagment.LangBufferHash("Prm_ChargeAltShutdown"), "", "1", 0, 200, k, getNthBit(OPMODE_1, 2, 0))
+        k += 1
+
+        createTabControlNumeric("pgm0", LangugaeManagment.LangBufferHash("Prm_EmergencyBackupMode"), "", "1", 0, 200, k, getNthBit(OPMODE_1, 5, 0))
+        k += 1
+
+        createTabControlNumeric("pgm0", LangugaeManagment.LangBufferHash("Prm_DelayedSimulateMains"), "", "1", 0, 200, k, getNthBit(OPMODE_4, 0, 0))
+        k += 1
+
+        ' The modem rows use the prefix "modem0" but still sit on tab 0 and take the next k, so
+        ' they appear in order among the general rows.
+        createTabControlNumeric("modem0", LangugaeManagment.LangBufferHash("Prm_SMSEnable"), "", "1", 0, 200, k, getNthBit(OPMODE_2, 6, 0))
+        k += 1
+
+        createTabControl("modem0", LangugaeManagment.LangBufferHash("Prm_MOD_ADDRESS"), "", "1", 0, 200, k, MOD_ADDRESS)
+        k += 1
+
+
+        createTabControlNumeric("pgm0", LangugaeManagment.LangBufferHash("Prm_OilPressinPSI"), "", "1", 0, 200, k, getNthBit(OPMODE_4, 4, 0))
+        k += 1
+
+        createTabControlNumeric("pgm0", LangugaeManagment.LangBufferHash("Prm_TemperatureinF"), "", "1", 0, 200, k, getNthBit(OPMODE_4, 5, 0))
+        k += 1
+
+        createTabControl("pgm0", LangugaeManagment.LangBufferHash("Prm_MAX_RUNTIM"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_hour"), "1", 0, 200, k, MAX_RUNTIM)
+        k += 1
+
+        createTabControl("pgm0", LangugaeManagment.LangBufferHash("Prm_VOLT_HYST"), "V", "1", 0, 200, k, VOLT_HYST)
+        k += 1
+        createTabControlNumeric("pgm0", LangugaeManagment.LangBufferHash("Prm_RPMfromfrequency"), "", "1", 0, 200, k, getNthBit(OPMODE_2, 5, 0))
+        k += 1
+
+        createTabControl("pgm0", LangugaeManagment.LangBufferHash("Prm_crank_teeth_count"), "", "1", 0, 200, k, crank_teeth_count)
+        k += 1
+
+        createTabControl("pgm0", LangugaeManagment.LangBufferHash("Prm_fuel_pump_low_lim"), "%", "1", 0, 200, k, fuel_pump_low_lim)
+        k += 1
+
+        createTabControl("pgm0", LangugaeManagment.LangBufferHash("Prm_fuel_pump_high_lim"), "%", "1", 0, 200, k, fuel_pump_high_lim)
+        k += 1
+
+        createTabControl("pgm0", LangugaeManagment.LangBufferHash("Prm_OilPressSndFault"), "", "1", 0, 200, k, OilPressSndFault)
+        k += 1
+        createTabControl("pgm0", LangugaeManagment.LangBufferHash("Prm_TempSndFault"), "", "1", 0, 200, k, TempSndFault)
+        k += 1
+        createTabControl("pgm0", LangugaeManagment.LangBufferHash("Prm_FuelLevSndFault"), "", "1", 0, 200, k, FuelLevSndFault)
+        k += 1
+
+        createTabControlNumeric("pgm0", LangugaeManagment.LangBufferHash("Prm_SecondaryVoltFreq"), "", "1", 0, 200, k, getNthBit(FUEL_TIM_OR_OPMODE_5, 5, 0))
+        k += 1
+
+        createTabControlNumeric("pgm0", LangugaeManagment.LangBufferHash("Prm_single_phase_enable"), "", "1", 0, 200, k, single_phase_enable)
+        k += 1
+
+        createTabControlNumeric("pgm0", LangugaeManagment.LangBufferHash("Prm_EngineControlonly"), "", "1", 0, 450, k, getNthBit(FUEL_TIM_OR_OPMODE_5, 4, 0))
+        ' The last row of tab 0 resets k to 0 instead of advancing it, so tab 1 starts at its own
+        ' first line.
+        k = 0
+
+        '---------------------------------------------------------------
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_CurrentTransfRatio"), "A", "1", 1, 200, k, RATIO.Value)
+        k = k + 1
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_OvercurrentLimit"), "A", "1", 1, 200, k, OVERCURR.Value)
+        k = k + 1
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_3PhasePower"), "KW", "1", 1, 200, k, THREE_PHASE_POWER)
+        k = k + 1
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_ExcessPowerLimit"), "KW", "1", 1, 200, k, EXC_POWER.Value)
+        k = k + 1
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_OVL_TIMOUT"), "sec", "1", 1, 200, k, OVL_TIMOUT)
+        k = k + 1
+
+        ' Generator voltage limits use scale "x2", so a stored 110 corresponds to 220 V.
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_GEN_LOW"), "V", "x2", 1, 200, k, GEN_LOW)
+        k = k + 1
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_GEN_LOW_Warning"), "V", "x2", 1, 200, k, GEN_LOW_Warning)
+        k = k + 1
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_GEN_HIGH_Warning"), "V", "x2", 1, 200, k, GEN_HIGH_Warning)
+        k = k + 1
+
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_GEN_HIGH"), "V", "x2", 1, 200, k, GEN_HIGH)
+        k = k + 1
+
+        ' Battery limits use scale "x0.2", so a stored 60 corresponds to 12.0 V.
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_BAT_LOW"), "V", "x0.2", 1, 200, k, BAT_LOW)
+        k = k + 1
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_BAT_WARN"), "V", "x0.2", 1, 200, k, BAT_WARN)
+        k = k + 1
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_BAT_STOP"), "V", "x0.2", 1, 200, k, BAT_STOP)
+        k = k + 1
+
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_GC_TIM"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_sec"), "1", 1, 200, k, GC_TIM)
+        k = k + 1
+
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_Reverse_Power_Warning"), "KW", "1", 1, 200, k, Reverse_Power_Warning)
+        k = k + 1
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_Reverse_Power_Loaddump"), "KW", "1", 1, 200, k, Reverse_Power_Loaddump)
+        k = k + 1
+
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_shed_low"), "KW", "1", 1, 200, k, shed_low)
+        k = k + 1
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_shed_high"), "KW", "1", 1, 200, k, shed_high)
+        k = k + 1
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_2ndOvercurrentLimit"), "A", "x1", 1, 200, k, SC_OVERCURR.Value)
+        k = k + 1
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_sec_genset_low_volt_shut"), "V", "x2", 1, 200, k, sec_genset_low_volt_shut)
+        k = k + 1
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_sec_gen_low_volt_warn"), "V", "x2", 1, 200, k, sec_gen_low_volt_warn)
+        k = k + 1
+
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_sec_gen_high_volt_warn"), "V", "x2", 1, 200, k, sec_gen_high_volt_warn)
+        k = k + 1
+
+        createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_sec_genset_high_volt_shut"), "V", "x2", 1, 200, k, sec_genset_high_volt_shut)
+
+        '---------------------------------------------------------------
+
+
+        k = 0
+        '-----------------------------------------------------------------
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_FR_L_STOP"), "Hz", "1", 2, 200, k, FR_L_STOP)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_FR_L_WARN"), "Hz", "1", 2, 200, k, FR_L_WARN)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_FR_H_WARN"), "Hz", "1", 2, 200, k, FR_H_WARN)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_FR_H_STOP"), "Hz", "1", 2, 200, k, FR_H_STOP)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_OIL_WARN"), "bar", "x0.1", 2, 200, k, OIL_WARN)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_OIL_STOP"), "bar", "x0.1", 2, 200, k, OIL_STOP)
+        k = k + 1
+
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_TEMP_WARN"), "°C", "1", 2, 200, k, TEMP_WARN)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_TEMP_STOP"), "°C", "1", 2, 200, k, TEMP_STOP)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_OIL_SENSOR"), "", "1", 2, 200, k, OIL_SENSOR)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_TEMP_SENSOR"), "", "1", 2, 200, k, TEMP_SENSOR)
+        k = k + 1
+
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_HEAT_TEMP"), "°C", "1", 2, 200, k, HEAT_TEMP)
+        k = k + 1
+
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_engine_start_delay"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_sec"), "1", 2, 200, k, engine_start_delay)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_PREH_TIM"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_sec"), "1", 2, 200, k, PREH_TIM)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_START_TIM"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_sec"), "1", 2, 200, k, START_TIM)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_ST_WT_TIM"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_sec"), "1", 2, 200, k, ST_WT_TIM)
+        k = k + 1
+
+
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_HEAT_TIM"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_sec"), "1", 2, 200, k, HEAT_TIM)
+        k = k + 1
+
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_ COOL_TIM"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_min"), "x0.5", 2, 200, k, COOL_TIM)
+        k = k + 1
+
+
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_STOP_TIM"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_sec"), "1", 2, 200, k, STOP_TIM)
+        k = k + 1
+
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_STARTS"), "", "1", 2, 200, k, STARTS)
+        k = k + 1
+
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_choke_timer"), "", "1", 2, 200, k, choke_timer)
+        k = k + 1
+
+        createTabControlNumeric("pgm2", LangugaeManagment.LangBufferHash("Prm_EngineHeatingMethod"), "", "1", 2, 200, k, getNthBit(OPMODE_1, 0, 0))
+        k = k + 1
+
+        ' The service interval uses scale "x50" hours, so a stored 10 corresponds to 500 hours.
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_SERV_HOURS"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_hour"), "x50", 2, 200, k, SERV_HOURS)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_SERV_PER"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_month"), "1", 2, 200, k, SERV_PER)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_IDLE_TIM"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_sec"), "1", 2, 200, k, IDLE_TIM)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_GAS_TIM"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_sec"), "1", 2, 200, k, GAS_TIM)
+        k = k + 1
+
+
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_low_fuel_warning"), "%", "1", 2, 456, k, low_fuel_warning)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_low_fuel_shutdown"), "%", "1", 2, 456, k, low_fuel_shutdown)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_fuel_consumption"), "%", "1", 2, 456, k, fuel_consumption)
+        k = k + 1
+
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_FuelLevelSenderOhms"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_ohms"), "1", 2, 456, k, PASS.Value)
+        k = k + 1
+
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_crank_cut_freq"), "Hz", "x0.1", 2, 456, k, crank_cut_freq)
+        k = k + 1
+
+
+        createTabControlNumeric("pgm2", "Crank Stop with Oil Pr", "", "1", 2, 456, k, getNthBit(FUEL_TIM_OR_OPMODE_5, 1, 0))
+        k = k + 1
+
+        createTabControlNumeric("pgm2", LangugaeManagment.LangBufferHash("Prm_CrankStopwithCharge"), "", "1", 2, 456, k, getNthBit(FUEL_TIM_OR_OPMODE_5, 0, 0))
+        k = k + 1
+
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_Low_Rpm_Shutdown"), "rpm", "1", 2, 456, k, Low_Rpm_Shutdown)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_Low_Rpm_Warning"), "rpm", "1", 2, 456, k, Low_Rpm_Warning)
+        k = k + 1
+
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_High_Rpm_Warning"), "rpm", "1", 2, 456, k, High_Rpm_Warning)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_High_Rpm_Shutdown"), "rpm", "1", 2, 456, k, High_Rpm_Shutdown)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_Fan_Temp_On"), "°C", "1", 2, 456, k, Fan_Temp_On)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_Fan_Temp_Off"), "°C", "1", 2, 456, k, Fan_Temp_Off)
+        k = k + 1
+
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_sec_genset_low_freq_shut"), "Hz", "1", 2, 456, k, sec_genset_low_freq_shut)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_sec_genset_low_freq_warn"), "Hz", "1", 2, 456, k, sec_genset_low_freq_warn)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_sec_genset_high_freq_warn"), "Hz", "1", 2, 456, k, sec_genset_high_freq_warn)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_sec_genset_high_freq_shut"), "Hz", "1", 2, 456, k, sec_genset_high_freq_shut)
+
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_SC_RPM_LOW_SHUT"), "rpm", "1", 2, 456, k, SC_RPM_LOW_SHUT)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_SC_RPM_lOW_WARN"), "rpm", "1", 2, 456, k, SC_RPM_lOW_WARN)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_SC_RPM_HIGH_WARN"), "rpm", "1", 2, 456, k, SC_RPM_HIGH_WARN)
+        k = k + 1
+        createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_SC_RPM_HIGH_SHUT"), "rpm", "1", 2, 456, k, SC_RPM_HIGH_SHUT)
+        ' Engine-bus rows exist only when the device string equals "119-J" exactly. For any other
+        ' device the tab ends at the SC_RPM_HIGH_SHUT row and these four fields get no control.
+        If (OSChooseDevice = "119-J") Then
+            k = k + 1
+            createTabControlNumeric("pgm2", LangugaeManagment.LangBufferHash("Prm_J1939Enable"), "", "1", 2, 456, k, getNthBit(OPMODE_3, 2, 0))
+            k = k + 1
+            createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_J1939EngineType"), "", "1", 2, 456, k, CANSEL)
+            k = k + 1
+            createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_J1939SpeedAdjust"), "%", "1", 2, 456, k, MTR_SPEED)
+            k = k + 1
+            createTabControlNumeric("pgm2", LangugaeManagment.LangBufferHash("Prm_VOLVOSpeedToggle"), "", "1", 2, 456, k, getNthBit(OPMODE_3, 7, 0))
+        End If
+
+
+        '----------------------------------------------------------------------
+        'SENSORS
+        '----------------------------------------------------------------------
+
+        Dim strRes As String = LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_ohms")
+        '----------------------------------------------
+        k = 131
+        createTabControlSensor("OIL_TBL_", LangugaeManagment.LangBufferHash("strOilPress"), LangugaeManagment.LangBufferHash("lblResValue"), "0", strRes, 3, 110, k, OIL_TBL(0).Resistor, "")
+        ' Only this first oil point converts tenths to bar here, with "/" (floating division in
+        ' VB, so 35 gives 3.5) and scale "0". Points 1 to 5 pass the raw value with scale "x0.1".
+        createTabControlSensor("OIL_TBL_1", "", LangugaeManagment.LangBufferHash("lblOilPress"), "0", "bar", 3, 200, k, OIL_TBL(0).Value / 10, "")
+        k = k + 1
+        createTabControlSensor("OIL_TBL_", "", "", "0", strRes, 3, 110, k, OIL_TBL(1).Resistor, "")
+        createTabControlSensor("OIL_TBL_1", "", "", "x0.1", "bar", 3, 200, k, OIL_TBL(1).Value, "")
+        k = k + 1
+        createTabControlSensor("OIL_TBL_", "", "", "0", strRes, 3, 110, k, OIL_TBL(2).Resistor, "")
+        createTabControlSensor("OIL_TBL_1", "", "", "x0.1", "bar", 3, 200, k, OIL_TBL(2).Value, "")
+        k = k + 1
+        createTabControlSensor("OIL_TBL_", "", "", "0", strRes, 3, 110, k, OIL_TBL(3).Resistor, "")
+        createTabControlSensor("OIL_TBL_1", "", "", "x0.1", "bar", 3, 200, k, OIL_TBL(3).Value, "")
+        k = k + 1
+        createTabControlSensor("OIL_TBL_", "", "", "0", strRes, 3, 110, k, OIL_TBL(4).Resistor, "")
+        createTabControlSensor("OIL_TBL_1", "", "", "x0.1", "bar", 3, 200, k, OIL_TBL(4).Value, "")
+        k = k + 1
+        createTabControlSensor("OIL_TBL_", "", "", "0", strRes, 3, 110, k, OIL_TBL(5).Resistor, "")
+        createTabControlSensor("OIL_TBL_1", "", "", "x0.1", "bar", 3, 200, k, OIL_TBL(5).Value, "")
+        k = k + 1
+        '----------------------------------------------
+        createTabControlSensor("TEMP_TBL_", LangugaeManagment.LangBufferHash("strCoolantTemp"), LangugaeManagment.LangBufferHash("lblResValue"), "0", strRes, 3, 400, k, TEMP_TBL(0).Resistor, "")
+        createTabControlSensor("TEMP_TBL_2", "", LangugaeManagment.LangBufferHash("lblCoolantTemp"), "0", "°C", 3, 490, k, TEMP_TBL(0).Value, "")
+        k = k + 1
+        createTabControlSensor("TEMP_TBL_", "", "", "0", strRes, 3, 400, k, TEMP_TBL(1).Resistor, "")
+        createTabControlSensor("TEMP_TBL_2", "", "", "0", "°C", 3, 490, k, TEMP_TBL(1).Value, "")
+        k = k + 1
+        createTabControlSensor("TEMP_TBL_", "", "", "0", strRes, 3, 400, k, TEMP_TBL(2).Resistor, "")
+        createTabControlSensor("TEMP_TBL_2", "", "", "0", "°C", 3, 490, k, TEMP_TBL(2).Value, "")
+        k = k + 1
+        createTabControlSensor("TEMP_TBL_", "", "", "0", strRes, 3, 400, k, TEMP_TBL(3).Resistor, "")
+        createTabControlSensor("TEMP_TBL_2", "", "", "0", "°C", 3, 490, k, TEMP_TBL(3).Value, "")
+        k = k + 1
+        createTabControlSensor("TEMP_TBL_", "", "", "0", strRes, 3, 400, k, TEMP_TBL(4).Resistor, "")
+        createTabControlSensor("TEMP_TBL_2", "", "", "0", "°C", 3, 490, k, TEMP_TBL(4).Value, "")
+        k = k + 1
+        createTabControlSensor("TEMP_TBL_", "", "", "0", strRes, 3, 400, k, TEMP_TBL(5).Resistor, "")
+        createTabControlSensor("TEMP_TBL_2", "", "", "0", "°C", 3, 490, k, TEMP_TBL(5).Value, "")
+        '----------------------------------------------
+        '----------------------------------------------------------------------
+        'INDifInED PARAMETRS
+        '----------------------------------------------------------------------
+        k = k + 1
+
+        '-- groups ---
+        Dim g1 As Windows.Forms.GroupBox = New GroupBox
+        g1.Top = 0
+        g1.Left = 30
+        g1.Width = 290
+        g1.Height = 180
+        g1.SendToBack()
+        TabControl1.TabPages(3).Controls.Add(g1)
+
+        ' The same variable is reused for the second frame. The first frame stays on the page
+        ' because the page's control collection holds it. The two 290-wide frames at 30 and 330
+        ' leave a 10-pixel gap (30 + 290 = 320).
+        g1 = New GroupBox 'SECOND COL
+        g1.Top = 0
+        g1.Left = 330
+        g1.Width = 290
+        g1.Height = 180
+        g1.SendToBack()
+        TabControl1.TabPages(3).Controls.Add(g1)
+        '-------------------------------------------------------------------------------------------------
+
+
+        Dim idef() As String = Split(LangugaeManagment.LangBufferHash("StrParamIndef"), ",", -1, CompareMethod.Binary)
+        Dim idef2() As String = Split(LangugaeManagment.LangBufferHash("strParamIndefDesc547"), ",", -1, CompareMethod.Binary)
+        ' Eight slots, 0 to 7: seven translated names plus the fixed "Terminal" column. This count
+        ' must match the eight x positions in mColl, one per header.
+        Dim myIndeinedNames(7) As String
+        Dim i As Integer
+
+        For i = 0 To 6
+            myIndeinedNames(i) = idef(i)
+        Next
+        'print lbls
+        myIndeinedNames(7) = "Terminal"
+        ' Left edge of each input header, in the same order as myIndeinedNames. Adding a column
+        ' means adding a name and a position together.
+        Dim mColl() As Integer = {110, 240, 340, 460, 540, 600, 675, 730}
+
+        Dim j1, j2 As Integer
+        Dim mLab As Windows.Forms.Label
+        For j1 = LBound(myIndeinedNames) To UBound(myIndeinedNames)
+            mLab = New Windows.Forms.Label
+            With mLab
+                .AutoSize = True
+                .Visible = True
+                .Top = 15
+                .BringToFront()
+                .Text = myIndeinedNames(j1)
+                .Left = mColl(j1)
+            End With
+            TabControl1.TabPages(4).Controls.Add(mLab)
+        Next
+        k = 1
+
+        ' The middle argument indexes idef2 with the input's stored setting, so every INDEF_547
+        ' value must be a valid position in the translated description list. A value past its end
+        ' throws here and stops the whole tab build.
+        createTabControlInDef("INDEF", LangugaeManagment.LangBufferHash("Prm_input_description_array_547_0"), 4, 70, k, INDEF_547(0), idef2(INDEF_547(0)), INDEF(0))
+        k = k + 1
+        createTabControlInDef("INDEF", LangugaeManagment.LangBufferHash("Prm_input_description_array_547_1"), 4, 70, k, INDEF_547(1), idef2(INDEF_547(1)), INDEF(1))
+        k = k + 1
+        createTabControlInDef("INDEF", LangugaeManagment.LangBufferHash("Prm_input_description_array_547_2"), 4, 70, k, INDEF_547(2), idef2(INDEF_547(2)), INDEF(2))
+        k = k + 1
+        createTabControlInDef("INDEF", LangugaeManagment.LangBufferHash("Prm_input_description_array_547_3"), 4, 70, k, INDEF_547(3), idef2(INDEF_547(3)), INDEF(3))
+        k = k + 1
+        createTabControlInDef("INDEF", LangugaeManagment.LangBufferHash("Prm_input_description_array_547_4"), 4, 70, k, INDEF_547(4), idef2(INDEF_547(4)), INDEF(4))
+        k = k + 1
+        '----------------------------------------------------------------------
+        'RELAY PROGRAMIg+
+
+
+        'lbls
+        Dim idef10() As String = Split(LocRM.GetString("strParamRelayDef"), ",", -1, CompareMethod.Binary)
+        Dim mColl1() As Integer = {110, 360, 610}
+
+        Dim yy1 As Windows.Forms.Label
+        ' The last two items of the relay list get no header here. mColl1 holds three positions,
+        ' so the list may have at most five items or mColl1(j1) throws; with fewer than three
+        ' items no header is drawn.
+        For j1 = LBound(idef10) To UBound(idef10) - 2
+            yy1 = New Windows.Forms.Label
+            With yy1
+                .AutoSize = True
+                .Visible = True
+                .Top = 190
+                .BringToFront()
+                .Text = idef10(j1)
+                .Left = mColl1(j1)
+            End With
+            TabControl1.TabPages(4).Controls.Add(yy1)
+        Next
+        k = k + 3
+
+        createTabControlRelDef("RELDEF1", LangugaeManagment.LangBufferHash("Prm_RELAY_CNF_0"), 4, 70, k, RELAY_CNF(0))
+        k = k + 1
+
+        createTabControlRelDef("RELDEF2", LangugaeManagment.LangBufferHash("Prm_RELAY_CNF_1"), 4, 70, k, RELAY_CNF(1))
+
+        k = k - 1
+        '---------------------------------------------------------------
+        createTabControl("pgm", programsOnlyPC(0), "", programTypesOnlyPC(0), 5, 200, 1, HOURS_RUN)
+        createTabControl("pgm", programsOnlyPC(1), "", programTypesOnlyPC(1), 5, 200, 2, TELNO1, 21, 16)
+        createTabControl("pgm", programsOnlyPC(2), "", programTypesOnlyPC(2), 5, 200, 3, TELNO2, 21, 16)
+        createTabControl("pgm", programsOnlyPC(3), "", programTypesOnlyPC(3), 5, 200, 4, TELNO3, 21, 16)
+        createTabControl("pgm", programsOnlyPC(4), "", programTypesOnlyPC(4), 5, 200, 5, TELNO4, 21, 16)
+        createTabControl("pgm", programsOnlyPC(5), "", programTypesOnlyPC(5), 5, 200, 6, TELNO5, 21, 16)
+        createTabControl("pgm", programsOnlyPC(6), "", programTypesOnlyPC(6), 5, 200, 7, TELNO6, 21, 16)
+        createTabControl("pgm", programsOnlyPC(7), "", programTypesOnlyPC(7), 5, 200, 8, SIID, 21, 21)
+        '---------------------------------------------------------------
+    End Sub
+
+End Class
