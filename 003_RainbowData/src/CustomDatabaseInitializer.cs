@@ -83,8 +83,8 @@ namespace Rainbow.Data
                     Project = project,
                     Title = "Testticket 1",
                     Description = "Das ist eine Testbeschreibung für Testticket 1",
-                    Status = TicketStatus.InProgress,
-                    Priority = TicketPriority.Normal,
+                    Status = TicketStatus.Assigned,
+                    Priority = TicketPriority.P2,
                     Severity = TicketSeverity.Normal,
                 };
             project.Tickets.Add(ticket);
@@ -101,9 +101,9 @@ namespace Rainbow.Data
                 Project = project,
                 Title = "Testticket 2",
                 Description = "Das ist eine Testbeschreibung für Testticket 2",
-                Status = TicketStatus.InProgress,
-                Priority = TicketPriority.Please,
-                Severity = TicketSeverity.Deadline,
+                Status = TicketStatus.Assigned,
+                Priority = TicketPriority.P3,
+                Severity = TicketSeverity.Critical,
             };
             project.Tickets.Add(ticket);
 

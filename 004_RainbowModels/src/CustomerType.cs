@@ -7,6 +7,8 @@ namespace Rainbow.Models
     {
         Unspecified,
         EndCustomer,
-        Reseller
+        Reseller,
+        Corporate,
+        Contracted
     }
 }

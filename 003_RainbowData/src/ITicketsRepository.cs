@@ -1,0 +1,8 @@
+using Rainbow.Models;
+
+namespace Rainbow.Data
+{
+    public interface ITicketsRepository : IRepository<Ticket>
+    {
+    }
+}

@@ -1,0 +1,8 @@
+using Rainbow.Models;
+
+namespace Rainbow.Data
+{
+    public interface ITimeSheetEntriesRepository : IRepository<TimeSheetEntry>
+    {
+    }
+}
