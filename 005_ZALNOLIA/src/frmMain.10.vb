@@ -18,7 +18,6 @@ Partial Public Class frmMain
     Dim EEPROM_TMP As String
 
     
-    Public Const memoryLogoOfset509 As Integer = 64
 
     Private Sub handleMessage(ByVal messageType As messageTypes)
 

@@ -8,7 +8,6 @@ Partial Public Class frmMain
 
     Inherits System.Windows.Forms.Form
 
-    Public Const memoryLogoOfset509 As Integer = 64
     Public saveFileName As String
     Public sayac As Integer
     Dim receiveModemTimeOut As Integer
@@ -63,6 +62,18 @@ Partial Public Class frmMain
         waitUntilDownloadComplete()
     End Sub
 
+
+    ''' <summary>
+    ''' Pumps window messages, so the receive and timeout timers run, until the transfer just
+    ''' started ends: downloadSta returns to 0 on completion and on failure (timeOutCheck,
+    ''' unplugged port).
+    ''' </summary>
+    Sub waitUntilDownloadComplete()
+        Do While downloadSta <> 0
+            Application.DoEvents()
+            Threading.Thread.Sleep(1)
+        Loop
+    End Sub
 
     Sub downloadLastPart()
         '--- Always do this:

@@ -69,8 +69,22 @@ Partial Public Class frmMain
     Friend WithEvents DetailsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
     Friend WithEvents Button2 As System.Windows.Forms.Button
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents dlgOpen As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents dlgOpenCheck As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents imgList As System.Windows.Forms.ImageList
+    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem16 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem17 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem18 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem19 As System.Windows.Forms.MenuItem
+    Friend WithEvents sbpProgressBar As System.Windows.Forms.StatusBarPanel
 
     Public timeOutStr As String = ""
+    Private telModem, alanModem, sehirModem, status As String
+    Private peryodikCount, peryodikCountMax, secilen As Integer
 
     Friend Shared myInstance As frmMain
 
@@ -148,13 +162,13 @@ Partial Public Class frmMain
     ''' </summary>
     Dim inbuf(8191) As Byte
     Dim outbuf(8191) As Byte
-    Dim tempLngBuff(32) As Byte
+    Friend tempLngBuff(32) As Byte
     Dim mesbuf(400) As Byte
     Dim obuf(200) As Byte
     Dim globalBuf(0, 0) As Byte
     Dim tmpFrmDeviceLangManager As New frmDeviceLanguageManager
     Dim receivedTextString As String = ""
-    Private serialLocked As Boolean = False
+    Friend serialLocked As Boolean = False
 
     Dim objPlayer As New System.Media.SoundPlayer
     Dim stepstate As Integer = 0 ' For dCall

@@ -133,6 +133,24 @@ Partial Public Class frmMain
         Focus()
     End Sub
 
+    ''' <summary>
+    ''' Called by the settings window's Save once the ports are chosen: the modem choices show only
+    ''' when the GSM port is active, as in frmMain_Load.
+    ''' </summary>
+    Public Sub CloseComPortSelection()
+        btnLandMod.Visible = ComPortActivation
+        btnModem.Visible = ComPortActivation
+    End Sub
+
+    ''' <summary>
+    ''' Called by the settings window's Save with the chosen model: Button2 is enabled for the same
+    ''' models as in frmMain_Load.
+    ''' </summary>
+    Public Sub DeviceLangButtonEnable(ByVal device As String)
+        Button2.Enabled = String.Compare(device, "309-J", True) = 0 Or String.Compare(device, "509-J", True) = 0 Or _
+            String.Compare(device, "319-J", True) = 0 Or String.Compare(device, "519-J", True) = 0
+    End Sub
+
 
     Private Sub frmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Try

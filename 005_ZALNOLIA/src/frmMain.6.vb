@@ -4,17 +4,9 @@ Partial Public Class frmMain
 
 #Region " Source Code for SCON03 "
 
-    ''' <summary>
-    ''' 8191 ring slots; one slot always separates the pointers.
-    ''' </summary>
-    Const BUFSIZ As Integer = &H1FFF
 
     Public eventLogPartNo As Integer
     Public eventLogEndPartNo As Integer
-    ''' <summary>
-    ''' Bytes per device text slot; also the body size of a text frame.
-    ''' </summary>
-    Public Const memoryLogoOfset509 As Integer = 64
 
     Dim len As Byte
     Dim code As Byte

@@ -112,6 +112,15 @@ Partial Public Class frmMain
 
 #Region "Define messageTypes for RAINBOW"
 
+    Public Enum messageTypes
+        message_307_read_measurement_values
+        message_307_memory_read
+        message_307_memory_write
+        message_547_memory_read
+        message_547_memory_write
+        message_EventLog_Read
+    End Enum
+
     Public logoPartNo As Integer
     Public logoSta As Integer
     Public lngSta As Integer

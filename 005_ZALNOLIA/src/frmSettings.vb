@@ -86,7 +86,7 @@ Public Class frmSettings
                 Try
                     ' The counter stored with each name is its position in the list, starting at
                     ' 0.
-                    Dim portNames() As String = SerialPort.GetPortNames()
+                    Dim portNames() As String = System.IO.Ports.SerialPort.GetPortNames()
                     Dim portCounter As Integer
                     Dim portCounterGSM As Integer
                     For Each n As String In portNames
@@ -95,7 +95,7 @@ Public Class frmSettings
                         portCounter = portCounter + 1
                     Next
 
-                    Dim gsmPortNames() As String = SerialPort.GetPortNames()
+                    Dim gsmPortNames() As String = System.IO.Ports.SerialPort.GetPortNames()
                     For Each n As String In portNames
                         cmbGSMport.Items.Add(New Mylist(n, portCounterGSM))
                         portCounterGSM = portCounterGSM + 1

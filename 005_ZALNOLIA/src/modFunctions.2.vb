@@ -72,10 +72,6 @@ Partial Module modFunctions
         make8BitString = make8BitString.Substring(make8BitString.Length - 8, 8)
     End Function
 
-    Enum dcShiftDirection
-        Right = 0
-        Left = 1
-    End Enum
 
 
     ''' <summary>

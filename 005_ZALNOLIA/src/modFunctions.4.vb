@@ -266,48 +266,6 @@ Partial Module modFunctions
 
 #Region "PARAMETERS FOR DEVICES READ"
 
-    Public HOURS_Byte41 As Byte
-    Public HOURS_Byte42 As Byte
-    Public HOURS_Byte43 As Byte
-    Public HOURS_Byte44 As Byte
-
-    Public OIL_SENSOR As Byte
-    Public TEMP_SENSOR As Byte
-    Public HOLDOFF As Byte
-    Public OIL_STOP As Byte
-    Public OIL_WARN As Byte
-    Public TEMP_STOP As Byte
-    Public TEMP_WARN As Byte
-    Public FR_H_STOP As Byte
-    Public FR_H_WARN As Byte
-    Public FR_L_STOP As Byte
-    Public FR_L_WARN As Byte
-    Public GEN_LOW As Byte
-    Public GEN_HIGH As Byte
-    Public MAINS_HIGH As Byte
-    Public MAINS_LOW As Byte
-    Public STARTS As Byte
-    Public HEAT_TEMP As Byte
-    Public STOP_TIM As Byte
-    Public START_TIM As Byte
-    Public PREH_TIM As Byte
-    Public ST_WT_TIM As Byte
-    Public FUEL_TIM_OR_OPMODE_5 As Byte
-    Public COOL_TIM As Byte
-    Public LINE_TIM As Byte
-    Public GC_TIM As Byte
-    Public MC_TIM As Byte
-    Public HEAT_TIM As Byte
-    Public HORN_TIM As Byte
-    Public Busbar_low_voltage As Byte
-    Public Busbar_high_voltage As Byte
-    Public SERV_PER As Byte
-    Public CLK_ADJ As Byte
-    Public MAX_RUNTIM As Byte
-    Public ExerStartDay As Byte
-    Public ExerDuration As Byte
-    Public OPMODE_3 As Byte
-    Public SerialLetter As Byte
 
 
     Sub getProgramParamArray(ByVal arrName() As byteType, ByVal startIndex As Integer, ByVal length As Integer, ByVal bytesLength As Integer)

@@ -3,7 +3,6 @@ Partial Module modFunctions
 
 
 
-    Public disable_auto_power_off As Byte
 
 
     ''' <summary>

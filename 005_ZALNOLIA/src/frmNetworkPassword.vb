@@ -1,0 +1,2 @@
+Public Class frmNetworkPassword
+End Class
