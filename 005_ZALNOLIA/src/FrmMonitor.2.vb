@@ -413,6 +413,42 @@ Partial Public Class frmMonitor
 
     End Sub
 
+    ''' <summary>
+    ''' Writes the bounds of every gauge group back into its row of the layout file.
+    ''' </summary>
+    Private Sub saveGaugePosition()
+        Dim gauges As New DataSet
+        If Not System.IO.File.Exists(Application.StartupPath & "\J33Y01A.xml") Then Exit Sub
+        gauges.ReadXml(Application.StartupPath & "\J33Y01A.xml")
+        For Each objRow As DataRow In gauges.Tables(0).Rows
+            Dim cs() As Control = Me.Controls.Find("gbx_" & objRow("name").ToString(), True)
+            If cs.Length = 0 Then Continue For
+            objRow("left") = cs(0).Left - Me.AutoScrollPosition.X
+            objRow("top") = cs(0).Top - Me.AutoScrollPosition.Y
+            objRow("width") = cs(0).Width
+            objRow("height") = cs(0).Height
+        Next
+        gauges.AcceptChanges()
+        gauges.WriteXml(Application.StartupPath & "\J33Y01A.xml")
+    End Sub
+
+    ''' <summary>
+    ''' Hides the mains picture, its lamps and its breaker, leaving generator and load.
+    ''' </summary>
+    Private Sub MainsVisible()
+        picBox_Mains.Visible = False
+        OvalShape1.Visible = False
+        OvalShape2.Visible = False
+        OvalShape3.Visible = False
+        OvalShape7.Visible = False
+        OvalShape9.Visible = False
+        LineShape1.Visible = False
+        LineShape3.Visible = False
+        LineShape5.Visible = False
+        LineShape6.Visible = False
+        LineShape8.Visible = False
+    End Sub
+
     Private Sub tmrUpdateGaugeValues_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrUpdateGaugeValues.Tick
 
         ' The timer keeps ticking while disconnected. It only skips the refresh, and the readings
