@@ -350,4 +350,527 @@ Partial Public Class frmParameter319J
         TabControl1.TabPages(ownerTabIndex).Controls.Add(lbl_hdr)
         TabControl1.TabPages(ownerTabIndex).Controls.Add(lblUnit)
     End Sub
+    Private Sub createTabControlInDef(ByVal controlName As String, ByVal title As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal indef_547 As Byte, ByVal description As String, ByVal indef As Byte)
+        Dim LabelTitleHeader As New Label
+        Dim cBox1 As New ComboBox
+        Dim textBox As New TextBox
+        Dim arrIndefBin(7) As Byte
+        Dim strInput As String
+        Dim j As Integer
+        Dim strIndesConfig() As String
+        strInput = "00000000" & cBIN(indef)
+        strInput = strInput.Substring(Len(strInput) - 8, 8)
+        For j = 0 To 7
+            arrIndefBin(j) = strInput.Substring(7 - j, 1)
+        Next
+        strIndesConfig = Split(LangugaeManagment.LangBufferHash("strParamIndefDesc547"), ",")
+        With cBox1
+            .Name = "cmb" & controlName & Index & "1"
+            .Left = xPosition
+            .Top = (Index * 22) + 10       'Indexes begin with 1
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+            .Width = 160
+            .DropDownStyle = ComboBoxStyle.DropDownList
+            For j = 0 To UBound(strIndesConfig) - 1
+                .Items.Add(j & ":" & strIndesConfig(j))
+            Next
+            .SelectedIndex = indef_547
+            .Visible = True
+            .Enabled = showInputRelayParam
+            .BringToFront()
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(cBox1)
+        With LabelTitleHeader
+            .AutoSize = True
+            .Visible = True
+            .Text = description
+            .Left = xPosition
+            .Top = (Index * 22) + 10
+            .Font = textBox.Font
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(LabelTitleHeader)
+        LabelTitleHeader = Nothing
+        LabelTitleHeader = New Label
+        With LabelTitleHeader
+            .AutoSize = True
+            .Visible = True
+            .Text = title
+            .Left = xPosition - 60
+            .Top = (Index * 22) + 10 + 5
+            .Font = textBox.Font
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(LabelTitleHeader)
+        cBox1 = Nothing
+        cBox1 = New ComboBox
+        With cBox1
+            .Name = "cmb" & controlName & Index & "1"
+            .Left = (xPosition + 165)
+            .Top = (Index * 22) + 10
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+            .Width = 75
+            .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb0"))
+            .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb1"))
+            .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb2"))
+            .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb3"))
+            .DropDownStyle = ComboBoxStyle.DropDownList
+            Dim value As Byte
+            value = Convert.ToInt16(arrIndefBin(1) & arrIndefBin(0), 2)
+            .SelectedIndex = value
+            .Visible = True
+            .Enabled = showInputRelayParam
+            .BringToFront()
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(cBox1)
+        cBox1 = New ComboBox
+        With cBox1
+            .Name = "cmb" & controlName & Index & "2"
+            .Left = (xPosition + 245)
+            .Top = (Index * 22) + 10
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+            .Width = 115
+            .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb1_0"))
+            .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb1_1"))
+            .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb1_2"))
+            .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb1_3"))
+            .DropDownStyle = ComboBoxStyle.DropDownList
+            .SelectedIndex = Convert.ToInt16(arrIndefBin(3) & arrIndefBin(2), 2)
+            .Visible = True
+            .Enabled = showInputRelayParam
+            .BringToFront()
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(cBox1)
+        cBox1 = New ComboBox
+        With cBox1
+            .Name = "cmb" & controlName & Index & "3"
+            .Left = (xPosition + 365)
+            .Top = (Index * 22) + 10       'Indexes begin with 1
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+            .Width = 100
+            .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb2_0"))
+            .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb2_1"))
+            .DropDownStyle = ComboBoxStyle.DropDownList
+            .SelectedIndex = arrIndefBin(4)
+            .Visible = True
+            .Enabled = showInputRelayParam
+            .BringToFront()
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(cBox1)
+        cBox1 = New ComboBox
+        With cBox1
+            .Name = "cmb" & controlName & Index & "4"
+            .Left = (xPosition + 470)
+            .Top = (Index * 22) + 10                 'Indexes begin with 1
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+            .Width = 50
+            .Items.Add("0:NO")
+            .Items.Add("1:NC")
+            .DropDownStyle = ComboBoxStyle.DropDownList
+            .SelectedIndex = arrIndefBin(5)
+            .Visible = True
+            .Enabled = showInputRelayParam
+            .BringToFront()
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(cBox1)
+        cBox1 = New ComboBox
+        With cBox1
+            .Name = "cmb" & controlName & Index & "5"
+            .Left = (xPosition + 525)
+            .Top = (Index * 22) + 10                 'Indexes begin with 1
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+            .Width = 70
+            .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb3_0"))
+            .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb3_1"))
+            .DropDownStyle = ComboBoxStyle.DropDownList
+            .SelectedIndex = arrIndefBin(6)
+            .Visible = True
+            .Enabled = showInputRelayParam
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(cBox1)
+        cBox1 = Nothing
+        cBox1 = New ComboBox
+        With cBox1
+            .Name = "cmb" & controlName & Index & "6"
+            .Left = (xPosition + 600)
+            .Top = (Index * 22) + 10                 'Indexes begin with 1
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+            .Width = 60
+            .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb4_0"))
+            .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb4_1"))
+            .DropDownStyle = ComboBoxStyle.DropDownList
+            .SelectedIndex = arrIndefBin(7)
+            .Visible = True
+            .Enabled = showInputRelayParam
+            .BringToFront()
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(cBox1)
+        LabelTitleHeader = Nothing
+        LabelTitleHeader = New Label
+        With LabelTitleHeader
+            .Name = "lbl" & controlName & Index & "7"
+            .Left = (xPosition + 670)
+            .Top = (Index * 22) + 13      'Indexes begin with 1
+            .Font = textBox.Font
+            Select Case title
+                Case "INPUT 01", "GIRIS 01"
+                    .Text = "PIN 27"
+                Case "INPUT 02", "GIRIS 02"
+                    .Text = "PIN 26"
+                Case "INPUT 03", "GIRIS 03"
+                    .Text = "PIN 25"
+                Case "INPUT 04", "GIRIS 04"
+                    .Text = "PIN 28"
+                Case "INPUT 05", "GIRIS 05"
+                    .Text = "PIN 21"
+                Case "INPUT 06", "GIRIS 06"
+                    .Text = "PIN 24"
+                Case "INPUT 07", "GIRIS 07"
+                    .Text = "PIN 22"
+            End Select
+            .Visible = True
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(LabelTitleHeader)
+    End Sub
+    Private Sub createTabControlRelDef(ByVal controlName As String, ByVal title As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal relValue As Integer)
+        Dim LabelTitleHeader As New Label
+        Dim comboBox As New ComboBox
+        Dim textBox As New TextBox
+        Dim i As Integer
+        Dim x As Integer
+        Try
+            With comboBox
+                .Name = "cmb" & controlName
+                .Left = xPosition
+                .Top = (Index * 22) + 10
+                .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+                .Width = 185
+                .DropDownStyle = ComboBoxStyle.DropDownList
+                For i = LBound(relayDefinitions) To UBound(relayDefinitions)
+                    .Items.Add((("000" & x)).Substring(("000" & x).Length - 3, 3) & ":" & relayDefinitions(i))
+                    x += 1
+                Next
+                .SelectedIndex = relValue
+                .Visible = True
+                .Enabled = showInputRelayParam
+                .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+                .BringToFront()
+            End With
+            TabControl1.TabPages(ownerTabIndex).Controls.Add(comboBox)
+            With LabelTitleHeader
+                .AutoSize = True
+                .Visible = True
+                .Text = title
+                .Left = xPosition - 60
+                .Top = (comboBox.Top + (((comboBox.Height - LabelTitleHeader.Height) / 2)) + 5)      'Indexes begin with 1
+                .Font = textBox.Font
+                .BringToFront()
+            End With
+            TabControl1.TabPages(ownerTabIndex).Controls.Add(LabelTitleHeader)
+        Catch ex As Exception
+            MsgBox(LangugaeManagment.LangBufferHash("createTabControlRelDef_ex"), MsgBoxStyle.Critical)
+        End Try
+    End Sub
+    Private Sub createTabControlWorkout(ByVal controlName As String, ByVal title As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal value As Integer, ByVal day_of_week As Byte)
+        Dim strDaysArray() As String
+        Dim i As Integer
+        Dim labelTitle As New Label
+        Dim comboBox_hour1 As New ComboBox
+        Dim textBox As New TextBox
+        Dim strPeroidInDay As String
+        Dim strLabel As String
+        comboBox_hour1 = New ComboBox
+        With comboBox_hour1
+            .Name = "cmb" & controlName & Index & "2"
+            .Left = (xPosition + 85)
+            .Top = ((Index + 1) * 22) + 10
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+            .Width = 45
+            .Enabled = showWeeklySchedule
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+            For i = 1 To 24
+                strPeroidInDay = ("00" & i)
+                .Items.Add(strPeroidInDay.Substring(strPeroidInDay.Length - 2))
+            Next
+            .DropDownStyle = ComboBoxStyle.DropDownList
+            If (value \ 6) - 1 <= 25 Then
+                .SelectedIndex = (value \ 6) - 1
+            End If
+            .Visible = True
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(comboBox_hour1)
+        comboBox_hour1 = New ComboBox
+        With comboBox_hour1
+            .Name = "cmb" & controlName & Index & "2"
+            .Left = (xPosition + 130)
+            .Top = ((Index + 1) * 22) + 10
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+            .Width = 45
+            .Enabled = showWeeklySchedule
+            For i = 0 To 50 Step 10
+                strLabel = ("00" & i)
+                .Items.Add(strLabel.Substring(strLabel.Length - 2))
+            Next
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+            .DropDownStyle = ComboBoxStyle.DropDownList
+            .SelectedIndex = value Mod 6
+            .Visible = True
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(comboBox_hour1)
+        strDaysArray = Split(LocRM.GetString("strParamDaysArray"), ",")
+        With labelTitle
+            .AutoSize = True
+            .Visible = True
+            .Text = strDaysArray(day_of_week)
+            .Left = xPosition
+            .Top = (comboBox_hour1.Top + (((comboBox_hour1.Height - labelTitle.Height) / 2)))     'Indexes begin with 1
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(labelTitle)
+        labelTitle = Nothing
+        labelTitle = New Label
+        With labelTitle
+            .AutoSize = True
+            .Visible = True
+            .Text = title
+            .Left = xPosition - 45
+            .Top = (comboBox_hour1.Top + (((comboBox_hour1.Height - labelTitle.Height) / 2)))      'Indexes begin with 1
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(labelTitle)
+    End Sub
+    Private Sub createTabControlNumeric(ByVal controlName As String, ByVal title As String, ByVal unit As String, ByVal typeData As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal byteValue As String, Optional ByVal txtlength As Integer = 0, Optional ByVal paramLength As Integer = 0)
+        Dim lblCtrl As New Label
+        Dim lblunit As New Label
+        Dim nbrUpDown As New NumericUpDown
+        With nbrUpDown
+            .Name = "nbrUpDown" & controlName & Index
+            .Text = formatDataValue(byteValue, typeData)
+            .Left = xPosition - 5
+            .Top = (Index Mod 25) * 22 + 15
+            .Font = New Drawing.Font("Arial", 12, FontStyle.Regular, GraphicsUnit.Pixel)
+            .Width = 55
+            .TextAlign = HorizontalAlignment.Right
+            .Maximum = 1
+            .Enabled = False
+            .Visible = True
+            If controlName.Contains("pgm") Then
+                .Enabled = showPGMParam
+            ElseIf controlName = "con" Then
+                .Enabled = showFactoryParam
+            ElseIf controlName = "op_mode" Then
+                .Enabled = showOperatingParam
+            ElseIf controlName.Contains("modem") Then
+                .Enabled = False
+            End If
+            .BringToFront()
+        End With
+        With lblCtrl
+            .AutoSize = True
+            .Visible = True
+            .Text = title
+            .Left = xPosition - 175
+            .Top = nbrUpDown.Top + ((nbrUpDown.Height - lblCtrl.Height) / 2) + 5
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Pixel)
+            .ForeColor = Color.Black
+            .BringToFront()
+        End With
+        With lblunit
+            .AutoSize = True
+            .Visible = True
+            If title.Contains("PC") Then
+                .Text = programUnitsOnlyPC(Index)
+            Else
+                If ownerTabIndex = 0 Then
+                    .Text = unit
+                End If
+                If ownerTabIndex = 1 Then
+                    .Text = unit
+                End If
+                If ownerTabIndex = 2 Then
+                    .Text = unit
+                End If
+            End If
+            .ForeColor = Color.Black
+            .Left = nbrUpDown.Left + nbrUpDown.Width + 5
+            .Top = lblCtrl.Top + 5
+            .Font = nbrUpDown.Font
+            .BringToFront()
+        End With
+        If lblunit.Text = "bar" Or lblunit.Text = "V" Then
+            nbrUpDown.Text = FormatNumber(nbrUpDown.Text, 1)
+        End If
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(nbrUpDown)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblCtrl)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblunit)
+    End Sub
+    Private Sub getLimits(ByVal controlName As String, ByVal key As String, ByVal index As Integer, ByVal dataType As String, ByVal ownerIndex As Integer)
+        If controlName = "pgm0" And ownerIndex = 0 Then
+            limitsByName.Item(key) = programLimits0(index) & "_" & dataType
+        ElseIf controlName = "pgm1" And ownerIndex = 1 Then
+            limitsByName.Item(key) = programLimits1(index) & "_" & dataType
+        ElseIf controlName = "pgm2" And ownerIndex = 2 Then
+            limitsByName.Item(key) = programLimits2(index) & "_" & dataType
+        ElseIf InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
+            limitsByName.Item(key) = programLimits(index) & "_" & dataType
+        ElseIf controlName = "pass" Then
+            limitsByName.Item(key) = 255 & "_" & dataType
+        ElseIf controlName = "INDEF" Then
+        ElseIf controlName = "RELDEF" Then
+        End If
+    End Sub
+    Private Sub getLimitsOnlyPC(ByVal controlName As String, ByVal key As String, ByVal index As Integer, ByVal dataType As String)
+        If controlName = "pgm" Then
+            limitsByNameOnlyPC.Item(key) = programLimitsOnlyPC(index) & "_" & dataType
+        ElseIf InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
+            limitsByNameOnlyPC.Item(key) = programLimitsOnlyPC(index) & "_" & dataType
+        ElseIf controlName = "pass" Then
+            limitsByNameOnlyPC.Item(key) = 255 & "_" & dataType
+        ElseIf controlName = "INDEF" Then
+        ElseIf controlName = "RELDEF" Then
+        End If
+    End Sub
+    Private Function formatDataValue(ByVal data As Integer, ByVal dataType As String) As Double
+        Dim tmpMultipler As Double = 1
+        Select Case dataType
+            Case "0"
+                tmpMultipler = 1
+            Case "x2"
+                tmpMultipler = 2
+            Case "x10"
+                tmpMultipler = 10
+            Case "x50"
+                tmpMultipler = 50
+            Case "x0.1"
+                tmpMultipler = 0.1
+            Case "x0.2"
+                tmpMultipler = 0.2
+            Case "x0.5"
+                tmpMultipler = 0.5
+            Case Else
+                tmpMultipler = 1
+        End Select
+        Return FormatNumber(tmpMultipler * data, 1)
+    End Function
+    Private Function formatDataValueReverse(ByVal data As Double, ByVal dataType As String) As Double
+        Dim tmpMultipler As Double = 1
+        Select Case dataType
+            Case "0"
+                tmpMultipler = 1
+            Case "x2"
+                tmpMultipler = 0.5
+            Case "x10"
+                tmpMultipler = 0.1
+            Case "x50"
+                tmpMultipler = 0.02
+            Case "x0.1"
+                tmpMultipler = 10
+            Case "x0.2"
+                tmpMultipler = 5
+            Case "x0.5"
+                tmpMultipler = 2
+            Case Else
+                tmpMultipler = 1
+        End Select
+        Return FormatNumber(tmpMultipler * data, 1)
+    End Function
+    Private Function assignLimits(ByVal limitValue As String, ByVal currentValue As String) As String
+        Dim firstLimit As Integer
+        Dim secondLimit As Integer
+        Dim positionOfUnderscover As Integer = InStr(limitValue, "_")
+        If Not IsNothing(limitValue) Then
+            Try
+                If positionOfUnderscover > 0 Then
+                    Dim typeOfData As String = limitValue.Substring(positionOfUnderscover, limitValue.Length - positionOfUnderscover)
+                    Dim valuesFromLimit() As String = Split(limitValue.Substring(0, positionOfUnderscover - 1), "x")
+                    firstLimit = formatDataValue(CDbl("&H" & valuesFromLimit(0)), typeOfData)
+                    secondLimit = formatDataValue(CDbl("&H" & valuesFromLimit(1)), typeOfData)
+                End If
+                If CDbl(currentValue) < firstLimit Then
+                    Return firstLimit
+                ElseIf CDbl(currentValue) > secondLimit Then
+                    Return secondLimit
+                Else
+                    Return currentValue
+                End If
+            Catch
+                Return 0
+            End Try
+        Else
+            Return currentValue
+        End If
+    End Function
+    Private Sub textChanges(ByVal sender As Object, ByVal e As EventArgs)
+        Dim textBox1 As New TextBox
+        If sender.Text = "" Then : sender.Text = 0 : End If ' In case the textbox is empty, I want to load 0 first before making the maths.
+        Try
+            If Not sender.Name.ToString.Contains("TEL") Then
+                If sender.Name.ToString.Contains("PC") Then
+                    sender.Text = assignLimits(limitsByNameOnlyPC.Item(sender.Name), sender.Text)
+                Else
+                    sender.Text = assignLimits(limitsByName.Item(sender.Name), sender.Text)
+                End If
+            End If
+            parameterModified = True
+            If sender.Name.ToString.Contains("calsaat") Then : parameterHoursModified = True : End If
+            If sender.name = "txtpgm1" Then
+                Select Case CInt(sender.text)
+                    Case 0
+                        textBox1 = GetControl(Me, "txtpgm0")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1 = GetControl(Me, "txtpgm2")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1 = GetControl(Me, "txtpgm3")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                    Case 1
+                        textBox1 = GetControl(Me, "txtpgm0")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1.Text = FormatNumber(textBox1.Text.Insert(1, ","), 2)
+                        textBox1 = GetControl(Me, "txtpgm2")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1.Text = FormatNumber(textBox1.Text.Insert(1, ","), 2)
+                        textBox1 = GetControl(Me, "txtpgm3")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1.Text = FormatNumber(textBox1.Text.Insert(1, ","), 2)
+                    Case 2
+                        textBox1 = GetControl(Me, "txtpgm0")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1.Text = FormatNumber(textBox1.Text.Insert(2, ","), 1)
+                        textBox1 = GetControl(Me, "txtpgm2")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1.Text = FormatNumber(textBox1.Text.Insert(2, ","), 1)
+                        textBox1 = GetControl(Me, "txtpgm3")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1.Text = FormatNumber(textBox1.Text.Insert(2, ","), 1)
+                End Select
+            ElseIf sender.name = "txtpgm53" Then
+                textBox1 = GetControl(Me, "txtpgm53")
+                textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                textBox1.Text = FormatNumber(textBox1.Text.Replace(".", ""), 0)
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+    Private Sub checkPassword()
+        showPGMParam = True
+        showFactoryParam = True
+        showStringParam = True
+        showSensorParam = True
+        showOperatingParam = True
+        showInputRelayParam = True
+        showWeeklySchedule = True
+    End Sub
 End Class

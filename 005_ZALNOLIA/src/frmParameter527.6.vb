@@ -460,4 +460,12 @@ Partial Public Class frmParameter527
 
 #End Region
 
+    Private Function formatParameterLabel(ByVal paramaterLabel As String, ByVal strLength As Integer) As String
+        Return formatParameterLabel(paramaterLabel, strLength, "."c)
+    End Function
+
+    Private Function formatParameterLabel(ByVal paramaterLabel As String, ByVal strLength As Integer, ByVal fillWith As Char) As String
+        Return (paramaterLabel & New String(fillWith, strLength)).Substring(0, strLength)
+    End Function
+
 End Class

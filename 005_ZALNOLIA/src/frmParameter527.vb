@@ -509,4 +509,78 @@ Partial Public Class frmParameter527
         End Try
     End Sub
 
+    Private Sub initComponents()
+        For j As Integer = 0 To 5
+            TabControl1.TabPages(j).Controls.Clear()
+        Next
+
+        Call getParameters()
+
+        Dim i As Integer
+        Dim values() As Object = {RATIO.Value, getNthBit(OPMODE_2, 2, 3), OVERCURR.Value, EXC_POWER.Value, MAINS_LOW, MAINS_HIGH, GEN_LOW, GEN_HIGH, FR_L_STOP, FR_L_WARN, FR_H_WARN, FR_H_STOP, BAT_LOW, BAT_WARN, BAT_STOP, OIL_WARN, OIL_STOP, TEMP_WARN, TEMP_STOP, OIL_SENSOR, TEMP_SENSOR, VOLT_HYST, HEAT_TEMP, HOLDOFF, OVL_TIMOUT, FUEL_TIM_OR_OPMODE_5, PREH_TIM, START_TIM, ST_WT_TIM, HEAT_TIM, LINE_TIM, COOL_TIM, GC_TIM, MC_TIM, STOP_TIM, STARTS, HORN_TIM,
+            getNthBit(OPMODE_1, 0), getNthBit(OPMODE_1, 2), getNthBit(OPMODE_1, 3), getNthBit(OPMODE_1, 4), getNthBit(OPMODE_1, 5), getNthBit(OPMODE_1, 6), getNthBit(OPMODE_2, 0), SERV_HOURS, SERV_PER, CLK_ADJ, MAX_RUNTIM, PASS.Value, getNthBit(OPMODE_2, 4), getNthBit(OPMODE_1, 1), getNthBit(OPMODE_3, 2), CANSEL,
+            getNthBit(OPMODE_1, 7), getNthBit(OPMODE_2, 5), IDLE_TIM, getNthBit(OPMODE_2, 6), MOD_ADDRESS, MTR_SPEED, getNthBit(OPMODE_2, 7), GAS_TIM, low_fuel_warning, CLK_ADJ, getNthBit(OPMODE_3, 3), CRANK_STOP_WITH_CHARGE}
+        ' One text box per entry of restoreParameters527, in its order; 25 rows per column.
+        For i = 0 To UBound(values)
+            createTabControl("pgm", programs(i), programTypes(i), 0, 200 + (i \ 25) * 255, i, CStr(values(i)), 0, 0)
+        Next
+
+        ' Weekly schedule: one On/Off pair per day.
+        For i = 0 To 6
+            createTabControlWorkout("work", (i + 1) & " " & LangBufferHash("strGenOn"), 1, 50, i, WORKOUT(i).LowByte, i)
+            createTabControlWorkout("work", (i + 1) & " " & LangBufferHash("strGenOff"), 1, 275, i, WORKOUT(i).HighByte, i)
+        Next
+
+        Dim IndefTitles As String() = Split(LangBufferHash("strParamIndef"), ",")
+        Dim IndefDesc As String() = Split(LangBufferHash("strParamIndefDesc"), ",")
+        Dim headerLeft As Integer() = {310, 340, 440, 560, 640, 600, 675}
+        For d As Integer = 0 To UBound(IndefTitles)
+            TabControl1.TabPages(2).Controls.Add(New Label With {.AutoSize = True, .Top = 15, .Left = headerLeft(d), .Text = IndefTitles(d)})
+        Next
+        For i = 0 To 7
+            createTabControlInDef("INDEF", LangBufferHash("Prm_input_description_array_547_" & i), 2, 70, i + 1, INDEF(i), IndefDesc(i))
+        Next
+
+        Dim relDef As String() = Split(LangBufferHash("strParamRelayDef"), ",")
+        headerLeft = {110, 360, 610}
+        For d As Integer = 0 To UBound(relDef)
+            TabControl1.TabPages(2).Controls.Add(New Label With {.AutoSize = True, .Top = 250, .Left = headerLeft(d), .Text = relDef(d)})
+        Next
+        ' RELDEF1-2, RELDEF3-10 and RELDEF11-18 in three columns from row 12.
+        For i = 0 To 17
+            createTabControlRelDef("RELDEF" & (i + 1), LangBufferHash("Prm_RELAY_CNF_" & i), 2, If(i < 2, 70, If(i < 10, 325, 580)), 12 + If(i < 2, i, (i - 2) Mod 8), RELAY_CNF(i))
+        Next
+
+        Dim ohm As String = LangBufferHash("Prm_UnitOfMeasurment_ohms")
+        For i = 0 To 5
+            createTabControlSensor("OIL_TBL_", If(i = 0, LangBufferHash("strOilPress"), ""), If(i = 0, LangBufferHash("lblResValue"), ""), "0", ohm, 3, 110, 131 + i, OIL_TBL(i).Resistor)
+            createTabControlSensor("OIL_TBL_1", "", If(i = 0, LangBufferHash("lblOilPress"), ""), If(i = 0, "0", "x0.1"), "bar", 3, 190, 131 + i, OIL_TBL(i).Value)
+        Next
+        For i = 0 To 5
+            createTabControlSensor("TEMP_TBL_", If(i = 0, LangBufferHash("strCoolantTemp"), ""), If(i = 0, LangBufferHash("lblResValue"), ""), "0", ohm, 3, 400, 137 + i, TEMP_TBL(i).Resistor)
+            createTabControlSensor("TEMP_TBL_2", "", If(i = 0, LangBufferHash("lblCoolantTemp"), ""), "0", "°C", 3, 480, 137 + i, TEMP_TBL(i).Value)
+        Next
+        TabControl1.TabPages(3).Controls.Add(New GroupBox With {.Left = 30, .Width = 290, .Height = 180})
+        TabControl1.TabPages(3).Controls.Add(New GroupBox With {.Left = 330, .Width = 290, .Height = 180})
+
+        Dim cnt As String = LangBufferHash("Prm_Initialize_Counter")
+        values = {SERV_ENG, FormatNumber(SERV_TIME, 2), ENG_CRANK, GEN_RUN, GEN_LOAD}
+        For i = 0 To 4
+            createTabControlCounters(4, cnt & i, generalCounters(i), values(i), i, 155, If(i = 0, LangBufferHash("Prm_UnitOfMeasurment_Hours"), If(i = 1, LangBufferHash("Prm_UnitOfMeasurment_day"), "")))
+        Next
+        ' The journal from LAST_JR backwards, wrapping round to LAST_JR + 1.
+        journalCount = 31
+        For i = 0 To journalCount
+            With JOURNALS((LAST_JR - i + journalCount + 1) Mod (journalCount + 1))
+                createTabControlCounters(4, cnt & (i + 5), cnt & (i + 1), .Day & "." & .Month & "." & .Year & "           " & .Hour & ":" & .Minute & "." & .Second & "          " & .Type & If(.Definition <> Nothing, " " & Trim(.Definition), ""), i + 5, 155, "")
+            End With
+        Next
+
+        ' Only-PC settings, read back from page 5 by restoreParameters527.
+        values = {ExerStartDay, ExerDuration, getNthBit(OPMODE_2, 1), getNthBit(OPMODE_3, 0, 1), HOURS_RUN, TELNO1, TELNO2, TELNO3, SIID}
+        For i = 0 To 8
+            createTabControl("pgm", programsOnlyPC(i), programTypesOnlyPC(i), 5, 200, i, CStr(values(i)), If(i < 5, 0, 21), If(i < 5, 0, If(i = 8, 21, 16)))
+        Next
+    End Sub
+
 End Class

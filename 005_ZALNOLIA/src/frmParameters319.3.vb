@@ -555,4 +555,387 @@ Partial Public Class frmParameters319
         ElseIf controlName = "RELDEF" Then
         End If
     End Sub
+    Private Sub getParameters()
+        Dim ds As New DataSet
+        Dim i As Integer
+        Dim arrValue(200) As String
+        Dim vtLimit(200) As String
+        Try
+            ReDim programs(0) : ReDim programTypes(0) : ReDim programLimits(0) : ReDim programLimits0(0) : ReDim programLimits1(0) : ReDim programLimits2(0) : ReDim programUnits(0)
+            ReDim programUnits0(0) : ReDim programUnits1(0) : ReDim programUnits2(0) : ReDim generalCounters(0) : ReDim relayDefinitions(0) : ReDim programsOnlyPC(0) : ReDim programTypesOnlyPC(0)
+            ReDim programLimitsOnlyPC(0) : ReDim programUnitsOnlyPC(0)
+            arrValue = Split(LangBufferHash("programs_319j"), ",") : For i = 0 To UBound(arrValue) : programs(i) = arrValue(i) : ReDim Preserve programs(UBound(programs) + 1) : Next
+            arrValue = Split(LangBufferHash("programtypesStr_319j"), ",") : For i = 0 To UBound(arrValue) : programTypes(i) = arrValue(i) : ReDim Preserve programTypes(UBound(programTypes) + 1) : Next
+            arrValue = Split(LangBufferHash("programlimitsStr_319j"), ",") : For i = 0 To UBound(arrValue) : programLimits(i) = arrValue(i) : ReDim Preserve programLimits(UBound(programLimits) + 1) : Next
+            arrValue = Split(LangBufferHash("generalcounters_319j"), ",") : For i = 0 To UBound(arrValue) : generalCounters(i) = arrValue(i) : ReDim Preserve generalCounters(UBound(generalCounters) + 1) : Next
+            arrValue = Split(LangBufferHash("reldef_319J"), ",") : For i = 0 To UBound(arrValue) : relayDefinitions(i) = arrValue(i) : ReDim Preserve relayDefinitions(UBound(relayDefinitions) + 1) : Next
+            arrValue = Split(LangBufferHash("units_319j"), ",") : For i = 0 To UBound(arrValue) : programUnits(i) = arrValue(i) : ReDim Preserve programUnits(UBound(programUnits) + 1) : Next
+            arrValue = Split(LangBufferHash("programs_OnlyPC_319j"), ",") : For i = 0 To UBound(arrValue) : programsOnlyPC(i) = arrValue(i) : ReDim Preserve programsOnlyPC(UBound(programsOnlyPC) + 1) : Next
+            arrValue = Split(LangBufferHash("programtypesOnlyPCStr_319j"), ",") : For i = 0 To UBound(arrValue) : programTypesOnlyPC(i) = arrValue(i) : ReDim Preserve programTypesOnlyPC(UBound(programTypesOnlyPC) + 1) : Next
+            arrValue = Split(LangBufferHash("programlimitsOnlyPCStr_319j"), ",") : For i = 0 To UBound(arrValue) : programLimitsOnlyPC(i) = arrValue(i) : ReDim Preserve programLimitsOnlyPC(UBound(programLimitsOnlyPC) + 1) : Next
+            arrValue = Split(LangBufferHash("units_OnlyPC_319j"), ",") : For i = 0 To UBound(arrValue) : programUnitsOnlyPC(i) = arrValue(i) : ReDim Preserve programUnitsOnlyPC(UBound(programUnitsOnlyPC) + 1) : Next
+            If chooseDevice = "547" Or chooseDevice = "557" Or chooseDevice = "543k" Then
+                arrValue = Split(LangBufferHash("ProgramLimits547_0_319j"), ",") : For i = 0 To UBound(arrValue) : programLimits0(i) = arrValue(i) : If i <> UBound(arrValue) Then ReDim Preserve programLimits0(UBound(programLimits0) + 1)
+                Next
+                arrValue = Split(LangBufferHash("ProgramLimits547_1_319j"), ",") : For i = 0 To UBound(arrValue) : programLimits1(i) = arrValue(i) : ReDim Preserve programLimits1(UBound(programLimits1) + 1) : Next
+                arrValue = Split(LangBufferHash("ProgramLimits547_2_319j"), ",") : For i = 0 To UBound(arrValue) : programLimits2(i) = arrValue(i) : ReDim Preserve programLimits2(UBound(programLimits2) + 1) : Next
+                arrValue = Split(LangBufferHash("Units547_0_319j"), ",") : For i = 0 To UBound(arrValue) : programUnits0(i) = arrValue(i) : ReDim Preserve programUnits0(UBound(programUnits0) + 1) : Next
+                arrValue = Split(LangBufferHash("Units547_1_319j"), ",") : For i = 0 To UBound(arrValue) : programUnits1(i) = arrValue(i) : ReDim Preserve programUnits1(UBound(programUnits1) + 1) : Next
+                If OSChooseDevice = "319" Or OSChooseDevice = "317-MPU" Then
+                    arrValue = Split(LangBufferHash("Units547_2_319j"), ",")
+                Else
+                    arrValue = Split(LangBufferHash("UnitsEN547_2_J_319J"), ",")
+                End If
+                For i = 0 To UBound(arrValue) : programUnits2(i) = arrValue(i) : ReDim Preserve programUnits2(UBound(programUnits2) + 1) : Next
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+    Private Sub createTabControl(ByVal controlName As String, ByVal title As String, ByVal unit As String, ByVal typeData As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal byteValue As String, Optional ByVal txtlength As Integer = 0, Optional ByVal paramLength As Integer = 0)
+        Dim lblTitle As New Label
+        Dim lblUnit As New Label
+        Dim Len As Integer
+        Dim strbytevalue As String
+        Dim TxtBox As New TextBox
+        strbytevalue = byteValue.ToString
+        With TxtBox
+            If title.Contains("@") Then
+                .Name = "txtcalsaat" & controlName & Index
+                .Text = formatDataValue(byteValue, typeData)
+            ElseIf title.Contains("PC") And title.Contains(":TEL") Then
+                .Name = "txtTELPC" & controlName & Index
+                .Text = byteValue
+            ElseIf title.Contains("PC") And title.Contains(":SITE") Then
+                .Name = "txtPC" & controlName & Index
+                .Text = byteValue
+            ElseIf title.Contains("SITE") Then
+                .Name = "txtPC" & controlName & Index
+                .Text = byteValue
+            ElseIf title.Contains("PC") And Not title.Contains("TEL") Then
+                .Name = "txtPC" & controlName & Index
+                .Text = formatDataValue(byteValue, typeData)
+            ElseIf title.Contains("TEL NO") Then
+                .Name = "txtPC" & controlName & Index
+                .Text = byteValue
+            Else
+                .Name = "txt" & controlName & Index
+                If ownerTabIndex = 6 And Index = 1 Then
+                    If strbytevalue.Contains(",") Then
+                        strbytevalue = strbytevalue.Replace(",", ".")
+                    ElseIf Not strbytevalue.Contains(",") And Not strbytevalue.Contains(".") Then
+                        strbytevalue = strbytevalue + ".0"
+                    End If
+                    Len = strbytevalue.IndexOf(".")
+                    strbytevalue = strbytevalue.Substring(0, Len + 2)
+                    .Text = strbytevalue
+                    .Width = 52
+                Else
+                    .Text = formatDataValue(byteValue, typeData).ToString
+                    .Width = 45
+                End If
+            End If
+            If title.Contains("PC1") Then .Height = 20
+            .Left = xPosition - 5
+            .Top = (Index Mod 25) * 22 + 10
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+            If title.Contains("PC") Then
+                getLimitsOnlyPC(controlName, .Name, Index, typeData)
+            Else
+                getLimits(controlName, .Name, Index, "1", ownerTabIndex)
+            End If
+            AddHandler .Leave, AddressOf textChanges
+            If txtlength > 0 And paramLength > 0 Then
+                .Width = 80 + txtlength
+                .MaxLength = paramLength
+            End If
+            .Enabled = False
+            .Visible = True
+            If controlName.Contains("pgm") Then
+                .Enabled = showPGMParam
+            ElseIf controlName = "con" Then
+                .Enabled = showFactoryParam
+            ElseIf controlName = "op_mode" Then
+                .Enabled = showOperatingParam
+            ElseIf (controlName.Contains("modem")) Then
+                .Enabled = False
+            End If
+            .BringToFront()
+        End With
+        With lblTitle
+            .AutoSize = True
+            .Visible = True
+            .Text = title
+            .Left = xPosition - 175
+            .Top = TxtBox.Top + (TxtBox.Height - lblTitle.Height) / 2 + 5
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Pixel)
+            .ForeColor = Color.Black
+            .BringToFront()
+        End With
+        With lblUnit
+            .AutoSize = True
+            .Visible = True
+            If title.Contains("PC") Then
+                .Text = programUnitsOnlyPC(Index)
+            Else
+                If ownerTabIndex = 0 Then .Text = unit
+                If ownerTabIndex = 1 Then .Text = unit
+                If ownerTabIndex = 2 Then .Text = unit
+            End If
+            .ForeColor = Color.Black
+            .Left = TxtBox.Left + TxtBox.Width + 5
+            .Top = lblTitle.Top + 3
+            .Font = TxtBox.Font
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Pixel)
+            .ForeColor = Color.DarkBlue
+            .BringToFront()
+        End With
+        If (lblUnit.Text = "bar" Or lblUnit.Text = "V") Then
+            TxtBox.Text = FormatNumber(TxtBox.Text, 1).Replace(",", ".")
+        End If
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(TxtBox)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblTitle)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblUnit)
+        If title = "LCD Contrast" And (OSChooseDevice = "317-CAN" Or OSChooseDevice = "517-CAN") Then
+            TxtBox.Enabled = False
+        End If
+    End Sub
+    Private Sub createTabControlSensor(ByVal controlName As String, ByVal title As String, ByVal label_title As String, ByVal typeData As String, ByVal unit As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal strValue As String, Optional ByVal Only As String = "")
+        Dim lblTitle As New Label
+        Dim lbl_hdr As Label
+        Dim lblUnit As New Label
+        Dim TxtBox As New TextBox
+        xPosition = xPosition + 40
+        With TxtBox
+            .Name = "txt" & controlName & Index
+            .Text = formatDataValue(Int(Trim(strValue)), typeData)
+            .Left = xPosition
+            .Top = ((Index - 131) Mod 6) * 22 + 32
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .Width = 45
+            .TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+            AddHandler .Leave, AddressOf textChanges
+            .Visible = True
+            .Enabled = showSensorParam
+            .BringToFront()
+            If insideVersionSelect = 3 Then .Enabled = False
+        End With
+        With lblTitle
+            .AutoSize = True
+            .Visible = True
+            .Text = title
+            .Left = xPosition - 108
+            If title = "" Then .Left = xPosition
+            .Top = TxtBox.Top + (TxtBox.Height - lblTitle.Height) / 2
+            .Font = TxtBox.Font
+            .BringToFront()
+        End With
+        lbl_hdr = New Label
+        With lbl_hdr
+            .AutoSize = True
+            .Visible = True
+            .Text = label_title
+            .Left = TxtBox.Left + TxtBox.Width / 2 - (lbl_hdr.Width / 2) + 2 + 25
+            .Top = TxtBox.Top - 20
+            .Font = TxtBox.Font
+            .BringToFront()
+        End With
+        With lblUnit
+            .AutoSize = True
+            .Visible = True
+            .Text = unit
+            .Left = TxtBox.Left + TxtBox.Width + 5
+            .Top = lblTitle.Top
+            .Font = TxtBox.Font
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(TxtBox)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblTitle)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lbl_hdr)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblUnit)
+    End Sub
+    Private Sub createTabControlSensor2(ByVal controlName As String, ByVal title As String, ByVal label_title As String, ByVal typeData As String, ByVal unit As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal strValue As String, Optional ByVal Only As String = "")
+        Dim lblTitle As New Label
+        Dim lbl_hdr As Label
+        Dim lblUnit As New Label
+        Dim TxtBox As New TextBox
+        xPosition = xPosition + 40
+        With TxtBox
+            .Name = "txt" & controlName & Index
+            .Text = formatDataValue(Int(Trim(strValue)), typeData)
+            .Left = xPosition
+            .Top = ((Index - 131) Mod 6) * 22 + 210
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .Width = 40
+            .TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+            AddHandler .Leave, AddressOf textChanges
+            .Visible = True
+            .Enabled = showSensorParam
+            .BringToFront()
+            If insideVersionSelect = 3 Then .Enabled = False
+        End With
+        With lblTitle
+            .AutoSize = True
+            .Visible = True
+            .Text = title
+            .Left = xPosition - 108
+            If title = "" Then .Left = xPosition
+            .Top = TxtBox.Top + (TxtBox.Height - lblTitle.Height) / 2 - 20
+            .Font = TxtBox.Font
+            .BringToFront()
+        End With
+        lbl_hdr = New Label
+        With lbl_hdr
+            .AutoSize = True
+            .Visible = True
+            .Text = label_title
+            .Left = TxtBox.Left + TxtBox.Width / 2 - (lbl_hdr.Width / 2) + 30
+            .Top = TxtBox.Top - 40
+            .Font = TxtBox.Font
+            .BringToFront()
+        End With
+        With lblUnit
+            .AutoSize = True
+            .Visible = True
+            .Text = unit
+            .Left = TxtBox.Left + TxtBox.Width + 5
+            .Top = lblTitle.Top + 20
+            .Font = TxtBox.Font
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(TxtBox)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblTitle)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lbl_hdr)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblUnit)
+    End Sub
+    Private Function formatDataValue(ByVal data As Integer, ByVal dataType As String) As Double
+        Dim tmpMultipler As Double = 1
+        Select Case dataType
+            Case "0"
+                tmpMultipler = 1
+            Case "x2"
+                tmpMultipler = 2
+            Case "x10"
+                tmpMultipler = 10
+            Case "x50"
+                tmpMultipler = 50
+            Case "x0.1"
+                tmpMultipler = 0.1
+            Case "x0.2"
+                tmpMultipler = 0.2
+            Case "x0.5"
+                tmpMultipler = 0.5
+            Case Else
+                tmpMultipler = 1
+        End Select
+        Return FormatNumber(tmpMultipler * data, 1)
+    End Function
+    Private Function formatDataValueReverse(ByVal data As Double, ByVal dataType As String) As Double
+        Dim tmpMultipler As Double = 1
+        Select Case dataType
+            Case "0"
+                tmpMultipler = 1
+            Case "x2"
+                tmpMultipler = 0.5
+            Case "x10"
+                tmpMultipler = 0.1
+            Case "x50"
+                tmpMultipler = 0.02
+            Case "x0.1"
+                tmpMultipler = 10
+            Case "x0.2"
+                tmpMultipler = 5
+            Case "x0.5"
+                tmpMultipler = 2
+            Case Else
+                tmpMultipler = 1
+        End Select
+        Return FormatNumber(tmpMultipler * data, 1)
+    End Function
+    Private Function assignLimits(ByVal limitValue As String, ByVal currentValue As String) As String
+        Dim firstLimit As Integer
+        Dim secondLimit As Integer
+        Dim positionOfUnderscover As Integer = InStr(limitValue, "_")
+        If Not IsNothing(limitValue) Then
+            Try
+                If positionOfUnderscover > 0 Then
+                    Dim typeOfData As String = limitValue.Substring(positionOfUnderscover, limitValue.Length - positionOfUnderscover)
+                    Dim valuesFromLimit() As String = Split(limitValue.Substring(0, positionOfUnderscover - 1), "x")
+                    firstLimit = formatDataValue(CDbl("&H" & valuesFromLimit(0)), typeOfData)
+                    secondLimit = formatDataValue(CDbl("&H" & valuesFromLimit(1)), typeOfData)
+                End If
+                If CDbl(currentValue) < firstLimit Then
+                    Return firstLimit
+                ElseIf CDbl(currentValue) > secondLimit Then
+                    Return secondLimit
+                Else
+                    Return currentValue
+                End If
+            Catch
+                Return 0
+            End Try
+        Else
+            Return currentValue
+        End If
+    End Function
+    Private Sub textChanges(ByVal sender As Object, ByVal e As EventArgs)
+        Dim textBox1 As New TextBox
+        If sender.Text = "" Then : sender.Text = 0 : End If ' In case the textbox is empty, I want to load 0 first before making the maths.
+        Try
+            If Not sender.Name.ToString.Contains("TEL") Then
+                If sender.Name.ToString.Contains("PC") Then
+                    sender.Text = assignLimits(limitsByNameOnlyPC.Item(sender.Name), sender.Text)
+                Else
+                    sender.Text = assignLimits(limitsByName.Item(sender.Name), sender.Text)
+                End If
+            End If
+            parameterModified = True
+            If sender.Name.ToString.Contains("calsaat") Then : parameterHoursModified = True : End If
+            If sender.name = "txtpgm1" Then
+                Select Case CInt(sender.text)
+                    Case 0
+                        textBox1 = GetControl(Me, "txtpgm0")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1 = GetControl(Me, "txtpgm2")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1 = GetControl(Me, "txtpgm3")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                    Case 1
+                        textBox1 = GetControl(Me, "txtpgm0")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1.Text = FormatNumber(textBox1.Text.Insert(1, ","), 2)
+                        textBox1 = GetControl(Me, "txtpgm2")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1.Text = FormatNumber(textBox1.Text.Insert(1, ","), 2)
+                        textBox1 = GetControl(Me, "txtpgm3")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1.Text = FormatNumber(textBox1.Text.Insert(1, ","), 2)
+                    Case 2
+                        textBox1 = GetControl(Me, "txtpgm0")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1.Text = FormatNumber(textBox1.Text.Insert(2, ","), 1)
+                        textBox1 = GetControl(Me, "txtpgm2")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1.Text = FormatNumber(textBox1.Text.Insert(2, ","), 1)
+                        textBox1 = GetControl(Me, "txtpgm3")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1.Text = FormatNumber(textBox1.Text.Insert(2, ","), 1)
+                End Select
+            ElseIf sender.name = "txtpgm53" Then
+                textBox1 = GetControl(Me, "txtpgm53")
+                textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                textBox1.Text = FormatNumber(textBox1.Text.Replace(".", ""), 0)
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+    Private Sub checkPassword()
+        showPGMParam = True
+        showFactoryParam = True
+        showStringParam = True
+        showSensorParam = True
+        showOperatingParam = True
+        showInputRelayParam = True
+        showWeeklySchedule = True
+    End Sub
 End Class

@@ -361,4 +361,602 @@ Partial Public Class frmParameters329
         createTabControl("pgm", programsOnlyPC(7), "", programTypesOnlyPC(7), 5, 200, 8, SIID, 21, 21)
     End Sub
 
+    Private Sub getParameters()
+        Dim i As Integer
+        Dim arrValue(200) As String
+        Try
+            ReDim programs(0) : ReDim programTypes(0) : ReDim programLimits(0) : ReDim programLimits0(0) : ReDim programLimits1(0) : ReDim programLimits2(0) : ReDim programUnits(0)
+            ReDim programUnits0(0) : ReDim programUnits1(0) : ReDim programUnits2(0) : ReDim generalCounters(0) : ReDim relayDefinitions(0) : ReDim programsOnlyPC(0) : ReDim programTypesOnlyPC(0)
+            ReDim programLimitsOnlyPC(0) : ReDim programUnitsOnlyPC(0)
+            arrValue = Split(LangBufferHash("programs_329"), ",") : For i = 0 To UBound(arrValue) : programs(i) = arrValue(i) : ReDim Preserve programs(UBound(programs) + 1) : Next
+            arrValue = Split(LangBufferHash("programtypesStr_329"), ",") : For i = 0 To UBound(arrValue) : programTypes(i) = arrValue(i) : ReDim Preserve programTypes(UBound(programTypes) + 1) : Next
+            arrValue = Split(LangBufferHash("programlimitsStr_329"), ",") : For i = 0 To UBound(arrValue) : programLimits(i) = arrValue(i) : ReDim Preserve programLimits(UBound(programLimits) + 1) : Next
+            arrValue = Split(LangBufferHash("generalcounters_329"), ",") : For i = 0 To UBound(arrValue) : generalCounters(i) = arrValue(i) : ReDim Preserve generalCounters(UBound(generalCounters) + 1) : Next
+            arrValue = Split(LangBufferHash("reldef_329"), ",") : For i = 0 To UBound(arrValue) : relayDefinitions(i) = arrValue(i) : ReDim Preserve relayDefinitions(UBound(relayDefinitions) + 1) : Next
+            arrValue = Split(LangBufferHash("units_329"), ",") : For i = 0 To UBound(arrValue) : programUnits(i) = arrValue(i) : ReDim Preserve programUnits(UBound(programUnits) + 1) : Next
+            arrValue = Split(LangBufferHash("programs_OnlyPC_329"), ",") : For i = 0 To UBound(arrValue) : programsOnlyPC(i) = arrValue(i) : ReDim Preserve programsOnlyPC(UBound(programsOnlyPC) + 1) : Next
+            arrValue = Split(LangBufferHash("programtypesOnlyPCStr_329"), ",") : For i = 0 To UBound(arrValue) : programTypesOnlyPC(i) = arrValue(i) : ReDim Preserve programTypesOnlyPC(UBound(programTypesOnlyPC) + 1) : Next
+            arrValue = Split(LangBufferHash("programlimitsOnlyPCStr_329"), ",") : For i = 0 To UBound(arrValue) : programLimitsOnlyPC(i) = arrValue(i) : ReDim Preserve programLimitsOnlyPC(UBound(programLimitsOnlyPC) + 1) : Next
+            arrValue = Split(LangBufferHash("units_OnlyPC_329"), ",") : For i = 0 To UBound(arrValue) : programUnitsOnlyPC(i) = arrValue(i) : ReDim Preserve programUnitsOnlyPC(UBound(programUnitsOnlyPC) + 1) : Next
+            If chooseDevice = "547" Or chooseDevice = "557" Or chooseDevice = "543k" Then
+                arrValue = Split(LangBufferHash("ProgramLimits547_0_329"), ",") : For i = 0 To UBound(arrValue) : programLimits0(i) = arrValue(i) : If i <> UBound(arrValue) Then ReDim Preserve programLimits0(UBound(programLimits0) + 1)
+                Next
+                arrValue = Split(LangBufferHash("ProgramLimits547_1_329"), ",") : For i = 0 To UBound(arrValue) : programLimits1(i) = arrValue(i) : ReDim Preserve programLimits1(UBound(programLimits1) + 1) : Next
+                arrValue = Split(LangBufferHash("ProgramLimits547_2_329"), ",") : For i = 0 To UBound(arrValue) : programLimits2(i) = arrValue(i) : ReDim Preserve programLimits2(UBound(programLimits2) + 1) : Next
+                arrValue = Split(LangBufferHash("Units547_0_329"), ",") : For i = 0 To UBound(arrValue) : programUnits0(i) = arrValue(i) : ReDim Preserve programUnits0(UBound(programUnits0) + 1) : Next
+                arrValue = Split(LangBufferHash("Units547_1_329"), ",") : For i = 0 To UBound(arrValue) : programUnits1(i) = arrValue(i) : ReDim Preserve programUnits1(UBound(programUnits1) + 1) : Next
+                arrValue = Split(LangBufferHash("Units547_2_329"), ",")
+                For i = 0 To UBound(arrValue) : programUnits2(i) = arrValue(i) : ReDim Preserve programUnits2(UBound(programUnits2) + 1) : Next
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+    Private Sub createTabControl(ByVal controlName As String, ByVal title As String, ByVal unit As String, ByVal typeData As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal byteValue As String, Optional ByVal txtlength As Integer = 0, Optional ByVal paramLength As Integer = 0)
+        Dim lblTitle As New Label
+        Dim lblUnit As New Label
+        Dim Len As Integer
+        Dim strbytevalue As String
+        Dim TxtBox As New TextBox
+        strbytevalue = byteValue.ToString
+        With TxtBox
+            If title.Contains("@") Then
+                .Name = "txtcalsaat" & controlName & Index
+                .Text = formatDataValue(byteValue, typeData)
+            ElseIf title.Contains("PC") And title.Contains(":TEL") Then
+                .Name = "txtTELPC" & controlName & Index
+                .Text = byteValue
+            ElseIf title.Contains("PC") And title.Contains(":SITE") Then
+                .Name = "txtPC" & controlName & Index
+                .Text = byteValue
+            ElseIf title.Contains("SITE") Then
+                .Name = "txtPC" & controlName & Index
+                .Text = byteValue
+            ElseIf title.Contains("PC") And Not title.Contains("TEL") Then
+                .Name = "txtPC" & controlName & Index
+                .Text = formatDataValue(byteValue, typeData)
+            ElseIf title.Contains("TEL NO") Then
+                .Name = "txtPC" & controlName & Index
+                .Text = byteValue
+            Else
+                .Name = "txt" & controlName & Index
+                If ownerTabIndex = 6 And Index = 1 Then
+                    If strbytevalue.Contains(",") Then
+                        strbytevalue = strbytevalue.Replace(",", ".")
+                    ElseIf Not strbytevalue.Contains(",") And Not strbytevalue.Contains(".") Then
+                        strbytevalue = strbytevalue + ".0"
+                    End If
+                    Len = strbytevalue.IndexOf(".")
+                    strbytevalue = strbytevalue.Substring(0, Len + 2)
+                    .Text = strbytevalue
+                    .Width = 52
+                Else
+                    .Text = formatDataValue(byteValue, typeData).ToString
+                    .Width = 45
+                End If
+            End If
+            If title.Contains("PC1") Then .Height = 20
+            .Left = xPosition - 5
+            .Top = (Index Mod 25) * 22 + 10
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+            If title.Contains("PC") Then
+                getLimitsOnlyPC(controlName, .Name, Index, typeData)
+            Else
+                getLimits(controlName, .Name, Index, "1", ownerTabIndex)
+            End If
+            AddHandler .Leave, AddressOf textChanges
+            If txtlength > 0 And paramLength > 0 Then
+                .Width = 80 + txtlength
+                .MaxLength = paramLength
+            End If
+            .Enabled = False
+            .Visible = True
+            If controlName.Contains("pgm") Then
+                .Enabled = showPGMParam
+            ElseIf controlName = "con" Then
+                .Enabled = showFactoryParam
+            ElseIf controlName = "op_mode" Then
+                .Enabled = showOperatingParam
+            ElseIf (controlName.Contains("modem")) Then
+                .Enabled = False
+            End If
+            .BringToFront()
+        End With
+        With lblTitle
+            .AutoSize = True
+            .Visible = True
+            .Text = title
+            .Left = xPosition - 175
+            .Top = TxtBox.Top + (TxtBox.Height - lblTitle.Height) / 2 + 5
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Pixel)
+            .ForeColor = Color.Black
+            .BringToFront()
+        End With
+        With lblUnit
+            .AutoSize = True
+            .Visible = True
+            If title.Contains("PC") Then
+                .Text = programUnitsOnlyPC(Index)
+            Else
+                If ownerTabIndex = 0 Then .Text = unit
+                If ownerTabIndex = 1 Then .Text = unit
+                If ownerTabIndex = 2 Then .Text = unit
+            End If
+            .ForeColor = Color.Black
+            .Left = TxtBox.Left + TxtBox.Width + 5
+            .Top = lblTitle.Top + 3
+            .Font = TxtBox.Font
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Pixel)
+            .ForeColor = Color.DarkBlue
+            .BringToFront()
+        End With
+        If (lblUnit.Text = "bar" Or lblUnit.Text = "V") Then
+            TxtBox.Text = FormatNumber(TxtBox.Text, 1).Replace(",", ".")
+        End If
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(TxtBox)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblTitle)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblUnit)
+        If title = "LCD Contrast" And (OSChooseDevice = "317-CAN" Or OSChooseDevice = "517-CAN") Then
+            TxtBox.Enabled = False
+        End If
+    End Sub
+    Private Sub createTabControlInDef(ByVal controlName As String, ByVal title As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal indef_547 As Byte, ByVal description As String, ByVal indef As Byte)
+        Dim byteArray(7) As Byte
+        Dim lblTitle As New Label
+        Dim cmbCtrl As New ComboBox
+        Dim txtName As New TextBox
+        Dim strBin As String
+        strBin = modFunctions.cBin(indef)
+        strBin = Mid("00000000" + strBin, Len("00000000" + strBin) - 7, 8)
+        Dim i As Integer
+        i = 0
+        While i < 8
+            byteArray(i) = CByte(Mid(strBin, 8 - i, 1))
+            i = i + 1
+        End While
+        Dim txtArray() As String
+        txtArray = Split(LangBufferHash("strParamIndefDesc547"), ",")
+        With cmbCtrl
+            .Name = "cmb" & controlName & Index & "1"
+            .Left = xPosition
+            .Top = Index * 22 + 10
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .Width = 160
+            .DropDownStyle = ComboBoxStyle.DropDownList
+            Dim indefVal As Integer = 0
+            For i = indefVal To UBound(txtArray) - 1
+                cmbCtrl.Items.Add(CStr(i) & ":" & txtArray(i))
+            Next
+            .SelectedIndex = indef_547
+            .Visible = True
+            .Enabled = showInputRelayParam
+            .BringToFront()
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(cmbCtrl)
+        With lblTitle
+            .AutoSize = True
+            .Visible = True
+            .Text = description
+            .Left = xPosition
+            .Top = Index * 22 + 10
+            .Font = txtName.Font
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblTitle)
+        lblTitle = Nothing
+        lblTitle = New Label
+        With lblTitle
+            .AutoSize = True
+            .Visible = True
+            .Text = title
+            .Left = xPosition - 60
+            .Top = Index * 22 + 10 + 5
+            .Font = txtName.Font
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblTitle)
+        cmbCtrl = Nothing
+        cmbCtrl = New ComboBox
+        With cmbCtrl
+            .Name = "cmb" & controlName & Index & "1"
+            .Left = xPosition + 165
+            .Top = Index * 22 + 10
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .Width = 75
+            cmbCtrl.Items.Add(LangBufferHash("createTabControlInDef_cmb0"))
+            cmbCtrl.Items.Add(LangBufferHash("createTabControlInDef_cmb1"))
+            cmbCtrl.Items.Add(LangBufferHash("createTabControlInDef_cmb2"))
+            cmbCtrl.Items.Add(LangBufferHash("createTabControlInDef_cmb3"))
+            .DropDownStyle = ComboBoxStyle.DropDownList
+            Dim idx As Byte = Convert.ToInt16(CStr(byteArray(1)) & CStr(byteArray(0)), 2)
+            .SelectedIndex = idx
+            .Visible = True
+            .Enabled = showInputRelayParam
+            .BringToFront()
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(cmbCtrl)
+        cmbCtrl = New ComboBox
+        With cmbCtrl
+            .Name = "cmb" & controlName & Index & "2"
+            .Left = xPosition + 245
+            .Top = Index * 22 + 10
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .Width = 115
+            cmbCtrl.Items.Add(LangBufferHash("createTabControlInDef_cmb1_0"))
+            cmbCtrl.Items.Add(LangBufferHash("createTabControlInDef_cmb1_1"))
+            cmbCtrl.Items.Add(LangBufferHash("createTabControlInDef_cmb1_2"))
+            cmbCtrl.Items.Add(LangBufferHash("createTabControlInDef_cmb1_3"))
+            .DropDownStyle = ComboBoxStyle.DropDownList
+            .SelectedIndex = Convert.ToInt16(CStr(byteArray(3)) & CStr(byteArray(2)), 2)
+            .Visible = True
+            .Enabled = showInputRelayParam
+            .BringToFront()
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(cmbCtrl)
+        cmbCtrl = New ComboBox
+        With cmbCtrl
+            .Name = "cmb" & controlName & Index & "3"
+            .Left = xPosition + 365
+            .Top = Index * 22 + 10
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .Width = 100
+            cmbCtrl.Items.Add(LangBufferHash("createTabControlInDef_cmb2_0"))
+            cmbCtrl.Items.Add(LangBufferHash("createTabControlInDef_cmb2_1"))
+            .DropDownStyle = ComboBoxStyle.DropDownList
+            .SelectedIndex = byteArray(4)
+            .Visible = True
+            .Enabled = showInputRelayParam
+            .BringToFront()
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(cmbCtrl)
+        cmbCtrl = New ComboBox
+        With cmbCtrl
+            .Name = "cmb" & controlName & Index & "4"
+            .Left = xPosition + 470
+            .Top = Index * 22 + 10
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .Width = 50
+            .Items.Add("0:NO")
+            .Items.Add("1:NC")
+            .DropDownStyle = ComboBoxStyle.DropDownList
+            .SelectedIndex = byteArray(5)
+            .Visible = True
+            .Enabled = showInputRelayParam
+            .BringToFront()
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(cmbCtrl)
+        cmbCtrl = New ComboBox
+        With cmbCtrl
+            .Name = "cmb" & controlName & Index & "5"
+            .Left = xPosition + 525
+            .Top = Index * 22 + 10
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .Width = 70
+            cmbCtrl.Items.Add(LangBufferHash("createTabControlInDef_cmb3_0"))
+            cmbCtrl.Items.Add(LangBufferHash("createTabControlInDef_cmb3_1"))
+            .DropDownStyle = ComboBoxStyle.DropDownList
+            .SelectedIndex = byteArray(6)
+            .Visible = True
+            .Enabled = showInputRelayParam
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(cmbCtrl)
+        cmbCtrl = Nothing
+        cmbCtrl = New ComboBox
+        With cmbCtrl
+            .Name = "cmb" & controlName & Index & "6"
+            .Left = xPosition + 600
+            .Top = Index * 22 + 10
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .Width = 60
+            cmbCtrl.Items.Add(LangBufferHash("createTabControlInDef_cmb4_0"))
+            cmbCtrl.Items.Add(LangBufferHash("createTabControlInDef_cmb4_1"))
+            .DropDownStyle = ComboBoxStyle.DropDownList
+            .SelectedIndex = byteArray(7)
+            .Visible = True
+            .Enabled = showInputRelayParam
+            .BringToFront()
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(cmbCtrl)
+        lblTitle = Nothing
+        lblTitle = New Label
+        With lblTitle
+            .Name = "lbl" & controlName & Index & "7"
+            .Left = xPosition + 670
+            .Top = Index * 22 + 13
+            .Font = txtName.Font
+            Select Case title
+                Case "INPUT 01", "GIRIS 01"
+                    .Text = "PIN 27"
+                Case "INPUT 02", "GIRIS 02"
+                    .Text = "PIN 26"
+                Case "INPUT 03", "GIRIS 03"
+                    .Text = "PIN 25"
+                Case "INPUT 04", "GIRIS 04"
+                    .Text = "PIN 28"
+                Case "INPUT 05", "GIRIS 05"
+                    .Text = "PIN 21"
+                Case "INPUT 06", "GIRIS 06"
+                    .Text = "PIN 24"
+                Case "INPUT 07", "GIRIS 07"
+                    .Text = "PIN 22"
+            End Select
+            .Visible = True
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblTitle)
+    End Sub
+    Private Sub createTabControlRelDef(controlName As String, title As String, ownerTabIndex As Integer, xPosition As Integer, Index As Integer, relValue As Integer)
+        Dim newLabel As New Label
+        Dim newTextInDef As New ComboBox
+        Dim newText As New TextBox
+        Try
+            With newTextInDef
+                .Name = "cmb" & controlName
+                .Left = xPosition
+                .Top = Index * 22 + 10
+                .Font = New Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+                .Width = 185
+                .DropDownStyle = ComboBoxStyle.DropDownList
+                Dim i As Integer
+                Dim iters As Integer
+                For i = LBound(relayDefinitions) To UBound(relayDefinitions)
+                    .Items.Add(("000" & iters).Substring(("000" & iters).Length - 3, 3) & ":" & relayDefinitions(i))
+                    iters += 1
+                Next
+                .SelectedIndex = relValue
+                .Visible = True
+                .Enabled = showInputRelayParam
+                .BringToFront()
+            End With
+            TabControl1.TabPages.Item(ownerTabIndex).Controls.Add(newTextInDef)
+            With newLabel
+                .AutoSize = True
+                .Visible = True
+                .Text = title
+                .Left = xPosition - 65
+                .Top = newTextInDef.Top + ((newTextInDef.Height - newLabel.Height) / 2)
+                .Font = newText.Font
+                .BringToFront()
+            End With
+            TabControl1.TabPages.Item(ownerTabIndex).Controls.Add(newLabel)
+        Catch ex As Exception
+            MsgBox(LangBufferHash("createTabControlRelDef_ex"), MsgBoxStyle.Critical)
+        End Try
+    End Sub
+    Private Sub createTabControlWorkout(ByVal controlName As String, ByVal title As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal value As Integer, ByVal day_of_week As Byte)
+        Dim lblCtrl As New Label
+        Dim cmbCtrl As New ComboBox
+        Dim txtName As New TextBox
+        cmbCtrl = New ComboBox
+        Dim strHour As String
+        Dim strMin As String
+        Dim strDayOfWeek As String()
+        Dim k As Integer
+        With cmbCtrl
+            .Name = "cmb" & controlName & Index & "2"
+            .Left = xPosition + 85
+            .Top = (Index + 1) * 22 + 10
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .Width = 45
+            .Enabled = showWeeklySchedule
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            For k = 1 To 24
+                strHour = "00" & k
+                cmbCtrl.Items.Add(strHour.Substring(strHour.Length - 2))
+            Next
+            .DropDownStyle = ComboBoxStyle.DropDownList
+            If ((value \ 6) - 1) <= 25 Then
+                .SelectedIndex = (value \ 6) - 1
+            End If
+            .Visible = True
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(cmbCtrl)
+        cmbCtrl = New ComboBox
+        With cmbCtrl
+            .Name = "cmb" & controlName & Index & "2"
+            .Left = xPosition + 130
+            .Top = (Index + 1) * 22 + 10
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .Width = 45
+            .Enabled = showWeeklySchedule
+            For k = 0 To 50 Step 10
+                strMin = "00" & k
+                cmbCtrl.Items.Add(strMin.Substring(strMin.Length - 2))
+            Next
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .DropDownStyle = ComboBoxStyle.DropDownList
+            .SelectedIndex = value Mod 6
+            .Visible = True
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(cmbCtrl)
+        strDayOfWeek = Split(LocRM.GetString("strParamDaysArray"), ",")
+        With lblCtrl
+            .AutoSize = True
+            .Visible = True
+            .Text = strDayOfWeek(day_of_week)
+            .Left = xPosition
+            .Top = cmbCtrl.Top + ((cmbCtrl.Height - lblCtrl.Height) / 2)
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblCtrl)
+        lblCtrl = Nothing
+        lblCtrl = New Label
+        With lblCtrl
+            .AutoSize = True
+            .Visible = True
+            .Text = title
+            .Left = xPosition - 45
+            .Top = cmbCtrl.Top + ((cmbCtrl.Height - lblCtrl.Height) / 2)
+            .Font = New Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblCtrl)
+    End Sub
+    Private Sub getLimits(ByVal controlName As String, ByVal key As String, ByVal index As Integer, ByVal dataType As String, ByVal ownerIndex As Integer)
+        If controlName = "pgm0" And ownerIndex = 0 Then
+            limitsByName.Item(key) = programLimits0(index) & "_" & dataType
+        ElseIf controlName = "pgm1" And ownerIndex = 1 Then
+            limitsByName.Item(key) = programLimits1(index) & "_" & dataType
+        ElseIf controlName = "pgm2" And ownerIndex = 2 Then
+            limitsByName.Item(key) = programLimits2(index) & "_" & dataType
+        ElseIf InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
+            limitsByName.Item(key) = programLimits(index) & "_" & dataType
+        ElseIf controlName = "pass" Then
+            limitsByName.Item(key) = 255 & "_" & dataType
+        ElseIf controlName = "INDEF" Then
+        ElseIf controlName = "RELDEF" Then
+        End If
+    End Sub
+    Private Sub getLimitsOnlyPC(ByVal controlName As String, ByVal key As String, ByVal index As Integer, ByVal dataType As String)
+        If controlName = "pgm" Then
+            limitsByNameOnlyPC.Item(key) = programLimitsOnlyPC(index) & "_" & dataType
+        ElseIf InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
+            limitsByNameOnlyPC.Item(key) = programLimitsOnlyPC(index) & "_" & dataType
+        ElseIf controlName = "pass" Then
+            limitsByNameOnlyPC.Item(key) = 255 & "_" & dataType
+        ElseIf controlName = "INDEF" Then
+        ElseIf controlName = "RELDEF" Then
+        End If
+    End Sub
+    Private Function formatDataValue(ByVal data As Integer, ByVal dataType As String) As Double
+        Dim tmpMultipler As Double = 1
+        Select Case dataType
+            Case "0"
+                tmpMultipler = 1
+            Case "x2"
+                tmpMultipler = 2
+            Case "x10"
+                tmpMultipler = 10
+            Case "x50"
+                tmpMultipler = 50
+            Case "x0.1"
+                tmpMultipler = 0.1
+            Case "x0.2"
+                tmpMultipler = 0.2
+            Case "x0.5"
+                tmpMultipler = 0.5
+            Case Else
+                tmpMultipler = 1
+        End Select
+        Return FormatNumber(tmpMultipler * data, 1)
+    End Function
+    Private Function formatDataValueReverse(ByVal data As Double, ByVal dataType As String) As Double
+        Dim tmpMultipler As Double = 1
+        Select Case dataType
+            Case "0"
+                tmpMultipler = 1
+            Case "x2"
+                tmpMultipler = 0.5
+            Case "x10"
+                tmpMultipler = 0.1
+            Case "x50"
+                tmpMultipler = 0.02
+            Case "x0.1"
+                tmpMultipler = 10
+            Case "x0.2"
+                tmpMultipler = 5
+            Case "x0.5"
+                tmpMultipler = 2
+            Case Else
+                tmpMultipler = 1
+        End Select
+        Return FormatNumber(tmpMultipler * data, 1)
+    End Function
+    Private Function assignLimits(ByVal limitValue As String, ByVal currentValue As String) As String
+        Dim firstLimit As Integer
+        Dim secondLimit As Integer
+        Dim positionOfUnderscover As Integer = InStr(limitValue, "_")
+        If Not IsNothing(limitValue) Then
+            Try
+                If positionOfUnderscover > 0 Then
+                    Dim typeOfData As String = limitValue.Substring(positionOfUnderscover, limitValue.Length - positionOfUnderscover)
+                    Dim valuesFromLimit() As String = Split(limitValue.Substring(0, positionOfUnderscover - 1), "x")
+                    firstLimit = formatDataValue(CDbl("&H" & valuesFromLimit(0)), typeOfData)
+                    secondLimit = formatDataValue(CDbl("&H" & valuesFromLimit(1)), typeOfData)
+                End If
+                If CDbl(currentValue) < firstLimit Then
+                    Return firstLimit
+                ElseIf CDbl(currentValue) > secondLimit Then
+                    Return secondLimit
+                Else
+                    Return currentValue
+                End If
+            Catch
+                Return 0
+            End Try
+        Else
+            Return currentValue
+        End If
+    End Function
+    Private Sub textChanges(ByVal sender As Object, ByVal e As EventArgs)
+        Dim textBox1 As New TextBox
+        If sender.Text = "" Then : sender.Text = 0 : End If ' In case the textbox is empty, I want to load 0 first before making the maths.
+        Try
+            If Not sender.Name.ToString.Contains("TEL") Then
+                If sender.Name.ToString.Contains("PC") Then
+                    sender.Text = assignLimits(limitsByNameOnlyPC.Item(sender.Name), sender.Text)
+                Else
+                    sender.Text = assignLimits(limitsByName.Item(sender.Name), sender.Text)
+                End If
+            End If
+            parameterModified = True
+            If sender.Name.ToString.Contains("calsaat") Then : parameterHoursModified = True : End If
+            If sender.name = "txtpgm1" Then
+                Select Case CInt(sender.text)
+                    Case 0
+                        textBox1 = GetControl(Me, "txtpgm0")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1 = GetControl(Me, "txtpgm2")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1 = GetControl(Me, "txtpgm3")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                    Case 1
+                        textBox1 = GetControl(Me, "txtpgm0")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1.Text = FormatNumber(textBox1.Text.Insert(1, ","), 2)
+                        textBox1 = GetControl(Me, "txtpgm2")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1.Text = FormatNumber(textBox1.Text.Insert(1, ","), 2)
+                        textBox1 = GetControl(Me, "txtpgm3")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1.Text = FormatNumber(textBox1.Text.Insert(1, ","), 2)
+                    Case 2
+                        textBox1 = GetControl(Me, "txtpgm0")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1.Text = FormatNumber(textBox1.Text.Insert(2, ","), 1)
+                        textBox1 = GetControl(Me, "txtpgm2")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1.Text = FormatNumber(textBox1.Text.Insert(2, ","), 1)
+                        textBox1 = GetControl(Me, "txtpgm3")
+                        textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                        textBox1.Text = FormatNumber(textBox1.Text.Insert(2, ","), 1)
+                End Select
+            ElseIf sender.name = "txtpgm53" Then
+                textBox1 = GetControl(Me, "txtpgm53")
+                textBox1.Text = FormatNumber(textBox1.Text.Replace(",", ""), 0)
+                textBox1.Text = FormatNumber(textBox1.Text.Replace(".", ""), 0)
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+    Private Sub checkPassword()
+        showPGMParam = True
+        showFactoryParam = True
+        showStringParam = True
+        showSensorParam = True
+        showOperatingParam = True
+        showInputRelayParam = True
+        showWeeklySchedule = True
+    End Sub
 End Class

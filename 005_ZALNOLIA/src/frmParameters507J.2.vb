@@ -5,10 +5,6 @@ Partial Public Class frmParameters507J
 
     Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
 
-    Private showFactoryParam As Boolean
-    Private showSensorParam As Boolean
-    Private showOperatingParam As Boolean
-    Private showInputRelayParam As Boolean
 
     ''' <summary>
     ''' Loads the language-dependent parameter lists for the chosen device. Each list is read by the
@@ -494,6 +490,172 @@ Partial Public Class frmParameters507J
         TabControl1.TabPages(ownerTabIndex).Controls.Add(cmbDef)
 
 
+    End Sub
+
+    Private Sub initComponents()
+        For j As Integer = 0 To 5
+            TabControl1.TabPages(j).Controls.Clear()
+        Next
+
+        Call getParameters()
+
+        Dim i As Integer
+        Dim values() As Object = {RATIO.Value, getNthBit(OPMODE_2, 2, 3), OVERCURR.Value, EXC_POWER.Value, MAINS_LOW, MAINS_HIGH, GEN_LOW, GEN_HIGH, FR_L_STOP, FR_L_WARN, FR_H_WARN, FR_H_STOP, BAT_LOW, BAT_WARN, BAT_STOP, OIL_WARN, OIL_STOP, TEMP_WARN, TEMP_STOP, OIL_SENSOR, TEMP_SENSOR, VOLT_HYST, HEAT_TEMP, HOLDOFF, OVL_TIMOUT, FUEL_TIM_OR_OPMODE_5, PREH_TIM, START_TIM, ST_WT_TIM, HEAT_TIM, LINE_TIM, COOL_TIM, GC_TIM, MC_TIM, STOP_TIM, STARTS, HORN_TIM,
+            getNthBit(OPMODE_1, 0), getNthBit(OPMODE_1, 2), getNthBit(OPMODE_1, 3), getNthBit(OPMODE_1, 4), getNthBit(OPMODE_1, 5), getNthBit(OPMODE_1, 6), getNthBit(OPMODE_2, 0), SERV_HOURS, SERV_PER, CLK_ADJ, MAX_RUNTIM, PASS.Value, getNthBit(OPMODE_2, 4), getNthBit(OPMODE_1, 1), getNthBit(OPMODE_3, 2), CANSEL,
+            getNthBit(OPMODE_1, 7), getNthBit(OPMODE_2, 5), IDLE_TIM, getNthBit(OPMODE_2, 6), MOD_ADDRESS, MTR_SPEED, getNthBit(OPMODE_2, 7), GAS_TIM, low_fuel_warning, low_fuel_warning, getNthBit(OPMODE_3, 3)}
+        ' One text box per entry of restoreParameters527, in its order; 25 rows per column.
+        For i = 0 To UBound(values)
+            createTabControl("pgm", programs(i), programTypes(i), 0, 200 + (i \ 25) * 255, i, CStr(values(i)), 0, 0)
+        Next
+
+        ' Weekly schedule: one On/Off pair per day.
+        For i = 0 To 6
+            createTabControlWorkout("work", (i + 1) & " " & LangBufferHash("strGenOn"), 1, 50, i, WORKOUT(i).LowByte, i)
+            createTabControlWorkout("work", (i + 1) & " " & LangBufferHash("strGenOff"), 1, 275, i, WORKOUT(i).HighByte, i)
+        Next
+
+        Dim IndefTitles As String() = Split(LangBufferHash("strParamIndef"), ",")
+        Dim IndefDesc As String() = Split(LangBufferHash("strParamIndefDesc"), ",")
+        Dim headerLeft As Integer() = {310, 340, 440, 560, 640, 600, 675}
+        For d As Integer = 0 To UBound(IndefTitles)
+            TabControl1.TabPages(2).Controls.Add(New Label With {.AutoSize = True, .Top = 15, .Left = headerLeft(d), .Text = IndefTitles(d)})
+        Next
+        For i = 0 To 7
+            createTabControlInDef("INDEF", LangBufferHash("Prm_input_description_array_547_" & i), 2, 70, i + 1, INDEF(i), IndefDesc(i))
+        Next
+
+        Dim relDef As String() = Split(LangBufferHash("strParamRelayDef"), ",")
+        headerLeft = {110, 360, 610}
+        For d As Integer = 0 To UBound(relDef)
+            TabControl1.TabPages(2).Controls.Add(New Label With {.AutoSize = True, .Top = 250, .Left = headerLeft(d), .Text = relDef(d)})
+        Next
+        ' RELDEF1-2, RELDEF3-10 and RELDEF11-18 in three columns from row 12.
+        For i = 0 To 17
+            createTabControlRelDef("RELDEF" & (i + 1), LangBufferHash("Prm_RELAY_CNF_" & i), 2, If(i < 2, 70, If(i < 10, 325, 580)), 12 + If(i < 2, i, (i - 2) Mod 8), RELAY_CNF(i))
+        Next
+
+        Dim ohm As String = LangBufferHash("Prm_UnitOfMeasurment_ohms")
+        For i = 0 To 5
+            createTabControlSensor("OIL_TBL_", If(i = 0, LangBufferHash("strOilPress"), ""), If(i = 0, LangBufferHash("lblResValue"), ""), "0", ohm, 3, 110, 131 + i, OIL_TBL(i).Resistor)
+            createTabControlSensor("OIL_TBL_1", "", If(i = 0, LangBufferHash("lblOilPress"), ""), If(i = 0, "0", "x0.1"), "bar", 3, 190, 131 + i, OIL_TBL(i).Value)
+        Next
+        For i = 0 To 5
+            createTabControlSensor("TEMP_TBL_", If(i = 0, LangBufferHash("strCoolantTemp"), ""), If(i = 0, LangBufferHash("lblResValue"), ""), "0", ohm, 3, 400, 137 + i, TEMP_TBL(i).Resistor)
+            createTabControlSensor("TEMP_TBL_2", "", If(i = 0, LangBufferHash("lblCoolantTemp"), ""), "0", "°C", 3, 480, 137 + i, TEMP_TBL(i).Value)
+        Next
+        TabControl1.TabPages(3).Controls.Add(New GroupBox With {.Left = 30, .Width = 290, .Height = 180})
+        TabControl1.TabPages(3).Controls.Add(New GroupBox With {.Left = 330, .Width = 290, .Height = 180})
+
+        Dim cnt As String = LangBufferHash("Prm_Initialize_Counter")
+        values = {SERV_ENG, FormatNumber(SERV_TIME, 2), ENG_CRANK, GEN_RUN, GEN_LOAD}
+        For i = 0 To 4
+            createTabControlCounters(4, cnt & i, generalCounters(i), values(i), i, 155, If(i = 0, LangBufferHash("Prm_UnitOfMeasurment_Hours"), If(i = 1, LangBufferHash("Prm_UnitOfMeasurment_day"), "")))
+        Next
+        ' The journal from LAST_JR backwards, wrapping round to LAST_JR + 1.
+        journalCount = 31
+        For i = 0 To journalCount
+            With JOURNALS((LAST_JR - i + journalCount + 1) Mod (journalCount + 1))
+                createTabControlCounters(4, cnt & (i + 5), cnt & (i + 1), .Day & "." & .Month & "." & .Year & "           " & .Hour & ":" & .Minute & "." & .Second & "          " & .Type & If(.Definition <> Nothing, " " & Trim(.Definition), ""), i + 5, 155, "")
+            End With
+        Next
+
+        ' Only-PC settings, read back from page 5 by restoreParameters527.
+        values = {ExerStartDay, ExerDuration, getNthBit(OPMODE_2, 1), getNthBit(OPMODE_3, 0, 1), HOURS_RUN, TELNO1, TELNO2, TELNO3, SIID}
+        For i = 0 To 8
+            createTabControl("pgm", programsOnlyPC(i), programTypesOnlyPC(i), 5, 200, i, CStr(values(i)), If(i < 5, 0, 21), If(i < 5, 0, If(i = 8, 21, 16)))
+        Next
+    End Sub
+
+    Private Sub createTabControlWorkout(ByVal controlName As String, ByVal title As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal value As Integer, ByVal day_of_week As Byte)
+        Dim cmb As ComboBox = Nothing
+        ' An hour box (01-24, value \ 6 - 1) and a ten-minute box (00-50, value Mod 6).
+        For k As Integer = 0 To 1
+            cmb = New ComboBox With {.Name = "cmb" & controlName & Index & "2", .Left = xPosition + 85 + k * 45, .Top = (Index + 1) * 22 + 10, .Width = 40, .Font = New Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel), .DropDownStyle = ComboBoxStyle.DropDownList, .Enabled = showWeeklySchedule}
+            For i As Integer = 0 To If(k = 0, 23, 5)
+                cmb.Items.Add(Format(If(k = 0, i + 1, i * 10), "00"))
+            Next
+            cmb.SelectedIndex = If(k = 0, value \ 6 - 1, value Mod 6)
+            TabControl1.TabPages(ownerTabIndex).Controls.Add(cmb)
+        Next
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(New Label With {.AutoSize = True, .Text = Split(LangBufferHash("strParamDaysArray1"), ",")(day_of_week), .Left = xPosition, .Top = cmb.Top + 3, .Font = cmb.Font})
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(New Label With {.AutoSize = True, .Text = title, .Left = xPosition - 45, .Top = cmb.Top + 3, .Font = cmb.Font})
+    End Sub
+
+    Private Sub createTabControlRelDef(ByVal controlName As String, ByVal title As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal relValue As Integer)
+        Try
+            Dim cmb As New ComboBox With {.Name = "cmb" & controlName, .Left = xPosition, .Top = Index * 22 + 10, .Width = 185, .Font = New Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel), .DropDownStyle = ComboBoxStyle.DropDownList}
+            For i As Integer = 0 To UBound(relayDefinitions)
+                cmb.Items.Add(Format(i, "000") & ":" & relayDefinitions(i))
+            Next
+            cmb.SelectedIndex = relValue
+            cmb.Enabled = showInputRelayParam
+            TabControl1.TabPages(ownerTabIndex).Controls.Add(cmb)
+            TabControl1.TabPages(ownerTabIndex).Controls.Add(New Label With {.AutoSize = True, .Text = title, .Left = xPosition - 65, .Top = cmb.Top + 3})
+        Catch ex As Exception
+            MsgBox(LangBufferHash("createTabControlRelDef_ex"), MsgBoxStyle.Critical)
+        End Try
+    End Sub
+
+    Private Sub createTabControlCounters(ByVal ownerTabIndex As Integer, ByVal controlName As String, ByVal title As String, ByVal value As String, ByVal index As Integer, ByVal xPosition As Integer, ByVal unit As String)
+        Dim bold As New Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Pixel)
+        Dim lblValue As New Label With {.Name = "txt" & controlName & index, .Text = value, .AutoSize = True, .Left = xPosition, .Top = index * 14 + 10, .Font = New Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)}
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblValue)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(New Label With {.AutoSize = True, .Text = title.Trim, .Left = xPosition - 150, .Top = lblValue.Top, .Font = bold, .ForeColor = Color.DarkBlue})
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(New Label With {.AutoSize = True, .Text = unit, .Left = lblValue.Right + 5, .Top = lblValue.Top, .Font = bold, .ForeColor = Color.DarkBlue})
+    End Sub
+
+    Private Sub getLimits(ByVal controlName As String, ByVal key As String, ByVal index As Integer, ByVal dataType As String, ByVal ownerIndex As Integer)
+        If controlName = "pgm" Or InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
+            limitsByName(key) = programLimits(index) & "_" & dataType
+        ElseIf controlName = "pass" Then
+            limitsByName(key) = 255 & "_" & dataType
+        End If
+    End Sub
+
+    Private Sub getLimitsOnlyPC(ByVal controlName As String, ByVal key As String, ByVal index As Integer, ByVal dataType As String)
+        If controlName = "pgm" Or InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
+            limitsByNameOnlyPC(key) = programLimitsOnlyPC(index) & "_" & dataType
+        ElseIf controlName = "pass" Then
+            limitsByNameOnlyPC(key) = 255 & "_" & dataType
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Clamps currentValue to the "LOxHI_type" limit (hex bounds, scaled by type); non-numeric text gives 0.
+    ''' </summary>
+    Private Function assignLimits(ByVal limitValue As String, ByVal currentValue As String) As String
+        Dim locco, hicco As Integer
+        Dim limitPosition As Integer = InStr(limitValue, "_")
+        If IsNothing(limitValue) Then Return currentValue
+        Try
+            If limitPosition > 0 Then
+                Dim limitCharacter As String = limitValue.Substring(limitPosition)
+                Dim limits() As String = Split(limitValue.Substring(0, limitPosition - 1), "x")
+                locco = CInt(formatDataValue(CInt(CDbl("&H" & limits(0))), limitCharacter))
+                hicco = CInt(formatDataValue(CInt(CDbl("&H" & limits(1))), limitCharacter))
+            End If
+            If CDbl(currentValue) < locco Then Return locco
+            If CDbl(currentValue) > hicco Then Return hicco
+            Return currentValue
+        Catch ex As Exception
+            Return 0
+        End Try
+    End Function
+
+    Private Sub textChanges(ByVal sender As Object, ByVal e As System.EventArgs)
+        If sender.Text = "" Then sender.Text = 0
+        Try
+            If Not sender.Name.ToString.Contains("TEL") Then
+                If sender.Name.ToString.Contains("PC") Then
+                    sender.Text = assignLimits(limitsByNameOnlyPC(sender.Name), sender.Text)
+                Else
+                    sender.Text = assignLimits(limitsByName(sender.Name), sender.Text)
+                End If
+            End If
+            parameterModified = True
+            If sender.Name.ToString.Contains("calsaat") Then parameterHoursModified = True
+        Catch ex As Exception
+        End Try
     End Sub
 
 End Class

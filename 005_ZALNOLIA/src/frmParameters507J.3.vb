@@ -124,4 +124,26 @@ Partial Public Class frmParameters507J
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Scales the raw value by the factor of dataType and keeps one decimal, e.g. 37 with "x0.5" gives 18.5.
+    ''' </summary>
+    Private Function formatDataValue(ByVal data As Integer, ByVal dataType As String) As Double
+        Dim tetik As Double = 1
+        Select Case dataType
+            Case "x2"
+                tetik = 2
+            Case "x10"
+                tetik = 10
+            Case "x50"
+                tetik = 50
+            Case "x0.1"
+                tetik = 0.1
+            Case "x0.2"
+                tetik = 0.2
+            Case "x0.5"
+                tetik = 0.5
+        End Select
+        Return CDbl(FormatNumber(tetik * data, 1))
+    End Function
+
 End Class

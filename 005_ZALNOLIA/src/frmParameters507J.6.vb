@@ -2,8 +2,6 @@ Imports System.Runtime.InteropServices
 Partial Public Class frmParameters507J
     Inherits System.Windows.Forms.Form
 
-    Dim showStringParam As Boolean
-    Dim showWeeklySchedule As Boolean
 
     Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
     Friend WithEvents TabPage3 As System.Windows.Forms.TabPage

@@ -544,4 +544,95 @@ Partial Public Class frmParameters517J
 
     End Sub
 
+    Private Sub createTabControlCounters(ByVal ownerTabIndex As Integer, ByVal controlName As String, ByVal title As String, ByVal value As String, ByVal index As Integer, ByVal xPosition As Integer, ByVal unit As String)
+        Dim bold As New Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Pixel)
+        Dim lblValue As New Label With {.Name = "txt" & controlName & index, .Text = value, .AutoSize = True, .Left = xPosition, .Top = index * 14 + 10, .Font = New Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)}
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblValue)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(New Label With {.AutoSize = True, .Text = title.Trim, .Left = xPosition - 150, .Top = lblValue.Top, .Font = bold, .ForeColor = Color.DarkBlue})
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(New Label With {.AutoSize = True, .Text = unit, .Left = lblValue.Right + 5, .Top = lblValue.Top, .Font = bold, .ForeColor = Color.DarkBlue})
+    End Sub
+
+    Private Sub getLimits(ByVal controlName As String, ByVal key As String, ByVal index As Integer, ByVal dataType As String)
+        If controlName = "pgm" Or InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
+            limitsByName(key) = programLimits(index) & "_" & dataType
+        ElseIf controlName = "pass" Then
+            limitsByName(key) = 255 & "_" & dataType
+        End If
+    End Sub
+
+    Private Sub getLimitsOnlyPC(ByVal controlName As String, ByVal key As String, ByVal index As Integer, ByVal dataType As String)
+        If controlName = "pgm" Or InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
+            limitsByNameOnlyPC(key) = programLimitsOnlyPC(index) & "_" & dataType
+        ElseIf controlName = "pass" Then
+            limitsByNameOnlyPC(key) = 255 & "_" & dataType
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Clamps currentValue to the "LOxHI_type" limit (hex bounds, scaled by type); non-numeric text gives 0.
+    ''' </summary>
+    Private Function assignLimits(ByVal limitValue As String, ByVal currentValue As String) As String
+        Dim locco, hicco As Integer
+        Dim limitPosition As Integer = InStr(limitValue, "_")
+        If IsNothing(limitValue) Then Return currentValue
+        Try
+            If limitPosition > 0 Then
+                Dim limitCharacter As String = limitValue.Substring(limitPosition)
+                Dim limits() As String = Split(limitValue.Substring(0, limitPosition - 1), "x")
+                locco = CInt(formatDataValue(CInt(CDbl("&H" & limits(0))), limitCharacter))
+                hicco = CInt(formatDataValue(CInt(CDbl("&H" & limits(1))), limitCharacter))
+            End If
+            If CDbl(currentValue) < locco Then Return locco
+            If CDbl(currentValue) > hicco Then Return hicco
+            Return currentValue
+        Catch ex As Exception
+            Return 0
+        End Try
+    End Function
+
+    Private Sub textChanges(ByVal sender As Object, ByVal e As System.EventArgs)
+        If sender.Text = "" Then sender.Text = 0
+        Try
+            If Not sender.Name.ToString.Contains("TEL") Then
+                If sender.Name.ToString.Contains("PC") Then
+                    sender.Text = assignLimits(limitsByNameOnlyPC(sender.Name), sender.Text)
+                Else
+                    sender.Text = assignLimits(limitsByName(sender.Name), sender.Text)
+                End If
+            End If
+            parameterModified = True
+            If sender.Name.ToString.Contains("calsaat") Then parameterHoursModified = True
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Scales the raw value by the factor of dataType and keeps one decimal, e.g. 37 with "x0.5" gives 18.5.
+    ''' </summary>
+    Private Function formatDataValue(ByVal data As Integer, ByVal dataType As String) As Double
+        Dim tetik As Double = 1
+        Select Case dataType
+            Case "x2"
+                tetik = 2
+            Case "x10"
+                tetik = 10
+            Case "x50"
+                tetik = 50
+            Case "x0.1"
+                tetik = 0.1
+            Case "x0.2"
+                tetik = 0.2
+            Case "x0.5"
+                tetik = 0.5
+        End Select
+        Return CDbl(FormatNumber(tetik * data, 1))
+    End Function
+
+    ''' <summary>
+    ''' Undoes formatDataValue: 2.5 with "x0.1" gives 25.
+    ''' </summary>
+    Private Function formatDataValueReverse(ByVal data As Double, ByVal dataType As String) As Double
+        Return CDbl(FormatNumber(data / formatDataValue(1, dataType), 1))
+    End Function
+
 End Class

@@ -541,4 +541,197 @@ Partial Public Class frmParameters543
         End If
 
     End Function
+
+    Private Sub getParameters()
+        ' Each list keeps one empty slot after its last item, as the sibling windows load them.
+        programs = Split(LangBufferHash("programs_543") & ",", ",")
+        programLimits = Split(LangBufferHash("programlimitsStr_543") & ",", ",")
+        relayDefinitions = Split(LangBufferHash("reldef_543") & ",", ",")
+        programsOnlyPC = Split(LangBufferHash("programs_OnlyPC_543") & ",", ",")
+        programTypesOnlyPC = Split(LangBufferHash("programtypesOnlyPCStr_543") & ",", ",")
+        programLimitsOnlyPC = Split(LangBufferHash("programlimitsOnlyPCStr_543") & ",", ",")
+        programUnitsOnlyPC = Split(LangBufferHash("units_OnlyPC_543") & ",", ",")
+        programLimits0 = Split(LangBufferHash("ProgramLimits547_0_543"), ",")
+        programLimits1 = Split(LangBufferHash("ProgramLimits547_1_543") & ",", ",")
+        programLimits2 = Split(LangBufferHash("ProgramLimits547_2_543") & ",", ",")
+    End Sub
+
+    Private Sub createTabControl(ByVal controlName As String, ByVal title As String, ByVal unit As String, ByVal typeData As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal byteValue As String, Optional ByVal txtlength As Integer = 0, Optional ByVal paramLength As Integer = 0)
+        Dim lblTitle As New Label
+        Dim lblUnit As New Label
+        Dim TxtBox As New TextBox
+        With TxtBox
+            ' "@" wins over everything; PC and TEL titles keep their text or take the PC limits.
+            If title.Contains("@") Then
+                .Name = "txtcalsaat" & controlName & Index
+                .Text = formatDataValue(byteValue, typeData)
+            ElseIf title.Contains("PC") And title.Contains(":TEL") Then
+                .Name = "txtTELPC" & controlName & Index
+                .Text = byteValue
+            ElseIf title.Contains("SITE") Or title.Contains("TEL NO") Then
+                .Name = "txtPC" & controlName & Index
+                .Text = byteValue
+            ElseIf title.Contains("PC") Then
+                .Name = "txtPC" & controlName & Index
+                .Text = formatDataValue(byteValue, typeData)
+            Else
+                .Name = "txt" & controlName & Index
+                .Text = formatDataValue(byteValue, typeData).ToString
+                .Width = 45
+            End If
+            .Left = xPosition - 5
+            ' Boxes wrap every 25 indexes into one column, 22 px per row.
+            .Top = (Index Mod 25) * 22 + 10
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+            If title.Contains("PC") Then
+                getLimitsOnlyPC(controlName, .Name, Index, typeData)
+            Else
+                getLimits(controlName, .Name, Index, "1", ownerTabIndex)
+            End If
+            AddHandler .Leave, AddressOf textChanges
+            If txtlength > 0 And paramLength > 0 Then
+                .Width = 80 + txtlength
+                .MaxLength = paramLength
+            End If
+            .Enabled = False
+            .Visible = True
+            If controlName.Contains("pgm") Then
+                .Enabled = showPGMParam
+            ElseIf controlName = "con" Then
+                .Enabled = showFactoryParam
+            ElseIf controlName = "op_mode" Then
+                .Enabled = showOperatingParam
+            End If
+            .BringToFront()
+        End With
+        With lblTitle
+            .AutoSize = True
+            .Visible = True
+            .Text = title
+            .Left = xPosition - 175
+            .Top = TxtBox.Top + (TxtBox.Height - lblTitle.Height) / 2 + 5
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Pixel)
+            .BringToFront()
+        End With
+        With lblUnit
+            .AutoSize = True
+            .Visible = True
+            ' PC titles take their unit from programUnitsOnlyPC by Index; tabs 0 to 2 show the passed unit.
+            If title.Contains("PC") Then
+                .Text = programUnitsOnlyPC(Index)
+            ElseIf ownerTabIndex <= 2 Then
+                .Text = unit
+            End If
+            .Left = TxtBox.Left + TxtBox.Width + 5
+            .Top = lblTitle.Top + 3
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Pixel)
+            .ForeColor = Color.DarkBlue
+            .BringToFront()
+        End With
+        ' Bar and volt values are shown with one decimal and a dot separator.
+        If (lblUnit.Text = "bar" Or lblUnit.Text = "V") Then TxtBox.Text = FormatNumber(TxtBox.Text, 1).Replace(",", ".")
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(TxtBox)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblTitle)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblUnit)
+    End Sub
+
+    Private Sub createTabControlSensor(ByVal controlName As String, ByVal title As String, ByVal label_title As String, ByVal typeData As String, ByVal unit As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal strValue As String, Optional ByVal Only As String = "")
+        Dim label0 As New Label
+        Dim lblUnit As New Label
+        Dim label_title_Obj As New Label
+        Dim txtBox As New TextBox
+        xPosition = xPosition + 40
+        With txtBox
+            .Name = "txt" & controlName & Index
+            .Text = formatDataValue(Int(Trim(strValue)), typeData)
+            .Left = xPosition
+            ' Sensor indexes start at 131 and wrap every 6 rows.
+            .Top = ((Index - 131) Mod 6) * 22 + 32
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .Width = 40
+            .TextAlign = HorizontalAlignment.Right
+            AddHandler .Leave, AddressOf textChanges
+            .Visible = True
+            .Enabled = showSensorParam
+            .BringToFront()
+        End With
+        With label0
+            .AutoSize = True
+            .Visible = True
+            .Text = title
+            .Left = If(title = "", xPosition, xPosition - 108)
+            .Top = txtBox.Top + ((txtBox.Height - label0.Height) / 2)
+            .Font = txtBox.Font
+            .BringToFront()
+        End With
+        With label_title_Obj
+            .AutoSize = True
+            .Visible = True
+            .Text = label_title
+            .Left = txtBox.Left + (txtBox.Width / 2) - (label_title_Obj.Width / 2)
+            .Top = txtBox.Top - 20
+            .Font = txtBox.Font
+            .BringToFront()
+        End With
+        With lblUnit
+            .AutoSize = True
+            .Visible = True
+            .Text = unit
+            .Left = txtBox.Left + txtBox.Width + 5
+            .Top = label0.Top
+            .Font = txtBox.Font
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(txtBox)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(label0)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(label_title_Obj)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblUnit)
+    End Sub
+
+    ''' <summary>
+    ''' Leave handler of every editor: empty text becomes 0, then the value is clamped to its limits
+    ''' (TEL fields excepted) and the parameters are marked modified.
+    ''' </summary>
+    Private Sub textChanges(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If sender.Text = "" Then sender.Text = 0
+        Try
+            If Not sender.Name.ToString.Contains("TEL") Then
+                If sender.Name.ToString.Contains("PC") Then
+                    sender.Text = assignLimits(limitsByNameOnlyPC.Item(sender.Name), sender.Text)
+                Else
+                    sender.Text = assignLimits(limitsByName.Item(sender.Name), sender.Text)
+                End If
+            End If
+            parameterModified = True
+            If sender.Name.ToString.Contains("calsaat") Then parameterHoursModified = True
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Scales a raw value by the factor named in dataType (unknown names use 1), rounded to one decimal.
+    ''' </summary>
+    Private Function formatDataValue(ByVal data As Integer, ByVal dataType As String) As Double
+        Return FormatNumber(dataScale(dataType) * data, 1)
+    End Function
+
+    ''' <summary>
+    ''' Inverse of formatDataValue, so 2.5 with "x0.1" gives 25.
+    ''' </summary>
+    Private Function formatDataValueReverse(ByVal data As Double, ByVal dataType As String) As Double
+        Return FormatNumber(data / dataScale(dataType), 1)
+    End Function
+
+    Private Function dataScale(ByVal dataType As String) As Double
+        Select Case dataType
+            Case "x2" : Return 2
+            Case "x10" : Return 10
+            Case "x50" : Return 50
+            Case "x0.1" : Return 0.1
+            Case "x0.2" : Return 0.2
+            Case "x0.5" : Return 0.5
+            Case Else : Return 1
+        End Select
+    End Function
 End Class

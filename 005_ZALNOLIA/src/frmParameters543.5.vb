@@ -217,6 +217,18 @@ Partial Public Class frmParameters543
         Me.Close()
     End Sub
 
+    Private Sub MenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem5.Click, miSavingToDevice.Click
+        modemAcildi = True
+        parameterHoursModified = True
+        If downloaded Then
+            restoreParameters()
+            DownloadFail = False
+            mainForm.saveParametersToController()
+        Else
+            MsgBox(LangugaeManagment.LangBufferHash.Item("nothingToDownload"))
+        End If
+    End Sub
+
 #End Region
 
 #End Region

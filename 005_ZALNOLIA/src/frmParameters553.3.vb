@@ -400,13 +400,13 @@ Partial Public Class frmParameters553
         ' A program table is used only when both the name and ownerIndex match. A mismatched pair
         ' falls through to the later branches.
         If controlName = "pgm0" And ownerIndex = 0 Then
-            limitsByName.Item(key) = programLimits0.Item(index) & "_" & dataType
+            limitsByName.Item(key) = programLimits0(index) & "_" & dataType
         ElseIf controlName = "pgm1" And ownerIndex = 1 Then
-            limitsByName.Item(key) = programLimits1.Item(index) & "_" & dataType
+            limitsByName.Item(key) = programLimits1(index) & "_" & dataType
         ElseIf controlName = "pgm2" And ownerIndex = 2 Then
-            limitsByName.Item(key) = programLimits2.Item(index) & "_" & dataType
+            limitsByName.Item(key) = programLimits2(index) & "_" & dataType
         ElseIf InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
-            limitsByName.Item(key) = programLimits.Item(index) & "_" & dataType
+            limitsByName.Item(key) = programLimits(index) & "_" & dataType
         ElseIf controlName = "pass" Then
             ' "pass" gets a fixed limit of 255 with no table lookup.
             limitsByName.Item(key) = 255 & "_" & dataType
@@ -422,9 +422,9 @@ Partial Public Class frmParameters553
     ''' </summary>
     Private Sub getLimitsOnlyPC(ByVal controlName As String, ByVal key As String, ByVal index As Integer, ByVal dataType As String)
         If controlName = "pgm" Then
-            limitsByNameOnlyPC.Item(key) = programLimitsOnlyPC.Item(index) & "_" & dataType
+            limitsByNameOnlyPC.Item(key) = programLimitsOnlyPC(index) & "_" & dataType
         ElseIf InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
-            limitsByNameOnlyPC.Item(key) = programLimitsOnlyPC.Item(index) & "_" & dataType
+            limitsByNameOnlyPC.Item(key) = programLimitsOnlyPC(index) & "_" & dataType
         ElseIf controlName = "pass" Then
             limitsByNameOnlyPC.Item(key) = 255 & "_" & dataType
         ElseIf controlName = "INDEF" Then
@@ -480,4 +480,203 @@ Partial Public Class frmParameters553
 
     End Function
 
+    Private Sub getParameters()
+        ' Each list keeps one empty slot after its last item, as the sibling windows load them.
+        programLimits = Split(LangBufferHash("programlimitsStr_553") & ",", ",")
+        relayDefinitions = Split(LangBufferHash("reldef_553") & ",", ",")
+        programsOnlyPC = Split(LangBufferHash("programs_OnlyPC_553") & ",", ",")
+        programTypesOnlyPC = Split(LangBufferHash("programtypesOnlyPCStr_553") & ",", ",")
+        programLimitsOnlyPC = Split(LangBufferHash("programlimitsOnlyPCStr_553") & ",", ",")
+        programUnitsOnlyPC = Split(LangBufferHash("units_OnlyPC_553") & ",", ",")
+        programLimits0 = Split(LangBufferHash("ProgramLimits547_0_553"), ",")
+        programLimits1 = Split(LangBufferHash("ProgramLimits547_1_553") & ",", ",")
+        programLimits2 = Split(LangBufferHash("ProgramLimits547_2_553") & ",", ",")
+    End Sub
+
+    Private Sub createTabControl(ByVal controlName As String, ByVal title As String, ByVal unit As String, ByVal typeData As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal byteValue As String, Optional ByVal txtlength As Integer = 0, Optional ByVal paramLength As Integer = 0)
+        Dim lblTitle As New Label
+        Dim lblUnit As New Label
+        Dim TxtBox As New TextBox
+        With TxtBox
+            ' "@" wins over everything; PC and TEL titles keep their text or take the PC limits.
+            If title.Contains("@") Then
+                .Name = "txtcalsaat" & controlName & Index
+                .Text = formatDataValue(byteValue, typeData)
+            ElseIf title.Contains("PC") And title.Contains(":TEL") Then
+                .Name = "txtTELPC" & controlName & Index
+                .Text = byteValue
+            ElseIf title.Contains("SITE") Or title.Contains("TEL NO") Then
+                .Name = "txtPC" & controlName & Index
+                .Text = byteValue
+            ElseIf title.Contains("PC") Then
+                .Name = "txtPC" & controlName & Index
+                .Text = formatDataValue(byteValue, typeData)
+            Else
+                .Name = "txt" & controlName & Index
+                .Text = formatDataValue(byteValue, typeData).ToString
+                .Width = 45
+            End If
+            .Left = xPosition - 5
+            ' Boxes wrap every 25 indexes into one column, 22 px per row.
+            .Top = (Index Mod 25) * 22 + 10
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+            If title.Contains("PC") Then
+                getLimitsOnlyPC(controlName, .Name, Index, typeData)
+            Else
+                getLimits(controlName, .Name, Index, "1", ownerTabIndex)
+            End If
+            AddHandler .Leave, AddressOf textChanges
+            If txtlength > 0 And paramLength > 0 Then
+                .Width = 80 + txtlength
+                .MaxLength = paramLength
+            End If
+            .Enabled = False
+            .Visible = True
+            If controlName.Contains("pgm") Then
+                .Enabled = showPGMParam
+            ElseIf controlName = "con" Then
+                .Enabled = showFactoryParam
+            ElseIf controlName = "op_mode" Then
+                .Enabled = showOperatingParam
+            End If
+            .BringToFront()
+        End With
+        With lblTitle
+            .AutoSize = True
+            .Visible = True
+            .Text = title
+            .Left = xPosition - 175
+            .Top = TxtBox.Top + (TxtBox.Height - lblTitle.Height) / 2 + 5
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Pixel)
+            .BringToFront()
+        End With
+        With lblUnit
+            .AutoSize = True
+            .Visible = True
+            ' PC titles take their unit from programUnitsOnlyPC by Index; tabs 0 to 2 show the passed unit.
+            If title.Contains("PC") Then
+                .Text = programUnitsOnlyPC(Index)
+            ElseIf ownerTabIndex <= 2 Then
+                .Text = unit
+            End If
+            .Left = TxtBox.Left + TxtBox.Width + 5
+            .Top = lblTitle.Top + 3
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Bold, GraphicsUnit.Pixel)
+            .ForeColor = Color.DarkBlue
+            .BringToFront()
+        End With
+        ' Bar and volt values are shown with one decimal and a dot separator.
+        If (lblUnit.Text = "bar" Or lblUnit.Text = "V") Then TxtBox.Text = FormatNumber(TxtBox.Text, 1).Replace(",", ".")
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(TxtBox)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblTitle)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblUnit)
+    End Sub
+
+    Private Sub createTabControlSensor(ByVal controlName As String, ByVal title As String, ByVal label_title As String, ByVal typeData As String, ByVal unit As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal strValue As String, Optional ByVal Only As String = "")
+        Dim label0 As New Label
+        Dim lblUnit As New Label
+        Dim label_title_Obj As New Label
+        Dim txtBox As New TextBox
+        xPosition = xPosition + 40
+        With txtBox
+            .Name = "txt" & controlName & Index
+            .Text = formatDataValue(Int(Trim(strValue)), typeData)
+            .Left = xPosition
+            ' Sensor indexes start at 131 and wrap every 6 rows.
+            .Top = ((Index - 131) Mod 6) * 22 + 32
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .Width = 40
+            .TextAlign = HorizontalAlignment.Right
+            AddHandler .Leave, AddressOf textChanges
+            .Visible = True
+            .Enabled = showSensorParam
+            .BringToFront()
+        End With
+        With label0
+            .AutoSize = True
+            .Visible = True
+            .Text = title
+            .Left = If(title = "", xPosition, xPosition - 108)
+            .Top = txtBox.Top + ((txtBox.Height - label0.Height) / 2)
+            .Font = txtBox.Font
+            .BringToFront()
+        End With
+        With label_title_Obj
+            .AutoSize = True
+            .Visible = True
+            .Text = label_title
+            .Left = txtBox.Left + (txtBox.Width / 2) - (label_title_Obj.Width / 2)
+            .Top = txtBox.Top - 20
+            .Font = txtBox.Font
+            .BringToFront()
+        End With
+        With lblUnit
+            .AutoSize = True
+            .Visible = True
+            .Text = unit
+            .Left = txtBox.Left + txtBox.Width + 5
+            .Top = label0.Top
+            .Font = txtBox.Font
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(txtBox)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(label0)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(label_title_Obj)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblUnit)
+    End Sub
+
+    Private Sub createTabControlSensor2(ByVal controlName As String, ByVal title As String, ByVal label_title As String, ByVal typeData As String, ByVal unit As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal strValue As String, Optional ByVal Only As String = "")
+        Dim lblTitle As New Label
+        Dim lbl_hdr As New Label
+        Dim lblUnit As New Label
+        Dim TxtBox As New TextBox
+        xPosition = xPosition + 40
+        With TxtBox
+            .Name = "txt" & controlName & Index
+            .Text = formatDataValue(Int(Trim(strValue)), typeData)
+            .Left = xPosition
+            ' Same six-row grid as createTabControlSensor, drawn lower starting at Top 210.
+            .Top = ((Index - 131) Mod 6) * 22 + 210
+            .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+            .Width = 40
+            .TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+            AddHandler .Leave, AddressOf textChanges
+            .Visible = True
+            .Enabled = showSensorParam
+            .BringToFront()
+        End With
+        With lblTitle
+            .AutoSize = True
+            .Visible = True
+            .Text = title
+            .Left = If(title = "", xPosition, xPosition - 108)
+            ' The title sits 20 px above the box row; the unit label adds them back.
+            .Top = TxtBox.Top + (TxtBox.Height - lblTitle.Height) / 2 - 20
+            .Font = TxtBox.Font
+            .BringToFront()
+        End With
+        With lbl_hdr
+            .AutoSize = True
+            .Visible = True
+            .Text = label_title
+            .Left = TxtBox.Left + TxtBox.Width / 2 - (lbl_hdr.Width / 2) + 30
+            .Top = TxtBox.Top - 40
+            .Font = TxtBox.Font
+            .BringToFront()
+        End With
+        With lblUnit
+            .AutoSize = True
+            .Visible = True
+            .Text = unit
+            .Left = TxtBox.Left + TxtBox.Width + 5
+            .Top = lblTitle.Top + 20
+            .Font = TxtBox.Font
+            .BringToFront()
+        End With
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(TxtBox)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblTitle)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lbl_hdr)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(lblUnit)
+    End Sub
 End Class

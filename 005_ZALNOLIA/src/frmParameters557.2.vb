@@ -41,19 +41,19 @@ Partial Public Class frmParameters557
         k += 1
         ' Option switches are packed as single bits of the OPMODE words. getNthBit picks the
         ' numbered bit, so each row shows one on/off setting taken from a shared word.
-        createTabControl("pgm0", LangBufferHash("Prm_Line2lineVoltages"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_1(), 4, 0), 0, 0)
+        createTabControl("pgm0", LangBufferHash("Prm_Line2lineVoltages"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_1, 4, 0), 0, 0)
         k += 1
-        createTabControl("pgm0", LangBufferHash("Prm_GensetdefaultDisp"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_4(), 6, 7), 0, 0)
+        createTabControl("pgm0", LangBufferHash("Prm_GensetdefaultDisp"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_4, 6, 7), 0, 0)
         k += 1
         createTabControl("pgm0", LangBufferHash("Prm_HOLDOFF"), LangBufferHash("Prm_UnitOfMeasurment_sec"), "1", 0, 200, k, modFunctions.HOLDOFF, 0, 0)
         k += 1
         createTabControl("pgm0", LangBufferHash("Prm_HORN_TIM"), LangBufferHash("Prm_UnitOfMeasurment_sec"), "1", 0, 200, k, modFunctions.HORN_TIM, 0, 0)
         k += 1
-        createTabControl("pgm0", LangBufferHash("Prm_IntermittentAlmRly"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_1(), 7, 0), 0, 0)
+        createTabControl("pgm0", LangBufferHash("Prm_IntermittentAlmRly"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_1, 7, 0), 0, 0)
         k += 1
-        createTabControl("pgm0", LangBufferHash("Prm_ChargeAltShutdown"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_1(), 2, 0), 0, 0)
+        createTabControl("pgm0", LangBufferHash("Prm_ChargeAltShutdown"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_1, 2, 0), 0, 0)
         k += 1
-        createTabControl("pgm0", LangBufferHash("Prm_EmergencyBackupMode"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_1(), 5, 0), 0, 0)
+        createTabControl("pgm0", LangBufferHash("Prm_EmergencyBackupMode"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_1, 5, 0), 0, 0)
         k += 1
         createTabControl("pgm0", LangBufferHash("Prm_ExerStartDay"), "", "1", 0, 200, k, modFunctions.ExerStartDay, 0, 0)
         k += 1
@@ -61,25 +61,25 @@ Partial Public Class frmParameters557
         ' shown as 60 minutes.
         createTabControl("pgm0", LangBufferHash("Prm_ExerDuration"), LangBufferHash("Prm_UnitOfMeasurment_min"), "x10", 0, 200, k, modFunctions.ExerDuration, 0, 0)
         k += 1
-        createTabControl("pgm0", LangBufferHash("Prm_ExerciseOffOnLoad"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_2(), 1, 0), 0, 0)
+        createTabControl("pgm0", LangBufferHash("Prm_ExerciseOffOnLoad"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_2, 1, 0), 0, 0)
         k += 1
-        createTabControl("pgm0", LangBufferHash("Prm_ExercisePeriod"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_3(), 0, 1), 0, 0)
+        createTabControl("pgm0", LangBufferHash("Prm_ExercisePeriod"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_3, 0, 1), 0, 0)
         k += 1
-        createTabControl("pgm0", LangBufferHash("Prm_DelayedSimulateMains"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_4(), 0, 0), 0, 0)
+        createTabControl("pgm0", LangBufferHash("Prm_DelayedSimulateMains"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_4, 0, 0), 0, 0)
         k += 1
         ' Modem settings use the "modem0" name prefix but still go on page 0 (tab index 0). They
         ' share its row counter with the "pgm0" rows around them.
-        createTabControl("modem0", LangBufferHash("Prm_ModemEnable"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_2(), 0, 0), 0, 0)
+        createTabControl("modem0", LangBufferHash("Prm_ModemEnable"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_2, 0, 0), 0, 0)
         k += 1
-        createTabControl("modem0", LangBufferHash("Prm_SMSEnable"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_2(), 6, 0), 0, 0)
+        createTabControl("modem0", LangBufferHash("Prm_SMSEnable"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_2, 6, 0), 0, 0)
         k += 1
-        createTabControl("modem0", LangBufferHash("Prm_GPRSCallEnable"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_2(), 7, 0), 0, 0)
+        createTabControl("modem0", LangBufferHash("Prm_GPRSCallEnable"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_2, 7, 0), 0, 0)
         k += 1
         createTabControl("modem0", LangBufferHash("Prm_MOD_ADDRESS"), "", "1", 0, 200, k, modFunctions.MOD_ADDRESS, 0, 0)
         k += 1
-        createTabControl("pgm0", LangBufferHash("Prm_OilPressinPSI"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_4(), 4, 0), 0, 0)
+        createTabControl("pgm0", LangBufferHash("Prm_OilPressinPSI"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_4, 4, 0), 0, 0)
         k += 1
-        createTabControl("pgm0", LangBufferHash("Prm_TemperatureinF"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_4(), 5, 0), 0, 0)
+        createTabControl("pgm0", LangBufferHash("Prm_TemperatureinF"), "", "1", 0, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_4, 5, 0), 0, 0)
         k += 1
         createTabControl("pgm0", LangBufferHash("Prm_MAX_RUNTIM"), LangBufferHash("Prm_UnitOfMeasurment_hour"), "1", 0, 200, k, modFunctions.MAX_RUNTIM, 0, 0)
         k += 1
@@ -94,7 +94,7 @@ Partial Public Class frmParameters557
         k += 1
         ' From this row on, settings go at x 453 instead of 200. k is not reset, so these rows
         ' keep counting on from the rows before them.
-        createTabControl("pgm0", LangBufferHash("Prm_SMSonMainsChange"), "", "1", 0, 453, k, modFunctions.getNthBit(modFunctions.OPMODE_4(), 1, 0), 0, 0)
+        createTabControl("pgm0", LangBufferHash("Prm_SMSonMainsChange"), "", "1", 0, 453, k, modFunctions.getNthBit(modFunctions.OPMODE_4, 1, 0), 0, 0)
         k += 1
         createTabControl("pgm0", LangBufferHash("Prm_fuel_pump_low_lim"), "%", "1", 0, 453, k, modFunctions.fuel_pump_low_lim, 0, 0)
         k += 1
@@ -106,11 +106,11 @@ Partial Public Class frmParameters557
         k += 1
         createTabControl("pgm0", LangBufferHash("Prm_FuelLevSndFault"), "", "1", 0, 453, k, modFunctions.FuelLevSndFault, 0, 0)
         k += 1
-        createTabControl("pgm0", LangBufferHash("Prm_SecondaryVoltFreq"), "", "1", 0, 453, k, modFunctions.getNthBit(modFunctions.FUEL_TIM_OR_OPMODE_5(), 5, 0), 0, 0)
+        createTabControl("pgm0", LangBufferHash("Prm_SecondaryVoltFreq"), "", "1", 0, 453, k, modFunctions.getNthBit(modFunctions.FUEL_TIM_OR_OPMODE_5, 5, 0), 0, 0)
         k += 1
         createTabControl("pgm0", LangBufferHash("Prm_single_phase_enable"), "", "1", 0, 453, k, modFunctions.single_phase_enable, 0, 0)
         k += 1
-        createTabControl("pgm0", LangBufferHash("Prm_EngineControlonly"), "", "1", 0, 453, k, modFunctions.getNthBit(modFunctions.FUEL_TIM_OR_OPMODE_5(), 4, 0), 0, 0)
+        createTabControl("pgm0", LangBufferHash("Prm_EngineControlonly"), "", "1", 0, 453, k, modFunctions.getNthBit(modFunctions.FUEL_TIM_OR_OPMODE_5, 4, 0), 0, 0)
 
 
         ''''' Page 0 - Tab 2 ''''''
@@ -158,7 +158,7 @@ Partial Public Class frmParameters557
         k += 1
         createTabControl("pgm1", LangBufferHash("Prm_MC_TIM"), LangBufferHash("Prm_UnitOfMeasurment_sec"), "1", 1, 200, k, modFunctions.MC_TIM, 0, 0)
         k += 1
-        createTabControl("pgm1", LangBufferHash("Prm_MainsPhaseOrderEnable"), "", "1", 1, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_4(), 2, 0), 0, 0)
+        createTabControl("pgm1", LangBufferHash("Prm_MainsPhaseOrderEnable"), "", "1", 1, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_4, 2, 0), 0, 0)
         k += 1
         createTabControl("pgm1", LangBufferHash("Prm_Reverse_Power_Warning"), "KW", "1", 1, 200, k, modFunctions.Reverse_Power_Warning, 0, 0)
         k += 1
@@ -168,7 +168,7 @@ Partial Public Class frmParameters557
         k += 1
         createTabControl("pgm1", LangBufferHash("Prm_shed_high"), "KW", "1", 1, 200, k, modFunctions.shed_high, 0, 0)
         k += 1
-        createTabControl("pgm1", LangBufferHash("Prm_GensetPhaseOrderLoaddump"), "", "1", 1, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_4(), 3, 0), 0, 0)
+        createTabControl("pgm1", LangBufferHash("Prm_GensetPhaseOrderLoaddump"), "", "1", 1, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_4, 3, 0), 0, 0)
         k += 1
         createTabControl("pgm1", LangBufferHash("Prm_2ndOvercurrentLimit"), "A", "x1", 1, 200, k, modFunctions.SC_OVERCURR.Value, 0, 0)
         k += 1
@@ -233,7 +233,7 @@ Partial Public Class frmParameters557
         k += 1
         createTabControl("pgm2", LangBufferHash("Prm_choke_timer"), "", "1", 2, 200, k, modFunctions.choke_timer, 0, 0)
         k += 1
-        createTabControl("pgm2", LangBufferHash("Prm_EngineHeatingMethod"), "", "1", 2, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_1(), 0, 0), 0, 0)
+        createTabControl("pgm2", LangBufferHash("Prm_EngineHeatingMethod"), "", "1", 2, 200, k, modFunctions.getNthBit(modFunctions.OPMODE_1, 0, 0), 0, 0)
         k += 1
         ' The "x50" scale means one stored step is 50 hours, e.g. a stored 4 is shown as 200
         ' hours.
@@ -257,9 +257,9 @@ Partial Public Class frmParameters557
         ' The "x0.1" scale means a stored 250 is shown as 25.0 Hz.
         createTabControl("pgm2", LangBufferHash("Prm_crank_cut_freq"), "Hz", "x0.1", 2, 456, k, modFunctions.crank_cut_freq, 0, 0)
         k += 1
-        createTabControl("pgm2", LangBufferHash("Prm_CrankStopwithOilPr"), "", "1", 2, 456, k, modFunctions.getNthBit(modFunctions.FUEL_TIM_OR_OPMODE_5(), 1, 0), 0, 0)
+        createTabControl("pgm2", LangBufferHash("Prm_CrankStopwithOilPr"), "", "1", 2, 456, k, modFunctions.getNthBit(modFunctions.FUEL_TIM_OR_OPMODE_5, 1, 0), 0, 0)
         k += 1
-        createTabControl("pgm2", LangBufferHash("Prm_CrankStopwithCharge"), "", "1", 2, 456, k, modFunctions.getNthBit(modFunctions.FUEL_TIM_OR_OPMODE_5(), 0, 0), 0, 0)
+        createTabControl("pgm2", LangBufferHash("Prm_CrankStopwithCharge"), "", "1", 2, 456, k, modFunctions.getNthBit(modFunctions.FUEL_TIM_OR_OPMODE_5, 0, 0), 0, 0)
         k += 1
         createTabControl("pgm2", LangBufferHash("Prm_Low_Rpm_Shutdown"), LangBufferHash("Prm_UnitOfMeasurment_rpm"), "1", 2, 456, k, modFunctions.Low_Rpm_Shutdown, 0, 0)
         k += 1
@@ -298,13 +298,13 @@ Partial Public Class frmParameters557
         ' or hiding them does not move any other row.
         If (OSChooseDevice = "309-J") Then
             k += 1
-            createTabControl("pgm2", LangBufferHash("Prm_J1939Enable"), "", "1", 2, 456, k, modFunctions.getNthBit(modFunctions.OPMODE_3(), 2, 0), 0, 0)
+            createTabControl("pgm2", LangBufferHash("Prm_J1939Enable"), "", "1", 2, 456, k, modFunctions.getNthBit(modFunctions.OPMODE_3, 2, 0), 0, 0)
             k += 1
             createTabControl("pgm2", LangBufferHash("Prm_J1939EngineType"), "", "1", 2, 456, k, modFunctions.CANSEL, 0, 0)
             k += 1
             createTabControl("pgm2", LangBufferHash("Prm_J1939SpeedAdjust"), "%", "1", 2, 456, k, modFunctions.MTR_SPEED, 0, 0)
             k += 1
-            createTabControl("pgm2", LangBufferHash("Prm_VOLVOSpeedToggle"), "", "1", 2, 456, k, modFunctions.getNthBit(modFunctions.OPMODE_3(), 7, 0), 0, 0)
+            createTabControl("pgm2", LangBufferHash("Prm_VOLVOSpeedToggle"), "", "1", 2, 456, k, modFunctions.getNthBit(modFunctions.OPMODE_3, 7, 0), 0, 0)
         End If
 
         ' Workout Schedule
