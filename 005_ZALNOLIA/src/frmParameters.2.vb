@@ -526,4 +526,104 @@ Partial Public Class frmParameters
         TabControl1.TabPages(ownerTabIndex).Controls.Add(label1)
 
     End Sub
+
+    ''' <summary>
+    ''' Rebuilds the six tabs from the values loaded by getParameters, each tab in the order that
+    ''' restoreParameters307 (or restoreParameters527 for 527, 537 and 547) reads it back.
+    ''' </summary>
+    Private Sub initComponents()
+        For j As Integer = 0 To 5
+            TabControl1.TabPages(j).Controls.Clear()
+        Next
+        getParameters()
+        Dim is527 As Boolean = chooseDevice = "527" Or chooseDevice = "537" Or chooseDevice = "547"
+        Dim i As Integer
+        Dim values() As Object = {RATIO.Value, getNthBit(OPMODE_2, 2, 3), OVERCURR.Value, EXC_POWER.Value, MAINS_LOW, MAINS_HIGH, GEN_LOW, GEN_HIGH, FR_L_STOP, FR_L_WARN, FR_H_WARN, FR_H_STOP, BAT_LOW, BAT_WARN, BAT_STOP, OIL_WARN, OIL_STOP, TEMP_WARN, TEMP_STOP, OIL_SENSOR, TEMP_SENSOR, VOLT_HYST, HEAT_TEMP, HOLDOFF, OVL_TIMOUT, FUEL_TIM_OR_OPMODE_5, PREH_TIM, START_TIM, ST_WT_TIM, HEAT_TIM, LINE_TIM, COOL_TIM, GC_TIM, MC_TIM, STOP_TIM, STARTS, HORN_TIM,
+            getNthBit(OPMODE_1, 0), getNthBit(OPMODE_1, 2), getNthBit(OPMODE_1, 3), getNthBit(OPMODE_1, 4), getNthBit(OPMODE_1, 5), getNthBit(OPMODE_1, 6), getNthBit(OPMODE_2, 0), SERV_HOURS, SERV_PER, CLK_ADJ}
+        ' From index 47 on the 527 layout adds MAX_RUNTIM, PASS and its extra settings.
+        Dim extra() As Object = If(is527, New Object() {MAX_RUNTIM, PASS.Value, getNthBit(OPMODE_2, 4), getNthBit(OPMODE_1, 1), getNthBit(OPMODE_3, 2), CANSEL, getNthBit(OPMODE_1, 7), getNthBit(OPMODE_2, 5), IDLE_TIM, getNthBit(OPMODE_2, 6), MOD_ADDRESS, MTR_SPEED, getNthBit(OPMODE_2, 7), GAS_TIM, low_fuel_warning}, New Object() {getNthBit(OPMODE_1, 1)})
+        ReDim Preserve values(46 + extra.Length)
+        extra.CopyTo(values, 47)
+        ' One text box per parameter, 25 rows per column.
+        For i = 0 To UBound(values)
+            createTabControl("pgm", programs(i), programTypes(i), 0, 200 + (i \ 25) * 253, i, CStr(values(i)))
+        Next
+
+        ' Weekly schedule: an On and an Off time per day, read back in groups of four combo boxes.
+        For i = 0 To 6
+            createTabControlWorkout("work", (i + 1) & " " & LangBufferHash("strGenOn"), 1, 50, i, WORKOUT(i).LowByte, i)
+            createTabControlWorkout("work", (i + 1) & " " & LangBufferHash("strGenOff"), 1, 275, i, WORKOUT(i).HighByte, i)
+        Next
+
+        Dim titles() As String = Split(LangBufferHash("StrParamIndef"), ",")
+        Dim desc() As String = Split(LangBufferHash("strParamIndefDesc"), ",")
+        Dim lefts() As Integer = {110, 240, 340, 460, 540, 600, 675}
+        For i = 0 To UBound(titles)
+            TabControl1.TabPages(2).Controls.Add(New Label With {.AutoSize = True, .Top = 15, .Left = lefts(i), .Text = titles(i)})
+        Next
+        For i = 0 To 7
+            createTabControlInDef("INDEF", LangBufferHash("Prm_input_description_array_547_" & i), 2, 70, i + 1, INDEF(i), desc(i))
+        Next
+        titles = Split(LangBufferHash("strParamRelayDef"), ",")
+        lefts = {110, 360, 610}
+        For i = 0 To UBound(titles)
+            TabControl1.TabPages(2).Controls.Add(New Label With {.AutoSize = True, .Top = 250, .Left = lefts(i), .Text = titles(i)})
+        Next
+        ' RELDEF1-2, RELDEF3-10 and RELDEF11-18 in three columns from row 12.
+        For i = 0 To 17
+            createTabControlRelDef("RELDEF" & (i + 1), LangBufferHash("Prm_RELAY_CNF_" & i), 2, If(i < 2, 70, If(i < 10, 325, 580)), 12 + If(i < 2, i, (i - 2) Mod 8), RELAY_CNF(i))
+        Next
+
+        ' Sensor tables: resistor/value pairs, oil from 131, coolant from 143.
+        Dim ohm As String = LangBufferHash("Prm_UnitOfMeasurment_ohms")
+        For i = 0 To 5
+            createTabControlSensor("OIL_TBL_", If(i = 0, LangBufferHash("strOilPress"), ""), If(i = 0, LangBufferHash("lblResValue"), ""), "0", ohm, 3, 110, 131 + i, OIL_TBL(i).Resistor)
+            createTabControlSensor("OIL_TBL_1", "", If(i = 0, LangBufferHash("lblOilPress"), ""), If(i = 0, "0", "x0.1"), "bar", 3, 200, 131 + i, OIL_TBL(i).Value)
+        Next
+        For i = 0 To 5
+            createTabControlSensor("TEMP_TBL_", If(i = 0, LangBufferHash("strCoolantTemp"), ""), If(i = 0, LangBufferHash("lblResValue"), ""), "0", ohm, 3, 400, 137 + i, TEMP_TBL(i).Resistor)
+            createTabControlSensor("TEMP_TBL_2", "", If(i = 0, LangBufferHash("lblCoolantTemp"), ""), "0", "°C", 3, 490, 137 + i, TEMP_TBL(i).Value)
+        Next
+        TabControl1.TabPages(3).Controls.Add(New GroupBox With {.Left = 30, .Width = 290, .Height = 180})
+        TabControl1.TabPages(3).Controls.Add(New GroupBox With {.Left = 330, .Width = 290, .Height = 180})
+
+        ' Counters, then the journal from the newest entry LAST_JR backwards.
+        Dim cnt As String = LangBufferHash("Prm_Initialize_Counter")
+        values = {SERV_ENG, FormatNumber(SERV_TIME, 2), ENG_CRANK, GEN_RUN, GEN_LOAD}
+        For i = 0 To 4
+            createTabControlCounters(4, cnt & i, generalCounters(i), values(i), i, 155, If(i = 0, LangBufferHash("Prm_UnitOfMeasurment_Hours"), If(i = 1, LangBufferHash("Prm_UnitOfMeasurment_day"), "")))
+        Next
+        journalCount = If(is527, 31, 11)
+        For i = 0 To journalCount
+            With JOURNALS((LAST_JR - i + journalCount + 1) Mod (journalCount + 1))
+                createTabControlCounters(4, cnt & (i + 5), LangBufferHash("Prm_UnitOfMeasurment_Journal") & (i + 1), .Day & "." & .Month & "." & .Year & "           " & .Hour & ":" & .Minute & "." & .Second & "          " & .Type & If(.Definition <> Nothing, " " & Trim(.Definition), ""), i + 5, 155, "")
+            End With
+        Next
+
+        ' Settings kept only on the PC; the hours run are a text box in the 527 layout and a
+        ' NumericUpDown (skipped by the text box count) in the 307 layout.
+        values = {ExerStartDay, ExerDuration, getNthBit(OPMODE_2, 1), getNthBit(OPMODE_3, 0, 1)}
+        For i = 0 To 3
+            createTabControl("pgm", programsOnlyPC(i), programTypesOnlyPC(i), 5, 200, i, CStr(values(i)))
+        Next
+        If is527 Then
+            createTabControl("pgm", programsOnlyPC(4), programTypesOnlyPC(4), 5, 200, 4, CStr(HOURS_RUN))
+        Else
+            createTabControlNumeric("pgm", programsOnlyPC(4), programTypesOnlyPC(4), 5, 200, 4, HOURS_RUN)
+        End If
+        If chooseDevice <> "307m" Then
+            values = {TELNO1, TELNO2, TELNO3, SIID}
+            For i = 5 To 8
+                createTabControl("pgm", programsOnlyPC(i), programTypesOnlyPC(i), 5, 200, i, values(i - 5), 21, If(i = 8, 21, 16))
+            Next
+        End If
+        If Not is527 Then
+            ' Serial letter and password, read back by the validator pass of restoreParameters307.
+            Dim txtSerial As New TextBoxValidate.TextBoxValidator With {.Name = "txtPCpgm", .Text = Chr(SerialLetter), .Left = 200, .Top = 230, .Width = 15, .MaxLength = 1, .Enabled = showPGMParam, .ErrorBackColor = Color.Red, .ErrorForeColor = Color.White, .Validation = "^[A-Za-z0-9]"}
+            Dim txtPass As New TextBoxValidate.TextBoxValidator With {.Name = "txtPCpgm", .Text = PASS.Value.ToString(), .Left = 215, .Top = 230, .Width = 40, .MaxLength = 5, .Enabled = showPGMParam, .ErrorBackColor = Color.Red, .ErrorForeColor = Color.White, .Validation = "^([0-5]?\d?\d?\d?\d|6[0-4]\d\d\d|65[0-4]\d\d|655[0-2]\d|6553[0-5])$"}
+            TabControl1.TabPages(5).Controls.Add(New Label With {.AutoSize = True, .Left = 25, .Top = 230, .Text = LangBufferHash("prm_labelTitle_Text")})
+            TabControl1.TabPages(5).Controls.Add(txtSerial)
+            TabControl1.TabPages(5).Controls.Add(txtPass)
+        End If
+    End Sub
 End Class

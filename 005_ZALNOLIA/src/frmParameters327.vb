@@ -544,4 +544,188 @@ Partial Public Class frmParameters327
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Rebuilds the tabs from the values loaded by getParameters, each in the order that
+    ''' restoreParameters307 reads it back (the counters page stays empty on this model).
+    ''' </summary>
+    Private Sub initComponents()
+        For j As Integer = 0 To 5
+            TabControl1.TabPages(j).Controls.Clear()
+        Next
+        getParameters()
+        Dim i As Integer
+        Dim values() As Object = {RATIO.Value, getNthBit(OPMODE_2, 2, 3), OVERCURR.Value, EXC_POWER.Value, MAINS_LOW, MAINS_HIGH, GEN_LOW, GEN_HIGH, FR_L_STOP, FR_L_WARN, FR_H_WARN, FR_H_STOP, VOLT_HYST, HOLDOFF, OVL_TIMOUT, FUEL_TIM_OR_OPMODE_5, START_TIM, HEAT_TIM, LINE_TIM, COOL_TIM, GC_TIM, MC_TIM, HORN_TIM,
+            getNthBit(OPMODE_1, 3), getNthBit(OPMODE_1, 4), getNthBit(OPMODE_1, 5), getNthBit(OPMODE_2, 0), SERV_HOURS, SERV_PER, CLK_ADJ, getNthBit(OPMODE_1, 1)}
+        For i = 0 To UBound(values)
+            createTabControl("pgm", programs(i), programTypes(i), 0, 200 + (i \ 25) * 253, i, CStr(values(i)))
+        Next
+
+        ' Weekly schedule: an On and an Off time per day, read back in groups of four combo boxes.
+        For i = 0 To 6
+            createTabControlWorkout("work", (i + 1) & " " & LangBufferHash("strGenOn"), 1, 50, i, WORKOUT(i).LowByte, i)
+            createTabControlWorkout("work", (i + 1) & " " & LangBufferHash("strGenOff"), 1, 275, i, WORKOUT(i).HighByte, i)
+        Next
+
+        Dim titles() As String = Split(LangBufferHash("StrParamIndef"), ",")
+        Dim desc() As String = Split(LangBufferHash("strParamIndefDesc"), ",")
+        Dim lefts() As Integer = {110, 240, 340, 460, 540, 600, 675}
+        For i = 0 To UBound(titles)
+            TabControl1.TabPages(2).Controls.Add(New Label With {.AutoSize = True, .Top = 15, .Left = lefts(i), .Text = titles(i)})
+        Next
+        For i = 0 To 7
+            createTabControlInDef("INDEF", LangBufferHash("Prm_input_description_array_547_" & i), 2, 70, i + 1, INDEF(i), desc(i))
+        Next
+        titles = Split(LangBufferHash("strParamRelayDef"), ",")
+        lefts = {110, 360, 610}
+        For i = 0 To UBound(titles)
+            TabControl1.TabPages(2).Controls.Add(New Label With {.AutoSize = True, .Top = 250, .Left = lefts(i), .Text = titles(i)})
+        Next
+        ' RELDEF1-2, RELDEF3-10 and RELDEF11-18 in three columns from row 12.
+        For i = 0 To 17
+            createTabControlRelDef("RELDEF" & (i + 1), LangBufferHash("Prm_RELAY_CNF_" & i), 2, If(i < 2, 70, If(i < 10, 325, 580)), 12 + If(i < 2, i, (i - 2) Mod 8), RELAY_CNF(i))
+        Next
+
+        ' Sensor tables: resistor/value pairs, oil from 131, coolant from 143.
+        Dim ohm As String = LangBufferHash("Prm_UnitOfMeasurment_ohms")
+        For i = 0 To 5
+            createTabControlSensor("OIL_TBL_", If(i = 0, LangBufferHash("strOilPress"), ""), If(i = 0, LangBufferHash("lblResValue"), ""), "0", ohm, 3, 110, 131 + i, OIL_TBL(i).Resistor)
+            createTabControlSensor("OIL_TBL_1", "", If(i = 0, LangBufferHash("lblOilPress"), ""), If(i = 0, "0", "x0.1"), "bar", 3, 200, 131 + i, OIL_TBL(i).Value)
+        Next
+        For i = 0 To 5
+            createTabControlSensor("TEMP_TBL_", If(i = 0, LangBufferHash("strCoolantTemp"), ""), If(i = 0, LangBufferHash("lblResValue"), ""), "0", ohm, 3, 400, 137 + i, TEMP_TBL(i).Resistor)
+            createTabControlSensor("TEMP_TBL_2", "", If(i = 0, LangBufferHash("lblCoolantTemp"), ""), "0", "°C", 3, 490, 137 + i, TEMP_TBL(i).Value)
+        Next
+        TabControl1.TabPages(3).Controls.Add(New GroupBox With {.Left = 30, .Width = 290, .Height = 180})
+        TabControl1.TabPages(3).Controls.Add(New GroupBox With {.Left = 330, .Width = 290, .Height = 180})
+
+        ' Settings kept only on the PC: rows 5 and 6 are the serial letter and password on a 307m,
+        ' the phone numbers and site id otherwise.
+        values = {ExerStartDay, ExerDuration, getNthBit(OPMODE_2, 1), getNthBit(OPMODE_3, 0, 1), HOURS_RUN}
+        For i = 0 To 4
+            createTabControl("pgm", programsOnlyPC(i), programTypesOnlyPC(i), 5, 200, i, CStr(values(i)))
+        Next
+        values = If(chooseDevice = "307m", New Object() {SerialLetter, PASS.Value}, New Object() {TELNO1, TELNO2, TELNO3, SIID})
+        For i = 0 To UBound(values)
+            createTabControl("pgm", programsOnlyPC(i + 5), programTypesOnlyPC(i + 5), 5, 200, i + 5, CStr(values(i)), 21, If(i = 3, 21, 16))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' An hour box (01 to 24) and a minute box (00 to 50) for one schedule time; value counts
+    ''' 10-minute steps, so 75 shows 12:30.
+    ''' </summary>
+    Private Sub createTabControlWorkout(ByVal controlName As String, ByVal title As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal value As Integer, ByVal day_of_week As Byte)
+        Dim fnt As New Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
+        Dim cmbHour As New ComboBox With {.Name = "cmb" & controlName & Index & "2", .Left = xPosition + 85, .Top = (Index + 1) * 22 + 10, .Font = fnt, .Width = 40, .Enabled = showWeeklySchedule, .DropDownStyle = ComboBoxStyle.DropDownList}
+        Dim cmbMinute As New ComboBox With {.Name = cmbHour.Name, .Left = xPosition + 130, .Top = cmbHour.Top, .Font = fnt, .Width = 40, .Enabled = showWeeklySchedule, .DropDownStyle = ComboBoxStyle.DropDownList}
+        For i As Integer = 1 To 24
+            cmbHour.Items.Add(Format(i, "00"))
+        Next
+        For i As Integer = 0 To 50 Step 10
+            cmbMinute.Items.Add(Format(i, "00"))
+        Next
+        cmbHour.SelectedIndex = value \ 6 - 1
+        cmbMinute.SelectedIndex = value Mod 6
+        Dim days() As String = Split(LangBufferHash("strParamDaysArray"), ",")
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(cmbHour)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(cmbMinute)
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(New Label With {.AutoSize = True, .Text = days(day_of_week), .Left = xPosition, .Top = cmbMinute.Top + 3, .Font = fnt})
+        TabControl1.TabPages(ownerTabIndex).Controls.Add(New Label With {.AutoSize = True, .Text = title, .Left = xPosition - 45, .Top = cmbMinute.Top + 3, .Font = fnt})
+    End Sub
+
+    Private Sub getLimits(ByVal controlName As String, ByVal key As String, ByVal index As Integer, ByVal dataType As String)
+        ' assignLimits splits the entry at the first "_" into hex limits and data type.
+        If controlName = "pgm" Or InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
+            limitsByName.Item(key) = programLimits(index) & "_" & dataType
+        ElseIf controlName = "pass" Then
+            limitsByName.Item(key) = 255 & "_" & dataType
+        End If
+    End Sub
+
+    Private Sub getLimitsOnlyPC(ByVal controlName As String, ByVal key As String, ByVal index As Integer, ByVal dataType As String)
+        If controlName = "pgm" Or InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
+            limitsByNameOnlyPC.Item(key) = programLimitsOnlyPC(index) & "_" & dataType
+        ElseIf controlName = "pass" Then
+            limitsByNameOnlyPC.Item(key) = 255 & "_" & dataType
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Clamps currentValue to the range in limitValue ("hexStartxhexEnd_type"); "0" on bad input.
+    ''' </summary>
+    Private Function assignLimits(ByVal limitValue As String, ByVal currentValue As String) As String
+        If IsNothing(limitValue) Then Return currentValue
+        Dim limStart, limEnd As Integer
+        Dim index As Integer = InStr(limitValue, "_")
+        Try
+            If index > 0 Then
+                Dim limits() As String = Split(limitValue.Substring(0, index - 1), "x")
+                limStart = formatDataValue(CDbl("&H" & limits(0)), limitValue.Substring(index))
+                limEnd = formatDataValue(CDbl("&H" & limits(1)), limitValue.Substring(index))
+            End If
+            If currentValue < limStart Then Return limStart
+            If currentValue > limEnd Then Return limEnd
+            Return currentValue
+        Catch ex As Exception
+            Return 0
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Leave handler of the text boxes: clamps the value to its limits (phone numbers excepted)
+    ''' and marks the parameters modified; txtpgm1 sets the decimal point of txtpgm0, 2 and 3.
+    ''' </summary>
+    Private Sub textChanges(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim tx As TextBox
+        If sender.Text = "" Then sender.Text = 0
+        Try
+            If Not sender.Name.ToString().Contains("TEL") Then
+                If sender.Name.ToString().Contains("PC") Then
+                    sender.Text = assignLimits(limitsByNameOnlyPC(sender.Name), sender.Text)
+                Else
+                    sender.Text = assignLimits(limitsByName(sender.Name), sender.Text)
+                End If
+            End If
+            parameterModified = True
+            If sender.Name.ToString().Contains("calsaat") Then parameterHoursModified = True
+            If sender.Name = "txtpgm1" AndAlso CInt(sender.Text) <= 2 Then
+                For Each n As String In {"txtpgm0", "txtpgm2", "txtpgm3"}
+                    tx = GetControl(Me, n)
+                    tx.Text = FormatNumber(tx.Text.Replace(",", ""), 0)
+                    If CInt(sender.Text) > 0 Then tx.Text = FormatNumber(tx.Text.Insert(CInt(sender.Text), ","), 3 - CInt(sender.Text))
+                Next
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Scales a raw device value by its type: 37 with "x0.1" gives 3.7, 123 with "x50" gives 6150.
+    ''' </summary>
+    Private Function formatDataValue(ByVal data As Integer, ByVal dataType As String) As Double
+        Select Case dataType
+            Case "x2" : Return FormatNumber(2 * data, 1)
+            Case "x10" : Return FormatNumber(10 * data, 1)
+            Case "x50" : Return FormatNumber(50 * data, 1)
+            Case "x0.1" : Return FormatNumber(0.1 * data, 1)
+            Case "x0.2" : Return FormatNumber(0.2 * data, 1)
+            Case "x0.5" : Return FormatNumber(0.5 * data, 1)
+            Case Else : Return FormatNumber(data, 1)
+        End Select
+    End Function
+
+    ''' <summary>
+    ''' The inverse of formatDataValue: 3.7 with "x0.1" goes back to 37.
+    ''' </summary>
+    Private Function formatDataValueReverse(ByVal data As Double, ByVal dataType As String) As Double
+        Select Case dataType
+            Case "x2" : Return FormatNumber(0.5 * data, 1)
+            Case "x10" : Return FormatNumber(0.1 * data, 1)
+            Case "x50" : Return FormatNumber(0.02 * data, 1)
+            Case "x0.1" : Return FormatNumber(10 * data, 1)
+            Case "x0.2" : Return FormatNumber(5 * data, 1)
+            Case "x0.5" : Return FormatNumber(2 * data, 1)
+            Case Else : Return FormatNumber(data, 1)
+        End Select
+    End Function
 End Class

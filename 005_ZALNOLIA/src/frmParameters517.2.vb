@@ -5,10 +5,6 @@ Partial Public Class frmParameters517
 
 #Region "Global Variables"
 
-    Private showFactoryParam As Boolean
-    Private showSensorParam As Boolean
-    Private showOperatingParam As Boolean
-    Private showInputRelayParam As Boolean
 
 #End Region
 

@@ -5,10 +5,6 @@ Partial Public Class frmParameters517
 
 #Disable Warning BC42105 ' Function doesn't return a value on all code paths
 
-    ''' <summary>
-    ''' These flags decide which generated fields are editable.
-    ''' </summary>
-    Dim showWeeklySchedule As Boolean
     '--> Fonction de creation des champs de parametres numeriques
 #Region "Function to generate control parameters"
     'Creation dun controle de type relais pour les tabs

@@ -15,7 +15,6 @@ Partial Public Class frmParameters517
     Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
     Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
 
-    Dim showStringParam As Boolean
 
     ''' <summary>
     ''' Loads a parameter set from a .prm file into the EEPROM buffer for the selected device
@@ -364,7 +363,7 @@ Partial Public Class frmParameters517
         Next
 
         Dim dlgPrint As New PrintDialog
-        dlgPrint.PrinterSettings = New Printing.PrinterSettings
+        dlgPrint.PrinterSettings = New System.Drawing.Printing.PrinterSettings
         If (dlgPrint.ShowDialog(Me) = DialogResult.OK) Then
             ' The text goes to the printer unformatted, so the tab and asterisk layout is all the
             ' formatting the page gets.
