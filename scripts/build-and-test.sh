@@ -6,7 +6,8 @@ export MONO_IOMAP=all
 log=$(mktemp)
 rc=0
 for p in 001_Updater/src/Updater.csproj 002_RainbowTools/src/Rainbow.Tools.csproj \
-         004_RainbowModels/src/Rainbow.Models.csproj 003_RainbowData/src/Rainbow.Data.csproj; do
+         004_RainbowModels/src/Rainbow.Models.csproj 003_RainbowData/src/Rainbow.Data.csproj \
+         005_ZALNOLIA/src/ZALNOLIA.vbproj; do
   dotnet build "$p" -nologo -v q || rc=1
 done
 for t in tests/*/; do
