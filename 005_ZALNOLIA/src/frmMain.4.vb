@@ -378,7 +378,7 @@ Partial Public Class frmMain
                     ' VB array bounds are inclusive, so this allocates howMuch+1 bytes. Only the
                     ' first howMuch are filled and copied.
                     Dim comBuff(howMuch) As Byte
-                    SerialPortOne.Read(comBuff, 0, howMuch)
+                    If howMuch > 0 Then SerialPortOne.Read(comBuff, 0, howMuch)
                     Dim i As Integer = 0
 
                     For i = 0 To (howMuch - 1)
