@@ -31,11 +31,11 @@ Partial Public Class frmMonitor
         'Establece el icono para esta ventana
         Me.Icon = New Icon(Application.StartupPath & "\genseticonNNnn.ico")
         'Establecemos los fondos de las imágenes de los componentes
-        picBox_Gen.BackgroundImage = New Bitmap(Application.StartupPath & "\genset.png")
+        picBox_Gen.BackgroundImage = New Bitmap(Application.StartupPath & "/genset.png")
         picBox_Gen.BackgroundImageLayout = ImageLayout.Stretch
-        picBox_Load.BackgroundImage = New Bitmap(Application.StartupPath & "\load.png")
+        picBox_Load.BackgroundImage = New Bitmap(Application.StartupPath & "/load.png")
         picBox_Load.BackgroundImageLayout = ImageLayout.Stretch
-        picBox_Mains.BackgroundImage = New Bitmap(Application.StartupPath & "\mains.png")
+        picBox_Mains.BackgroundImage = New Bitmap(Application.StartupPath & "/mains.png")
         picBox_Mains.BackgroundImageLayout = ImageLayout.Stretch
 
         ' Test is hidden and the three remaining buttons are packed at 80 pixel steps starting
@@ -97,13 +97,13 @@ Partial Public Class frmMonitor
         End If
 
         ' Button images are set after the layout, so position changes do not affect them.
-        picTest.BackgroundImage = New Bitmap(Application.StartupPath & "\test-Y2.png")
+        picTest.BackgroundImage = New Bitmap(Application.StartupPath & "/test-Y2.png")
         picTest.BackgroundImageLayout = ImageLayout.Stretch
-        picStop.BackgroundImage = New Bitmap(Application.StartupPath & "\stop-Y2.png")
+        picStop.BackgroundImage = New Bitmap(Application.StartupPath & "/stop-Y2.png")
         picStop.BackgroundImageLayout = ImageLayout.Stretch
-        picAuto.BackgroundImage = New Bitmap(Application.StartupPath & "\auto-Y2.png")
+        picAuto.BackgroundImage = New Bitmap(Application.StartupPath & "/auto-Y2.png")
         picAuto.BackgroundImageLayout = ImageLayout.Stretch
-        picRun.BackgroundImage = New Bitmap(Application.StartupPath & "\run-Y2.png")
+        picRun.BackgroundImage = New Bitmap(Application.StartupPath & "/run-Y2.png")
         picRun.BackgroundImageLayout = ImageLayout.Stretch
 
         'mean time:

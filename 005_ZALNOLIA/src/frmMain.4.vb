@@ -59,15 +59,15 @@ Partial Public Class frmMain
 
         Icon = New System.Drawing.Icon(Application.StartupPath + "\genseticonNNnn.ico")
 
-        btnConnect.BackgroundImage = New Bitmap(Application.StartupPath + "\connect_50.png")
+        btnConnect.BackgroundImage = New Bitmap(Application.StartupPath + "/connect_50.png")
         btnConnect.BackgroundImageLayout = ImageLayout.Center
-        btnDisconnect.BackgroundImage = New Bitmap(Application.StartupPath + "\disconnect grey_50.png")
+        btnDisconnect.BackgroundImage = New Bitmap(Application.StartupPath + "/disconnect grey_50.png")
         btnDisconnect.BackgroundImageLayout = ImageLayout.Center
 
-        btnProgramSettings.BackgroundImage = New Bitmap(Application.StartupPath + "\configuration-settings_35.png")
+        btnProgramSettings.BackgroundImage = New Bitmap(Application.StartupPath + "/configuration-settings_35.png")
         btnProgramSettings.BackgroundImageLayout = ImageLayout.Center
 
-        btnStartSoftware.BackgroundImage = New Bitmap(Application.StartupPath + "\monitoring_50.png")
+        btnStartSoftware.BackgroundImage = New Bitmap(Application.StartupPath + "/monitoring_50.png")
 
         TextBox1.Text = LangBufferHash.Item("frmMain_TextBox1")
         If OSChooseDevice = "379" Then

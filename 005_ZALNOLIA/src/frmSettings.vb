@@ -48,8 +48,8 @@ Public Class frmSettings
     Private Sub frmSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call Load_Language_Data()
         Me.Icon = New Icon(Application.StartupPath + "\genseticonNNnn.ico")
-        Me.cmdSave.BackgroundImage = New Bitmap(Application.StartupPath + "\save_40.png")
-        Me.cmdClose.BackgroundImage = New Bitmap(Application.StartupPath + "\close_50.png")
+        Me.cmdSave.BackgroundImage = New Bitmap(Application.StartupPath + "/save_40.png")
+        Me.cmdClose.BackgroundImage = New Bitmap(Application.StartupPath + "/close_50.png")
         ' Once settings have been saved, the language can no longer be changed here.
         If isSettingOK Then
             Me.cmbLanguages.Enabled = False

@@ -564,11 +564,11 @@ Partial Module modFunctions
                             ' The image files must be in the application's startup folder. The
                             ' Bitmap constructor throws when a file is missing, and that ends the
                             ' pass through the Catch.
-                            picTest.BackgroundImage = New Bitmap(Application.StartupPath & "\test-Y.png")
+                            picTest.BackgroundImage = New Bitmap(Application.StartupPath & "/test-Y.png")
                             picTest.BackgroundImageLayout = ImageLayout.Stretch
 
                         Else
-                            picTest.BackgroundImage = New Bitmap(Application.StartupPath & "\test-Y2.png")
+                            picTest.BackgroundImage = New Bitmap(Application.StartupPath & "/test-Y2.png")
                             picTest.BackgroundImageLayout = ImageLayout.Stretch
                         End If
 
@@ -578,11 +578,11 @@ Partial Module modFunctions
                     If ctl.Name = "picRun" Then
                         picTest = GetControl(frmCtl, ctl.Name)
                         If IsLedBtnPush(steadyString2, OSChooseDevice, 1) Then
-                            picTest.BackgroundImage = New Bitmap(Application.StartupPath & "\run-Y.png")
+                            picTest.BackgroundImage = New Bitmap(Application.StartupPath & "/run-Y.png")
                             picTest.BackgroundImageLayout = ImageLayout.Stretch
 
                         Else
-                            picTest.BackgroundImage = New Bitmap(Application.StartupPath & "\run-Y2.png")
+                            picTest.BackgroundImage = New Bitmap(Application.StartupPath & "/run-Y2.png")
                             picTest.BackgroundImageLayout = ImageLayout.Stretch
                         End If
 
@@ -591,11 +591,11 @@ Partial Module modFunctions
                     If ctl.Name = "picAuto" Then
                         picTest = GetControl(frmCtl, ctl.Name)
                         If IsLedBtnPush(steadyString2, OSChooseDevice, 2) Then
-                            picTest.BackgroundImage = New Bitmap(Application.StartupPath & "\auto-Y.png")
+                            picTest.BackgroundImage = New Bitmap(Application.StartupPath & "/auto-Y.png")
                             picTest.BackgroundImageLayout = ImageLayout.Stretch
 
                         Else
-                            picTest.BackgroundImage = New Bitmap(Application.StartupPath & "\auto-Y2.png")
+                            picTest.BackgroundImage = New Bitmap(Application.StartupPath & "/auto-Y2.png")
                             picTest.BackgroundImageLayout = ImageLayout.Stretch
                         End If
 
@@ -605,11 +605,11 @@ Partial Module modFunctions
                     If ctl.Name = "picStop" Then
                         picTest = GetControl(frmCtl, ctl.Name)
                         If IsLedBtnPush(steadyString2, OSChooseDevice, 3) Then
-                            picTest.BackgroundImage = New Bitmap(Application.StartupPath & "\stop-Y.png")
+                            picTest.BackgroundImage = New Bitmap(Application.StartupPath & "/stop-Y.png")
                             picTest.BackgroundImageLayout = ImageLayout.Stretch
 
                         Else
-                            picTest.BackgroundImage = New Bitmap(Application.StartupPath & "\stop-Y2.png")
+                            picTest.BackgroundImage = New Bitmap(Application.StartupPath & "/stop-Y2.png")
                             picTest.BackgroundImageLayout = ImageLayout.Stretch
                         End If
 
@@ -730,10 +730,10 @@ Partial Module modFunctions
 
                             Case "1"
 
-                                picTest.BackgroundImage = New Bitmap(Application.StartupPath & "\test-Y.png")
+                                picTest.BackgroundImage = New Bitmap(Application.StartupPath & "/test-Y.png")
                                 picTest.BackgroundImageLayout = ImageLayout.Stretch
                             Case "0"
-                                picTest.BackgroundImage = New Bitmap(Application.StartupPath & "\test-Y2.png")
+                                picTest.BackgroundImage = New Bitmap(Application.StartupPath & "/test-Y2.png")
                                 picTest.BackgroundImageLayout = ImageLayout.Stretch
 
 
@@ -746,10 +746,10 @@ Partial Module modFunctions
                         Select Case ledRun
                             Case "1"
 
-                                picTest.BackgroundImage = New Bitmap(Application.StartupPath & "\run-Y.png")
+                                picTest.BackgroundImage = New Bitmap(Application.StartupPath & "/run-Y.png")
                                 picTest.BackgroundImageLayout = ImageLayout.Stretch
                             Case "0"
-                                picTest.BackgroundImage = New Bitmap(Application.StartupPath & "\run-Y2.png")
+                                picTest.BackgroundImage = New Bitmap(Application.StartupPath & "/run-Y2.png")
                                 picTest.BackgroundImageLayout = ImageLayout.Stretch
 
                         End Select
@@ -760,11 +760,11 @@ Partial Module modFunctions
                         Select Case ledAuto
                             Case "1"
 
-                                picTest.BackgroundImage = New Bitmap(Application.StartupPath & "\auto-Y.png")
+                                picTest.BackgroundImage = New Bitmap(Application.StartupPath & "/auto-Y.png")
                                 picTest.BackgroundImageLayout = ImageLayout.Stretch
                             Case "0"
 
-                                picTest.BackgroundImage = New Bitmap(Application.StartupPath & "\auto-Y2.png")
+                                picTest.BackgroundImage = New Bitmap(Application.StartupPath & "/auto-Y2.png")
                                 picTest.BackgroundImageLayout = ImageLayout.Stretch
 
                         End Select
@@ -777,11 +777,11 @@ Partial Module modFunctions
                         Select Case ledStop
                             Case "1"
 
-                                picTest.BackgroundImage = New Bitmap(Application.StartupPath & "\stop-Y.png")
+                                picTest.BackgroundImage = New Bitmap(Application.StartupPath & "/stop-Y.png")
                                 picTest.BackgroundImageLayout = ImageLayout.Stretch
                             Case "0"
 
-                                picTest.BackgroundImage = New Bitmap(Application.StartupPath & "\stop-Y2.png")
+                                picTest.BackgroundImage = New Bitmap(Application.StartupPath & "/stop-Y2.png")
                                 picTest.BackgroundImageLayout = ImageLayout.Stretch
 
                         End Select
