@@ -10,10 +10,18 @@ for p in 001_Updater/src/Updater.csproj 002_RainbowTools/src/Rainbow.Tools.cspro
          005_ZALNOLIA/src/ZALNOLIA.vbproj; do
   dotnet build "$p" -nologo -v q || rc=1
 done
-for t in tests/*/; do
-  ls "$t"*.??proj >/dev/null 2>&1 || continue
-  dotnet test "$t" 2>&1 | tee -a "$log" || rc=1
-done
-awk '/(Passed|Failed)! +- +Failed:/ { gsub(",",""); f+=$4; p+=$6 } END { printf "%d passed, %d failed\n", p, f }' "$log"
+dotnet test tests/Rainbow.Tests 2>&1 | tee -a "$log" || rc=1
+# ZALNOLIA reads its files from the folder of the process's exe: its tests run in xunit's console runner
+# beside them, on a display, against the device stand-in over its pty (LD_PRELOAD: stubs/device/ptyshim.c).
+if dotnet build tests/ZALNOLIA.Tests -nologo -v q && bash stubs/device/start.sh >/dev/null; then
+  [ -n "$DISPLAY" ] || { pgrep -f "Xvfb :99" >/dev/null || { Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 & sleep 1; }; export DISPLAY=:99; }
+  ( cd tests/ZALNOLIA.Tests/bin/Debug/net48 && LD_PRELOAD=$PWD/../../../../../stubs/device/bin/ptyshim.so \
+    mono xunit.console.exe ZALNOLIA.Tests.dll -noappdomain ) 2>&1 | tee -a "$log" || rc=1
+else
+  rc=1
+fi
+awk '/(Passed|Failed)! +- +Failed:/ { gsub(",",""); f+=$4; p+=$6 }
+     /Total: [0-9]+, Errors:/ { gsub(",",""); for (i=1;i<=NF;i++) { if ($i=="Total:") t=$(i+1); if ($i=="Errors:") e=$(i+1); if ($i=="Failed:") x=$(i+1); if ($i=="Skipped:") s=$(i+1) } p+=t-e-x-s; f+=e+x }
+     END { printf "%d passed, %d failed\n", p, f }' "$log"
 rm -f "$log"
 exit $rc
