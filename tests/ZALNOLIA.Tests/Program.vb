@@ -3,7 +3,8 @@ Imports System.Net.Sockets
 ''' <summary>Starts the program as Sub main joins it, against the device stand-in of stubs/device.</summary>
 Public Module Program
     Public ReadOnly Root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", ".."))
-    Public Const Tty As String = "/dev/ttyUSB9"
+    Public ReadOnly Tty As String = If(Environment.GetEnvironmentVariable("DEVICE_TTY"), "/dev/ttyUSB9")
+    Private ReadOnly CtlPort As Integer = CInt(If(Environment.GetEnvironmentVariable("DEVICE_CTL"), "7010"))
 
     ''' <summary>(Re)starts the stand-in for a model of the settings tree.</summary>
     Public Sub StartDevice(model As String, Optional extraEnv As String = "")
@@ -20,7 +21,7 @@ Public Module Program
 
     ''' <summary>One line to the stand-in's control port, its one-line answer back.</summary>
     Public Function Ctl(command As String) As String
-        Using c As New TcpClient("127.0.0.1", 7010), s = c.GetStream(), r As New StreamReader(s), w As New StreamWriter(s)
+        Using c As New TcpClient("127.0.0.1", CtlPort), s = c.GetStream(), r As New StreamReader(s), w As New StreamWriter(s)
             w.WriteLine(command)
             w.Flush()
             Return r.ReadLine()
