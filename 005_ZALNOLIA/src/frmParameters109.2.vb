@@ -1822,7 +1822,7 @@ Partial Public Class frmParameters109
         End Select
         Return FormatNumber(tmpMultipler * data, 1)
     End Function
-    Private Function formatDataValueReverse(ByVal data As Double, ByVal dataType As String) As Double
+    Private Function formatDataValueReverse(ByVal data As String, ByVal dataType As String) As Double
         Dim tmpMultipler As Double = 1
         Select Case dataType
             Case "0"
@@ -1842,7 +1842,7 @@ Partial Public Class frmParameters109
             Case Else
                 tmpMultipler = 1
         End Select
-        Return FormatNumber(tmpMultipler * data, 1)
+        Return FormatNumber(tmpMultipler * CDbl(data.Replace(".", ",")), 1)
     End Function
     Private Function assignLimits(ByVal limitValue As String, ByVal currentValue As String) As String
         Dim firstLimit As Integer
