@@ -15,6 +15,7 @@ Partial Public Class frmParameters119
 
     Private Sub MenuItem2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MenuItem2.Click
         DownloadFail = False
+        downloadFlag = False
         miSavingToDevice.Enabled = False
         TabControl1.SelectedTab = TabControl1.TabPages(0)
         MenuItem2.Enabled = False
