@@ -491,7 +491,7 @@ Partial Public Class frmParameters329
             .BringToFront()
         End With
         If (lblUnit.Text = "bar" Or lblUnit.Text = "V") Then
-            TxtBox.Text = FormatNumber(TxtBox.Text, 1).Replace(",", ".")
+            TxtBox.Text = FormatNumber(TxtBox.Text, 1)
         End If
         TabControl1.TabPages(ownerTabIndex).Controls.Add(TxtBox)
         TabControl1.TabPages(ownerTabIndex).Controls.Add(lblTitle)
