@@ -30,6 +30,21 @@ Public Module Program
 
     ''' <summary>The settings window saved with this model and the stand-in's port, then the main window shown.</summary>
     Public Function OpenMainWindow(model As String, Optional choose As Action(Of frmSettings) = Nothing) As frmMain
+        If mainForm IsNot Nothing AndAlso mainForm.Visible Then
+            ' The window of an earlier test is closed as its user closes it, and a hidden one stands
+            ' in its place for the settings window, as at the program's start.
+            ' Its timers are stopped first, as the end of the program stops them, so that none
+            ' of them writes to its log once it is closed.
+            If mainForm.SerialPortOne.IsOpen Then mainForm.btnDisconnect.PerformClick()
+            For Each field In GetType(frmMain).GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public)
+                Dim timer = field.GetValue(mainForm)
+                If TypeOf timer Is Timer Then CType(timer, Timer).Stop()
+                If TypeOf timer Is Timers.Timer Then CType(timer, Timers.Timer).Stop()
+            Next
+            Pump(300)
+            mainForm.Close()
+            mainForm = New frmMain()
+        End If
         mainSettings = New frmSettings()
         mainSettings.Show()
         Pump(200)
