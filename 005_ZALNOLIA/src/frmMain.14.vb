@@ -183,6 +183,10 @@ Partial Public Class frmMain
 
     End Sub
 
+    Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
+        tmpFrmDeviceLangManager.ShowDialog()
+    End Sub
+
     Sub downloadParam()
         ' Parameters are downloaded only while a device is marked as connected. The flag is set
         ' before the download starts.
