@@ -743,7 +743,7 @@ saveToFile_ERROR:
         Me.Close()
     End Sub
 
-    Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
         WindowState = FormWindowState.Normal
     End Sub
 

@@ -176,7 +176,7 @@ Partial Public Class frmMain
     Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         If Me.WindowState = FormWindowState.Minimized Then
             Me.ShowInTaskbar = True
-            Me.NotifyIcon1.ContextMenu = Nothing
+            Me.NotifyIcon1.ContextMenu = MenuItem3.GetContextMenu()
         Else
             Me.ShowInTaskbar = True
             Me.NotifyIcon1.ContextMenu = Nothing

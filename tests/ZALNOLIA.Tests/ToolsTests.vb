@@ -21,7 +21,7 @@ Public Class ToolsTests
         Every(Function()
                   Dim m = Top()
                   If Not m.GetType().Name = "MessageBoxForm" Then Return False
-                  said.Add(m.Controls.OfType(Of Label)().Select(Function(l) l.Text).FirstOrDefault() & "")
+                  said.Add(m.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(m))
                   m.Controls.OfType(Of Button)().First().PerformClick()
                   Return True
               End Function)
@@ -66,5 +66,66 @@ Public Class ToolsTests
         Finally
             File.WriteAllText(xml, saved)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Minimized as a window manager does it (Xvfb has none): _NET_WM_STATE_HIDDEN, which Mono reads as Minimized.
+    ''' Nothing here undoes it, so the state the program asks for is read from the form's own field.
+    ''' </summary>
+    <Fact>
+    Public Sub TheTrayMenuRestoresTheMinimizedWindow()
+        Ui.Run(Sub()
+                   StartDevice("547")
+                   Dim main = OpenMainWindow("547")
+                   Process.Start("xprop", "-name """ & main.Text & """ -f _NET_WM_STATE 32a -set _NET_WM_STATE _NET_WM_STATE_HIDDEN").WaitForExit()
+                   Pump(300)
+                   Assert.Equal(FormWindowState.Minimized, main.WindowState)
+                   Assert.True(main.NotifyIcon1.Visible)
+                   main.NotifyIcon1.ContextMenu.MenuItems(0).PerformClick()
+                   Assert.Equal(FormWindowState.Normal, GetType(Form).GetField("window_state", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(main))
+                   main.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ClosingTheMainWindowIsRefusedWhileThePortIsOpen()
+        Ui.Run(Sub()
+                   StartDevice("547")
+                   Dim main = OpenMainWindow("547"), said As New List(Of String)
+                   main.btnConnect.PerformClick()
+                   AnswerMessage(said)
+                   main.Close()
+                   Assert.Equal({LangBufferHash("strMustDisconnect")}, said)
+                   Assert.True(main.Visible)
+                   main.SerialPortOne.Close()
+                   main.Close()
+                   Assert.True(main.IsDisposed)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ProgramSettingsSaveTheNewModelAndPortAndTheMainWindowWorksWithThem()
+        Ui.Run(Sub()
+                   StartDevice("547")
+                   Dim main = OpenMainWindow("509-J", Sub(s) s.chkAudibleWarning.Checked = True)
+                   Every(Function()
+                             Dim s = TryCast(Top(), frmSettings)
+                             If s Is Nothing Then Return False
+                             s.tvDeviceList.SelectedNode = s.tvDeviceList.Nodes.Cast(Of TreeNode)().SelectMany(Function(g) g.Nodes.Cast(Of TreeNode)()).First(Function(n) n.Text = "547")
+                             s.cmbComPort.SelectedIndex = s.cmbComPort.FindStringExact(Tty)
+                             s.cmbGSMport.SelectedIndex = 0
+                             s.chkAudibleWarning.Checked = False
+                             s.cmdSave.PerformClick()
+                             Return True
+                         End Function)
+                   main.btnProgramSettings.PerformClick()
+                   Assert.Equal("False", New IniFile(Application.StartupPath & "\settings.ini").GetString("Settings", "audible", ""))
+                   Assert.Equal("547", chooseDevice)
+                   Assert.False(main.Button2.Enabled)
+                   main.btnConnect.PerformClick()
+                   Assert.True(isDeviceConnected)
+                   Assert.Equal(9600, main.SerialPortOne.BaudRate)
+                   Release(main)
+               End Sub)
     End Sub
 End Class
