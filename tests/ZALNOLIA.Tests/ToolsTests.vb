@@ -128,4 +128,79 @@ Public Class ToolsTests
                    Release(main)
                End Sub)
     End Sub
+
+    ''' <summary>Once a file dialog is on top: path as its file name, then Save/Open.</summary>
+    Private Shared Sub AnswerFileDialog(path As String)
+        Every(Function()
+                  Dim d = Top()
+                  If Not d.Text.StartsWith("Save") And Not d.Text.StartsWith("Open") Then Return False
+                  d.Controls.OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox)).Last().Text = path
+                  d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" Or b.Text = "Open").PerformClick()
+                  Return True
+              End Function)
+    End Sub
+
+    Private Shared Function Hex(b As IEnumerable(Of Byte)) As String
+        Return String.Join(" ", b.Select(Function(x) x.ToString("X2")))
+    End Function
+
+    ''' <summary>The device language manager of a connected 509-J: manager runs inside Button2's modal loop.</summary>
+    Private Shared Sub WithLanguageManager(work As Action(Of frmDeviceLanguageManager))
+        Ui.Run(Sub()
+                   Dim main = OpenMainWindow("509-J")
+                   main.btnConnect.PerformClick()
+                   Every(Function()
+                             Dim m = TryCast(Top(), frmDeviceLanguageManager)
+                             If m Is Nothing Then Return False
+                             work(m)
+                             m.Close()
+                             Return True
+                         End Function)
+                   main.Button2.PerformClick()
+                   Release(main)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LanguageManagerReadsTheWholeDeviceTableAndSavesItToALngFile()
+        StartDevice("509-J")
+        Ctl("lpoke 100 41 42 43")
+        Dim lng = Path.Combine(Path.GetTempPath(), "w-read.lng")
+        File.Delete(lng)
+        WithLanguageManager(Sub(m)
+                                m.btnDownloadAll.PerformClick()
+                                AnswerFileDialog(lng)
+                                m.btnSaveToFile.PerformClick()
+                            End Sub)
+        Dim b = File.ReadAllBytes(lng)
+        Assert.Equal(32768, b.Length)
+        Assert.Equal(Ctl("lpeek 0 200"), Hex(b.Take(200)))
+        Assert.Equal(Ctl("lpeek 32704 64"), Hex(b.Skip(32704)))
+    End Sub
+
+    <Fact>
+    Public Sub LanguageManagerOpensALngFileAndWritesItOnlyToADeviceWithTheSameId()
+        StartDevice("509-J")
+        Dim id = Ctl("lpeek 32704 64").Split(" "c).Select(Function(x) Convert.ToByte(x, 16)).ToArray()
+        Dim lng = Path.Combine(Path.GetTempPath(), "w-write.lng"), table(32767) As Byte
+        Text.Encoding.ASCII.GetBytes("NEW TEXT").CopyTo(table, 0)
+        File.WriteAllBytes(lng, table)
+        Dim said As New List(Of String)
+        WithLanguageManager(Sub(m)
+                                AnswerFileDialog(lng)
+                                m.btnOpenFromFile.PerformClick()
+                                Assert.Equal(512, m.tmpDeviceLangBuffer.DataPack.Count)
+                                Assert.Equal("NEW TEXT", Text.Encoding.ASCII.GetString(LangugaeManagment.DeviceLangBuffer.FirstLangBlock(0).LangBlockData, 0, 8))
+                                AnswerFileDialog(lng)
+                                AnswerMessage(said)
+                                m.btnSaveToDevice.PerformClick()
+                                id.CopyTo(table, 32704)
+                                File.WriteAllBytes(lng & "2", table)
+                                AnswerFileDialog(lng & "2")
+                                m.btnSaveToDevice.PerformClick()
+                            End Sub)
+        Assert.Equal({LangBufferHash("frm_LangEdit_packageNotSame")}, said)
+        Assert.Equal(Hex(table.Take(64)), Ctl("lpeek 0 64"))
+        Assert.Equal(Hex(table.Skip(32640)), Ctl("lpeek 32640 128"))
+    End Sub
 End Class
