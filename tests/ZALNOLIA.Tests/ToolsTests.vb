@@ -27,9 +27,10 @@ Public Class ToolsTests
               End Function)
     End Sub
 
-    ''' <summary>Port closed (the test's own cleanup) and the main window closed.</summary>
+    ''' <summary>The test's own cleanup in place of Disconnect (its list box logging fails under Mono): port closed, flag reset, window closed.</summary>
     Private Shared Sub Release(main As frmMain)
         main.SerialPortOne.Close()
+        isDeviceConnected = False
         main.Close()
     End Sub
 
@@ -77,6 +78,8 @@ Public Class ToolsTests
         Ui.Run(Sub()
                    StartDevice("547")
                    Dim main = OpenMainWindow("547")
+                   main.Text &= " (tray test)"
+                   Pump(200)
                    Process.Start("xprop", "-name """ & main.Text & """ -f _NET_WM_STATE 32a -set _NET_WM_STATE _NET_WM_STATE_HIDDEN").WaitForExit()
                    Pump(300)
                    Assert.Equal(FormWindowState.Minimized, main.WindowState)
