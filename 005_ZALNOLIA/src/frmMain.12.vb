@@ -141,7 +141,7 @@ Partial Public Class frmMain
     Private Sub getGaugeControls()
         Dim gaugeDS As New DataSet()
 
-        If IO.File.Exists(Application.StartupPath & "\settings.xml") = True Then
+        If IO.File.Exists(Application.StartupPath & "\settings.ini") = True Then
             Dim ini As New IniFile(Application.StartupPath & "\settings.ini")
             Dim try_cnt As Integer
             For try_cnt = 0 To 5
@@ -165,9 +165,9 @@ Partial Public Class frmMain
             ' Display values Using a for each Loop
             If gaugeDRRr.Length >= 1 Then
                 For Each gaugeDRR As DataRow In gaugeDRRr
-                    gaugeControls.Item(gaugeDRR.Item("variable")) = ini.GetString("Settings", "name", "")
-                    gaugeNames.Item(gaugeDRR.Item("name")) = ini.GetString("Settings", "text" & reg_language, "")
-                    gaugeUnits.Item(gaugeDRR.Item("name")) = ini.GetString("Settings", "unitofmeasure", "")
+                    gaugeControls.Item(gaugeDRR.Item("variable")) = gaugeDRR.Item("name")
+                    gaugeNames.Item(gaugeDRR.Item("name")) = gaugeDRR.Item("text" & reg_language)
+                    gaugeUnits.Item(gaugeDRR.Item("name")) = gaugeDRR.Item("unitofmeasure")
                 Next
             End If
         End If

@@ -616,8 +616,12 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         downloadCalib()
+    End Sub
+
+    Private Sub chkMute_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMute.CheckStateChanged
+        chkMuteChecked = chkMute.Checked
     End Sub
 
 

@@ -417,10 +417,10 @@ Partial Module modFunctions
                     Next
                 End If
 
-                If ctl.Name.ToString = "gbx_EarthCurrent" Then
+                If ctl.Name.ToString = "gbx_EartCurrent" Then
                     GroupBox1 = GetControl(frmCtl, ctl.Name)
                     For Each ctlTG As Control In GroupBox1.Controls
-                        If ctlTG.Name.ToString = "EarthCurrent" Then
+                        If ctlTG.Name.ToString = "EartCurrent" Then
                             ctlTestGauge1 = GetControl(GroupBox1, ctlTG.Name)
                             ctlTestGauge1.Value = gaugeValues.Item("earthCurrent")
                             ctlTestGauge1 = Nothing
