@@ -1,4 +1,5 @@
 Imports System.IO.Ports
+Imports System.Drawing
 
 ''' <summary>The device jobs of the main window and the monitor window, against the device stand-in.</summary>
 Public Class DeviceTests
@@ -19,9 +20,9 @@ Public Class DeviceTests
         AddHandler t.Tick, Sub()
                                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToArray()
                                    Dim all = Descendants(f)
-                                   Dim box = all.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.Name = "fileNameComboBox")
+                                   Dim box = all.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
                                    If box IsNot Nothing Then box.Text = file : reply = DialogResult.OK
-                                   Dim b = all.OfType(Of Button)().FirstOrDefault(Function(x) x.DialogResult = reply OrElse (box IsNot Nothing AndAlso x.Name = "openSaveButton"))
+                                   Dim b = all.OfType(Of Button)().FirstOrDefault(Function(x) x.DialogResult = reply OrElse (box IsNot Nothing AndAlso x.Text = "Save"))
                                    If b IsNot Nothing Then b.PerformClick() Else f.Close()
                                Next
                            End Sub
@@ -76,7 +77,156 @@ Public Class DeviceTests
                    t.Stop()
                    Assert.False(main.SerialPortOne.IsOpen)
                    Assert.True(main.btnConnect.Enabled)
-                   main.Close()
+                   Done(main)
+               End Sub)
+    End Sub
+
+    ' Disconnects (its status line shows a message box here) and drops the main window without its closing question.
+    Private Sub Done(main As frmMain)
+        Dim t = Answer(DialogResult.OK)
+        If main.SerialPortOne.IsOpen Then main.btnDisconnect.PerformClick()
+        main.Dispose()
+        t.Stop()
+    End Sub
+
+    ''' <summary>Raises a control's own mouse or click event, as the user's mouse would.</summary>
+    Private Sub Raise(c As Control, onEvent As String, Optional x As Integer = 0, Optional y As Integer = 0)
+        Dim e As EventArgs = If(onEvent = "OnClick", EventArgs.Empty, New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+        GetType(Control).GetMethod(onEvent, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {e})
+    End Sub
+
+    ''' <summary>Whether the stand-in received a frame with this command code for this part (hex).</summary>
+    Private Function Received(code As String, part As String) As Boolean
+        Return Ctl("rx 200").Split("|"c).Select(Function(f) f.Trim().Split(" "c)).Any(Function(f) f.Length > 3 AndAlso f(0) = "AA" AndAlso f(2) = code AndAlso f(3) = part)
+    End Function
+
+    <Fact>
+    Public Sub MonitorGaugesAndPicturesFollowLiveValuesPicturesSetTheModeAndTheReportIsWritten()
+        Ui.Run(Sub()
+                   StartDevice("509-J")
+                   Ctl("mode TEST")
+                   Dim main = Connect()
+                   Dim mon = Monitor(main)
+                   Assert.Equal(231.0F, mon.GVPU.Value)
+                   Assert.Equal(CSng(gaugeValues("earthCurrent")), mon.EartCurrent.Value)
+                   Assert.NotEqual(0.0F, mon.EartCurrent.Value)
+                   Dim lit = New Bitmap(Application.StartupPath & "/test-Y.png").GetPixel(1, 1)
+                   Assert.Equal(lit, CType(mon.picTest.BackgroundImage, Bitmap).GetPixel(1, 1))
+                   Assert.NotEqual(lit, CType(mon.picAuto.BackgroundImage, Bitmap).GetPixel(1, 1))
+                   Dim left = mon.GVPU.Parent.Left
+                   Raise(mon.GVPU, "OnMouseDown", 5, 5) : Raise(mon.GVPU, "OnMouseMove", 55, 5) : Raise(mon.GVPU, "OnMouseUp", 55, 5)
+                   Assert.Equal(left, mon.GVPU.Parent.Left)
+                   For Each pm In {(CType(mon.picStop, Control), "OFF"), (mon.picRun, "LOADTEST"), (mon.picAuto, "AUTO"), (mon.picTest, "TEST")}
+                       Raise(pm.Item1, "OnClick")
+                       Pump(600)
+                       Assert.Equal(pm.Item2, Ctl("mode"))
+                   Next
+                   Dim report = Path.Combine(Path.GetTempPath(), "w8-gauges.xls")
+                   File.Delete(report)
+                   Dim t = Answer(DialogResult.OK, report)
+                   mon.btnGaugeReport.PerformClick()
+                   t.Stop()
+                   Assert.Contains(vbTab & "231" & vbTab & "V", File.ReadAllText(report))
+                   mon.Close()
+                   Done(main)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub GaugesDraggedInDesignModeAreSavedToTheGaugeTableOnClose()
+        Ui.Run(Sub()
+                   StartDevice("509-J")
+                   Dim xml = Path.Combine(Application.StartupPath, "J33Y01A.xml")
+                   Dim kept = File.ReadAllText(xml)
+                   Try
+                       Dim main = OpenMainWindow("509-J")
+                       Dim mon = Monitor(main, main.btGaugePositioning)
+                       Dim grp = mon.GVPU.Parent, left = grp.Left, top = grp.Top
+                       Raise(mon.GVPU, "OnMouseDown", 5, 5) : Raise(mon.GVPU, "OnMouseMove", 45, 25) : Raise(mon.GVPU, "OnMouseUp", 45, 25)
+                       Assert.Equal(left + 40, grp.Left)
+                       Assert.Equal(top + 20, grp.Top)
+                       Dim t = Answer(DialogResult.Yes)
+                       mon.Close()
+                       t.Stop()
+                       Dim ds As New DataSet()
+                       ds.ReadXml(xml)
+                       Dim row = ds.Tables(0).Select("name='GVPU'")(0)
+                       Assert.Equal(grp.Left - mon.AutoScrollPosition.X, CInt(row("left")))
+                       Assert.Equal(grp.Top - mon.AutoScrollPosition.Y, CInt(row("top")))
+                       Done(main)
+                   Finally
+                       File.WriteAllText(xml, kept)
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WithCheckBox1TheMonitorReadsParametersAndCountersFirst()
+        Ui.Run(Sub()
+                   StartDevice("509-J")
+                   Dim main = Connect()
+                   main.CheckBox1.Checked = True
+                   Dim mon = Monitor(main)
+                   Pump(1500)
+                   Assert.True(Received("12", "00"))
+                   Assert.True(Received("12", "17"))
+                   Assert.True(Received("12", "1E"))
+                   mon.Close()
+                   Done(main)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DeviceClockIsSetBySaveRtcAndByTheAutoAdjust()
+        Ui.Run(Sub()
+                   StartDevice("509-J")
+                   SetDeviceClockTo2001()
+                   Dim main = Connect(autoAdjust:=True)
+                   main.saveRTC()
+                   Pump(1000)
+                   Assert.StartsWith(Now.ToString("yyyy-MM-dd HH"), Ctl("clock"))
+                   Dim t = Answer(DialogResult.OK)
+                   main.btnDisconnect.PerformClick()
+                   t.Stop()
+                   SetDeviceClockTo2001()
+                   main.btnConnect.PerformClick()
+                   Pump(1000)
+                   Dim mon = Monitor(main)
+                   main.timeCounter = 290
+                   Pump(2000)
+                   Assert.StartsWith(Now.ToString("yyyy-MM-dd HH"), Ctl("clock"))
+                   mon.Close()
+                   Done(main)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Button1DownloadsTheCalibrationParts()
+        Ui.Run(Sub()
+                   StartDevice("509-J")
+                   Dim main = Connect()
+                   main.Button1.Visible = True
+                   main.Button1.PerformClick()
+                   Pump(500)
+                   For Each part In {"00", "01", "02", "03", "04"}
+                       Assert.True(Received("12", part), part)
+                   Next
+                   Done(main)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TrendLogAppendsTheGaugeValuesToTheReportEvery30Seconds()
+        Ui.Run(Sub()
+                   StartDevice("509-J")
+                   Dim main = Connect()
+                   Assert.Equal(30000.0, main.tmrLogXML.Interval)
+                   Dim before = File.ReadAllText("reports\report.txt")
+                   main.tmrLogXML.Interval = 300
+                   Pump(1000)
+                   Dim added = File.ReadAllText("reports\report.txt").Substring(before.Length)
+                   Assert.Matches("(?m)^NWVPR\|230\|" & Now.ToString("yyyyMMdd") & "\d{6}\r?$", added)
+                   Done(main)
                End Sub)
     End Sub
 End Class
