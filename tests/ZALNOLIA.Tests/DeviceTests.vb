@@ -22,7 +22,7 @@ Public Class DeviceTests
                                    Dim all = Descendants(f)
                                    Dim box = all.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
                                    If box IsNot Nothing Then box.Text = file : reply = DialogResult.OK
-                                   Dim b = all.OfType(Of Button)().FirstOrDefault(Function(x) x.DialogResult = reply OrElse (box IsNot Nothing AndAlso x.Text = "Save"))
+                                   Dim b = all.OfType(Of Button)().FirstOrDefault(Function(x) x.DialogResult = reply OrElse x.Text = If(box Is Nothing, reply.ToString(), "Save"))
                                    If b IsNot Nothing Then b.PerformClick() Else f.Close()
                                Next
                            End Sub
@@ -142,7 +142,9 @@ Public Class DeviceTests
                        Dim main = OpenMainWindow("509-J")
                        Dim mon = Monitor(main, main.btGaugePositioning)
                        Dim grp = mon.GVPU.Parent, left = grp.Left, top = grp.Top
-                       Raise(mon.GVPU, "OnMouseDown", 5, 5) : Raise(mon.GVPU, "OnMouseMove", 45, 25) : Raise(mon.GVPU, "OnMouseUp", 45, 25)
+                       Raise(mon.GVPU, "OnMouseDown", 5, 5)
+                       Raise(mon.GVPU, "OnMouseMove", 45, 25)
+                       Raise(mon.GVPU, "OnMouseUp", 45, 25)
                        Assert.Equal(left + 40, grp.Left)
                        Assert.Equal(top + 20, grp.Top)
                        Dim t = Answer(DialogResult.Yes)
