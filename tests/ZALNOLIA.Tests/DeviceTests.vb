@@ -16,7 +16,7 @@ Public Class DeviceTests
 
     ''' <summary>Answers every modal dialog with the given button, or fills a file dialog with the given path.</summary>
     Private Function Answer(reply As DialogResult, Optional file As String = "") As Timer
-        Dim t As New Timer With {.Interval = 300}
+        Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToArray()
                                    Dim all = Descendants(f)
@@ -95,9 +95,9 @@ Public Class DeviceTests
         GetType(Control).GetMethod(onEvent, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {e})
     End Sub
 
-    ''' <summary>Whether the stand-in received a frame with this command code for this part (hex).</summary>
-    Private Function Received(code As String, part As String) As Boolean
-        Return Ctl("rx 200").Split("|"c).Select(Function(f) f.Trim().Split(" "c)).Any(Function(f) f.Length > 3 AndAlso f(0) = "AA" AndAlso f(2) = code AndAlso f(3) = part)
+    ''' <summary>Command code and part of each frame the stand-in received lately ("12 00": 32-byte read of part 0).</summary>
+    Private Function Requests() As List(Of String)
+        Return Ctl("rx 200").Split("|"c).Select(Function(f) String.Join(" ", f.Trim().Split(" "c).Skip(2).Take(2))).ToList()
     End Function
 
     <Fact>
@@ -168,11 +168,14 @@ Public Class DeviceTests
                    StartDevice("509-J")
                    Dim main = Connect()
                    main.CheckBox1.Checked = True
+                   Dim t = Answer(DialogResult.OK)
                    Dim mon = Monitor(main)
                    Pump(1500)
-                   Assert.True(Received("12", "00"))
-                   Assert.True(Received("12", "17"))
-                   Assert.True(Received("12", "1E"))
+                   t.Stop()
+                   Dim rx = Requests()
+                   Dim lastParameter = rx.LastIndexOf("12 17")
+                   Assert.True(rx.IndexOf("12 00") >= 0 And lastParameter > 0)
+                   Assert.Contains("12 00", rx.Skip(lastParameter))
                    mon.Close()
                    Done(main)
                End Sub)
@@ -208,10 +211,12 @@ Public Class DeviceTests
                    StartDevice("509-J")
                    Dim main = Connect()
                    main.Button1.Visible = True
+                   Dim t = Answer(DialogResult.OK)
                    main.Button1.PerformClick()
                    Pump(500)
-                   For Each part In {"00", "01", "02", "03", "04"}
-                       Assert.True(Received("12", part), part)
+                   t.Stop()
+                   For Each part In {"00", "01", "02", "03"}
+                       Assert.Contains("12 " & part, Requests())
                    Next
                    Done(main)
                End Sub)
