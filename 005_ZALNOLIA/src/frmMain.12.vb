@@ -400,7 +400,7 @@ Partial Public Class frmMain
 
     Public Sub getRTC()
         Try
-            systemRTC.Year = CInt(Now.Year Mod 100 + 6 * (Now.Year Mod 100 \ 10))
+            systemRTC.Year = CInt(Now.Year Mod 100 + 6 * ((Now.Year Mod 100) \ 10))
             systemRTC.Month = CInt(Now.Month + 6 * (Now.Month \ 10))
             systemRTC.Day = CInt(Now.Day + 6 * (Now.Day \ 10))
             systemRTC.DayOfWeek = CInt(Now.DayOfWeek)

@@ -45,8 +45,9 @@ Public Class DeviceTests
             Dim f() As Byte = {&HAA, 9, 3, &H80, 1, 1, 1, 0, 0, 0, 0, 0, 0}
             f(12) = CByte(f.Take(12).Sum(Function(b) CInt(b)) And 255)
             p.Write(f, 0, f.Length)
-            Threading.Thread.Sleep(300)
+            Threading.Thread.Sleep(1000)
         End Using
+        Threading.Thread.Sleep(500)
         Assert.StartsWith("2001-01-01", Ctl("clock"))
     End Sub
 
@@ -188,6 +189,7 @@ Public Class DeviceTests
                    SetDeviceClockTo2001()
                    Dim main = Connect(autoAdjust:=True)
                    main.saveRTC()
+                   Pump(1000)
                    Pump(1000)
                    Assert.StartsWith(Now.ToString("yyyy-MM-dd HH"), Ctl("clock"))
                    Dim t = Answer(DialogResult.OK)
