@@ -714,13 +714,13 @@ Degis:
     ''' the current directory, not StartupPath.
     ''' </summary>
     Private Sub tmrLogXML_Elapsed1(ByVal sender As Object, ByVal e As Timers.ElapsedEventArgs) Handles tmrLogXML.Elapsed
-        If File.Exists("reports\report.txt") Then
+        If File.Exists("reports/report.txt") Then
             Dim di As IO.FileInfo
             While True
                 ' FileInfo is created anew on each pass because Length keeps its first value. The
                 ' file is reduced until it is no larger than maxDataSize, and only then is logData
                 ' called.
-                di = New IO.FileInfo("reports\report.txt")
+                di = New IO.FileInfo("reports/report.txt")
                 If di.Length > maxDataSize Then
                     reduceReportFileSize()
                 Else

@@ -656,7 +656,7 @@ skipSend:
 
             ' logData opens this file with FileMode.Open and never creates it, so it must exist
             ' with its header line before any report is written.
-            If Not File.Exists("reports\report.txt") Then
+            If Not File.Exists("reports/report.txt") Then
                 Dim fs As FileStream
                 fs = File.Create("reports\report.txt")
                 Dim print As New StreamWriter(fs)
