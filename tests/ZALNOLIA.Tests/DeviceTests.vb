@@ -82,11 +82,12 @@ Public Class DeviceTests
                End Sub)
     End Sub
 
-    ' Disconnects (its status line shows a message box here) and drops the main window without its closing question.
+    ' Disconnects (its status line shows a message box here) and closes the main window.
     Private Sub Done(main As frmMain)
         Dim t = Answer(DialogResult.OK)
         If main.SerialPortOne.IsOpen Then main.btnDisconnect.PerformClick()
-        main.Dispose()
+        main.Close()
+        main.closeLogFile()
         t.Stop()
     End Sub
 
