@@ -173,11 +173,15 @@ Public Class DeviceTests
                    Dim t = Answer(DialogResult.OK)
                    Dim mon = Monitor(main)
                    Pump(1500)
-                   t.Stop()
                    Dim rx = Requests()
                    Dim lastParameter = rx.LastIndexOf("12 17")
                    Assert.True(rx.IndexOf("12 00") >= 0 And lastParameter > 0)
                    Assert.Contains("12 00", rx.Skip(lastParameter))
+                   For i = 1 To 100
+                       If main.downloadSta = 0 Then Exit For
+                       Pump(200)
+                   Next
+                   t.Stop()
                    mon.Close()
                    Done(main)
                End Sub)
