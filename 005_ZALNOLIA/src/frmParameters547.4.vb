@@ -518,9 +518,9 @@ Partial Public Class frmParameters547
         For Each mycontrol As Control In TabControl1.TabPages.Item(5).Controls
             If mycontrol.GetType.ToString = "System.Windows.Forms.ComboBox" Then
                 Dim a50 As ComboBox = CType(mycontrol, ComboBox)
-                If count_060 <= 55 Then
-                    ' Each input uses seven combo boxes in a row, and eight inputs fill boxes 0 to
-                    ' 55. Box 0 of each group goes to INDEF_547 on its own. The other six are
+                If count_060 <= 48 Then
+                    ' Each input uses seven combo boxes in a row, and the seven inputs shown fill
+                    ' boxes 0 to 48. Box 0 of each group goes to INDEF_547 on its own. The other six are
                     ' packed into INDEF.
                     Select Case count_060 Mod 7
                         Case 0
@@ -550,8 +550,8 @@ Partial Public Class frmParameters547
                             INDEF(count_060 \ 7) = Convert.ToInt16(cb6 & cb5 & cb4 & cb3 & cb2 & cb1, 2)
                     End Select
                 Else
-                    ' Every combo box after the 56th is a relay setting, numbered from 0.
-                    RELAY_CNF(count_060 - 56) = a50.SelectedIndex
+                    ' Every combo box after the 49th is a relay setting, numbered from 0.
+                    RELAY_CNF(count_060 - 49) = a50.SelectedIndex
                 End If
                 count_060 = count_060 + 1
             End If

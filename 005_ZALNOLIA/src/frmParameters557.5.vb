@@ -524,9 +524,9 @@ Partial Public Class frmParameters557
         For Each pControl In pTab.Controls
             If pControl.GetType().ToString = "System.Windows.Forms.ComboBox" Then
                 tmpComboBox = pControl
-                ' The first 56 combo boxes are eight groups of seven, one group per input. Every
-                ' combo after them is a relay setting.
-                If counter <= 55 Then
+                ' The first 49 combo boxes are seven groups of seven, one group per input row the
+                ' window shows. Every combo after them is a relay setting.
+                If counter <= 48 Then
                     Select Case (counter Mod 7)
                         Case 0
                             INDEF_547(counter \ 7) = tmpComboBox.SelectedIndex
@@ -553,8 +553,8 @@ Partial Public Class frmParameters557
                             INDEF(counter \ 7) = Convert.ToInt16(WARN0 + RUN0 + CONFIG0 + NORMOP0 + TEST0 + RANDOM0, 2)
                     End Select
                 Else
-                    ' Combo 56 sets relay 0, combo 57 relay 1, and so on.
-                    RELAY_CNF(counter - 56) = tmpComboBox.SelectedIndex
+                    ' Combo 49 sets relay 0, combo 50 relay 1, and so on.
+                    RELAY_CNF(counter - 49) = tmpComboBox.SelectedIndex
                 End If
                 counter += 1
             End If
