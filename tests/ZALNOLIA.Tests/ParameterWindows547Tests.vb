@@ -1,0 +1,106 @@
+Imports System.Reflection
+
+''' <summary>Parameter windows of the 32-byte models, opened from the main window's btnParamSettings2, their menu jobs
+''' against the device stand-in.</summary>
+Public Class ParameterWindows547Tests
+    Private Shared ReadOnly Prm As String = Path.Combine(Path.GetTempPath(), "w11-test.prm")
+    Private Const Hidden = BindingFlags.NonPublic Or BindingFlags.Instance
+    Private Shared ReadOnly Messages As New List(Of String)
+
+    ''' <summary>Answers the modal dialogs a job shows: message boxes are noted and closed, file dialogs take Prm.</summary>
+    Private Shared Sub Answer()
+        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+            If f.GetType().Name = "MessageBoxForm" Then
+                Messages.Add(CStr(f.GetType().GetField("msgbox_text", Hidden).GetValue(f)))
+                f.Close()
+            ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso TypeOf f.GetType().GetField("owner", Hidden).GetValue(f) Is FileDialog Then
+                Dim d = f.GetType().GetField("owner", Hidden).GetValue(f)
+                CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(d), ComboBox).Text = Prm
+                CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(d), Button).PerformClick()
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Stand-in and main window for the model, connected; dialogs answered until Done.</summary>
+    Private Shared Sub Connect(model As String)
+        StartDevice(model)
+        answerer = New Timer With {.Interval = 50, .Enabled = True}
+        AddHandler answerer.Tick, AddressOf Answer
+        OpenMainWindow(model)
+        mainForm.btnConnect.PerformClick()
+        Pump(800)
+        Assert.True(isDeviceConnected)
+        Messages.Clear()
+    End Sub
+
+    Private Shared answerer As Timer
+
+    Private Shared Sub Done()
+        mainForm.btnDisconnect.PerformClick()
+        mainForm.Close()
+        answerer.Dispose()
+    End Sub
+
+    ''' <summary>Opens the model's parameter window (modal) with btnParamSettings2 and runs body inside it.</summary>
+    Private Shared Sub InWindow(Of T As Form)(body As Action(Of T))
+        Dim failure As Exception = Nothing, ran = False
+        Using tm As New Timer With {.Interval = 100}
+            AddHandler tm.Tick, Sub()
+                                    Dim f = Application.OpenForms.OfType(Of T).FirstOrDefault()
+                                    If f Is Nothing OrElse Not f.Visible OrElse ran Then Return
+                                    ran = True
+                                    tm.Stop()
+                                    Try
+                                        body(f)
+                                    Catch ex As Exception
+                                        failure = ex
+                                    End Try
+                                    If Not f.IsDisposed AndAlso f.Visible Then f.Close()
+                                End Sub
+            tm.Start()
+            mainForm.btnParamSettings2.PerformClick()
+        End Using
+        Assert.True(ran, "no parameter window opened")
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    ''' <summary>Saves the window's image with save (its own menu item) to Prm; the file holds the image from 0 to the
+    ''' stand-in's length; then sets one byte of the file and opens it with the open item: the box shows it.</summary>
+    Private Shared Sub PrmRoundTrip(Of T As Form)(save As Func(Of T, MenuItem), open As Func(Of T, MenuItem), box As String, address As Integer, length As Integer)
+        File.Delete(Prm)
+        InWindow(Of T)(Sub(f)
+                           f.GetType().GetMethod("MenuItem2_Click", Hidden).Invoke(f, {Nothing, EventArgs.Empty})
+                           save(f).PerformClick()
+                       End Sub)
+        Assert.Contains(LangBufferHash("strMainSaved"), Messages)
+        Dim image = File.ReadAllBytes(Prm)
+        Assert.Equal(Ctl("peek 0 " & length), String.Join(" ", image.Take(length).Select(Function(b) b.ToString("X2"))))
+        image(address) = CByte(image(address) + 3)
+        File.WriteAllBytes(Prm, image)
+        InWindow(Of T)(Sub(f)
+                           open(f).PerformClick()
+                           Assert.Equal(image(address).ToString(), f.Controls.Find(box, True).First().Text)
+                       End Sub)
+    End Sub
+
+    Private Shared Function Box(f As Form, name As String) As Control
+        Return f.Controls.Find(name, True).First()
+    End Function
+
+
+    <Fact>
+    Public Sub Window547ReadsShowsWritesAndRoundTripsPrm()
+        Ui.Run(Sub()
+                   Connect("547")
+                   InWindow(Of frmParameters547)(Sub(f)
+                                                     f.MenuItem2.PerformClick()
+                                                     Assert.Equal(CInt("&H" & Ctl("peek 208 1")).ToString(), Box(f, "txtpgm04").Text)
+                                                     Box(f, "txtpgm04").Text = "17"
+                                                     f.miSavingToDevice.PerformClick()
+                                                     Assert.Equal("11", Ctl("peek 208 1"))
+                                                 End Sub)
+                   PrmRoundTrip(Of frmParameters547)(Function(f) f.MenuItem6, Function(f) f.MenuItem17, "txtpgm04", 208, 768)
+                   Done()
+               End Sub)
+    End Sub
+End Class
