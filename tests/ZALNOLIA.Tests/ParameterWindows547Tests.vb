@@ -1,9 +1,11 @@
+Imports System.Drawing
 Imports System.Reflection
 
 ''' <summary>Parameter windows of the 32-byte models, opened from the main window's btnParamSettings2, their menu jobs
 ''' against the device stand-in.</summary>
 Public Class ParameterWindows547Tests
     Private Shared ReadOnly Prm As String = Path.Combine(Path.GetTempPath(), "w11-test.prm")
+    Private Shared fileAnswer As String = Prm
     Private Const Hidden = BindingFlags.NonPublic Or BindingFlags.Instance
     Private Shared ReadOnly Messages As New List(Of String)
 
@@ -15,8 +17,10 @@ Public Class ParameterWindows547Tests
                 f.Close()
             ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso TypeOf f.GetType().GetField("owner", Hidden).GetValue(f) Is FileDialog Then
                 Dim d = f.GetType().GetField("owner", Hidden).GetValue(f)
-                CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(d), ComboBox).Text = Prm
+                CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(d), ComboBox).Text = fileAnswer
                 CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(d), Button).PerformClick()
+            ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso TypeOf f.GetType().GetField("owner", Hidden).GetValue(f) Is PrintDialog Then
+                CType(GetType(PrintDialog).GetField("accept_button", Hidden).GetValue(f.GetType().GetField("owner", Hidden).GetValue(f)), Button).PerformClick()
             End If
         Next
     End Sub
@@ -83,6 +87,64 @@ Public Class ParameterWindows547Tests
                        End Sub)
     End Sub
 
+    ''' <summary>Reads the device into the window, runs its print-to-file item: parameters.txt holds the boxes' values
+    ''' and goes to Notepad.</summary>
+    Private Shared Sub PrintsToFile(Of T As Form)(print As Func(Of T, MenuItem), box As String)
+        Dim log = Path.Combine(Path.GetTempPath(), "w11-notepad.log")
+        File.Delete(log)
+        Environment.SetEnvironmentVariable("NOTEPAD_LOG", log)
+        InWindow(Of T)(Sub(f)
+                           f.GetType().GetMethod("MenuItem2_Click", Hidden).Invoke(f, {Nothing, EventArgs.Empty})
+                           Dim shown = f.Controls.Find(box, True).First().Text
+                           print(f).PerformClick()
+                           Assert.Contains(LangBufferHash("strParamFileCreated"), Messages)
+                           Assert.Contains(vbTab & shown & Environment.NewLine, File.ReadAllText("parameters.txt"))
+                       End Sub)
+        Pump(1000)
+        Assert.EndsWith("parameters.txt", File.ReadAllText(log).Trim())
+    End Sub
+
+    ''' <summary>Reads the device into the window, runs its print item: the default printer (cups-pdf) takes a job.</summary>
+    Private Shared Sub Prints(Of T As Form)(print As Func(Of T, MenuItem))
+        Dim jobs = Function() Process.Start(New ProcessStartInfo("lpstat", "-W all -o PDF") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length
+        Dim before = jobs()
+        InWindow(Of T)(Sub(f)
+                           f.GetType().GetMethod("MenuItem2_Click", Hidden).Invoke(f, {Nothing, EventArgs.Empty})
+                           print(f).PerformClick()
+                       End Sub)
+        Assert.Equal(before + 1, jobs())
+    End Sub
+
+    ''' <summary>Logo item: the logo editor reads a picture with one black pixel (0,0) and writes it: 32 logo parts
+    ''' (code 0x36) reach the stand-in, the first starting with that pixel's bit.</summary>
+    Private Shared Sub SendsTheLogo(Of T As Form)(logo As Func(Of T, MenuItem))
+        fileAnswer = Path.Combine(Path.GetTempPath(), "w11-logo.bmp")
+        Using bmp As New Bitmap(128, 64)
+            Graphics.FromImage(bmp).Clear(Color.White)
+            bmp.SetPixel(0, 0, Color.Black)
+            bmp.Save(fileAnswer, Imaging.ImageFormat.Bmp)
+        End Using
+        Try
+            InWindow(Of T)(Sub(f)
+                               Dim tm As New Timer With {.Interval = 100, .Enabled = True}
+                               AddHandler tm.Tick, Sub()
+                                                       Dim l = Application.OpenForms.OfType(Of frmLogo).FirstOrDefault()
+                                                       If l Is Nothing OrElse Not l.Visible Then Return
+                                                       tm.Dispose()
+                                                       l.btnRead.PerformClick()
+                                                       l.btnWrite.PerformClick()
+                                                       l.Close()
+                                                   End Sub
+                               logo(f).PerformClick()
+                           End Sub)
+        Finally
+            fileAnswer = Prm
+        End Try
+        Dim parts = Ctl("rx 60").Split("|"c).Select(Function(x) x.Trim()).Where(Function(x) x.StartsWith("AA 22 36")).ToList()
+        Assert.Equal(32, parts.Count)
+        Assert.StartsWith("AA 22 36 00 00 01 00", parts(0))
+    End Sub
+
     Private Shared Function Box(f As Form, name As String) As Control
         Return f.Controls.Find(name, True).First()
     End Function
@@ -100,6 +162,33 @@ Public Class ParameterWindows547Tests
                                                      Assert.Equal("11", Ctl("peek 208 1"))
                                                  End Sub)
                    PrmRoundTrip(Of frmParameters547)(Function(f) f.MenuItem6, Function(f) f.MenuItem17, "txtpgm04", 208, 768)
+                   Done()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Window547PrintsToFile()
+        Ui.Run(Sub()
+                   Connect("547")
+                   PrintsToFile(Of frmParameters547)(Function(f) f.MenuItem12, "txtpgm04")
+                   Done()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Window547Prints()
+        Ui.Run(Sub()
+                   Connect("547")
+                   Prints(Of frmParameters547)(Function(f) f.MenuItem13)
+                   Done()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Window547SendsTheLogo()
+        Ui.Run(Sub()
+                   Connect("547")
+                   SendsTheLogo(Of frmParameters547)(Function(f) f.MenuItem18)
                    Done()
                End Sub)
     End Sub
