@@ -107,6 +107,8 @@ Partial Public Class frmMain
     Sub downloadParameters()
         '--- Always do this:
         resetReadTimers()
+        ' A finished write leaves downloadFlag set; the parameter windows show a read only when it is clear.
+        downloadFlag = False
 
         partNo = 0
         ' The range starts at part 0. endPart is 64 for 527 and 537, 24 for 547, 557 and 543k, 31

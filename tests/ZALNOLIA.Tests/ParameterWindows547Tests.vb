@@ -192,4 +192,29 @@ Public Class ParameterWindows547Tests
                    Done()
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub Window557ReadsShowsWritesAndRoundTripsPrm()
+        Ui.Run(Sub()
+                   Connect("557")
+                   InWindow(Of frmParameters557)(Sub(f)
+                                                     f.MenuItem2.PerformClick()
+                                                     Assert.Equal(CInt("&H" & Ctl("peek 208 1")).ToString(), Box(f, "txtpgm04").Text)
+                                                     Box(f, "txtpgm04").Text = "17"
+                                                     f.miSavingToDevice.PerformClick()
+                                                     Assert.Equal("11", Ctl("peek 208 1"))
+                                                 End Sub)
+                   PrmRoundTrip(Of frmParameters557)(Function(f) f.MenuItem6, Function(f) f.MenuItem17, "txtpgm04", 208, 768)
+                   Done()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Window557SendsTheLogo()
+        Ui.Run(Sub()
+                   Connect("557")
+                   SendsTheLogo(Of frmParameters557)(Function(f) f.MenuItem18)
+                   Done()
+               End Sub)
+    End Sub
 End Class
