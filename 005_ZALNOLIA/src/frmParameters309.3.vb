@@ -710,8 +710,8 @@ Partial Public Class frmParameters309
             .ForeColor = Color.DarkBlue
             .BringToFront()
         End With
-        ' Bar and volt values are shown with one decimal and a dot separator.
-        If (lblUnit.Text = "bar" Or lblUnit.Text = "V") Then TxtBox.Text = FormatNumber(TxtBox.Text, 1).Replace(",", ".")
+        ' Bar and volt values are shown with one decimal, in the culture's decimal comma that the write reads back.
+        If (lblUnit.Text = "bar" Or lblUnit.Text = "V") Then TxtBox.Text = FormatNumber(TxtBox.Text, 1)
         TabControl1.TabPages(ownerTabIndex).Controls.Add(TxtBox)
         TabControl1.TabPages(ownerTabIndex).Controls.Add(lblTitle)
         TabControl1.TabPages(ownerTabIndex).Controls.Add(lblUnit)
@@ -834,8 +834,8 @@ Partial Public Class frmParameters309
     ''' <summary>
     ''' Inverse of formatDataValue, so 2.5 with "x0.1" gives 25.
     ''' </summary>
-    Private Function formatDataValueReverse(ByVal data As String, ByVal dataType As String) As Double
-        Return FormatNumber(CDbl(data.Replace(".", ",")) / dataScale(dataType), 1)
+    Private Function formatDataValueReverse(ByVal data As Double, ByVal dataType As String) As Double
+        Return FormatNumber(data / dataScale(dataType), 1)
     End Function
 
     Private Function dataScale(ByVal dataType As String) As Double

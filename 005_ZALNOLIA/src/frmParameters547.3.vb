@@ -119,7 +119,7 @@ Partial Public Class frmParameters547
     ''' <summary>
     ''' Inverse of formatDataValue, so 2.5 with "x0.1" gives 25.
     ''' </summary>
-    Private Function formatDataValueReverse(ByVal data As String, ByVal dataType As String) As Double
+    Private Function formatDataValueReverse(ByVal data As Double, ByVal dataType As String) As Double
         Dim val As Double = 1
         Select Case dataType
             Case "0"
@@ -140,7 +140,7 @@ Partial Public Class frmParameters547
                 val = 1
         End Select
 
-        Return FormatNumber(val * CDbl(data.Replace(".", ",")), 1)
+        Return FormatNumber(val * data, 1)
     End Function
 
     Private Function formatDataUnit(ByVal data As Integer) As String

@@ -566,8 +566,8 @@ Partial Public Class frmParameters553
             .ForeColor = Color.DarkBlue
             .BringToFront()
         End With
-        ' Bar and volt values are shown with one decimal and a dot separator.
-        If (lblUnit.Text = "bar" Or lblUnit.Text = "V") Then TxtBox.Text = FormatNumber(TxtBox.Text, 1).Replace(",", ".")
+        ' Bar and volt values are shown with one decimal, in the culture's decimal comma that the write reads back.
+        If (lblUnit.Text = "bar" Or lblUnit.Text = "V") Then TxtBox.Text = FormatNumber(TxtBox.Text, 1)
         TabControl1.TabPages(ownerTabIndex).Controls.Add(TxtBox)
         TabControl1.TabPages(ownerTabIndex).Controls.Add(lblTitle)
         TabControl1.TabPages(ownerTabIndex).Controls.Add(lblUnit)

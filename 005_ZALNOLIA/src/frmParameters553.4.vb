@@ -152,7 +152,7 @@ Partial Public Class frmParameters553
     ''' Inverse of formatDataValue, using the reciprocal factor. For example, 23.5 with "x0.1" gives
     ''' 235. Rounding to one decimal means small values under "x10" or "x50" come back as fractions.
     ''' </summary>
-    Private Function formatDataValueReverse(ByVal data As String, ByVal dataType As String) As Double
+    Private Function formatDataValueReverse(ByVal data As Double, ByVal dataType As String) As Double
 
         Dim k As Double = 1
 
@@ -191,7 +191,7 @@ Partial Public Class frmParameters553
 
         End Select
 
-        formatDataValueReverse = FormatNumber(k * CDbl(data.Replace(".", ",")), 1)
+        formatDataValueReverse = FormatNumber(k * data, 1)
 
     End Function
 

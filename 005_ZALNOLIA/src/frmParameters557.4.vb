@@ -115,7 +115,7 @@ Partial Public Class frmParameters557
     ''' These multipliers must stay the inverse of those in formatDataValue; for example, 5.0 with
     ''' "x0.2" gives back 25.
     ''' </summary>
-    Private Function formatDataValueReverse(ByVal data As String, ByVal dataType As String) As Double
+    Private Function formatDataValueReverse(ByVal data As Double, ByVal dataType As String) As Double
         Dim tmpMultipler As Double = 1
         Select Case dataType
             Case "0"
@@ -136,7 +136,7 @@ Partial Public Class frmParameters557
                 tmpMultipler = 1
         End Select
 
-        Return FormatNumber(tmpMultipler * CDbl(data.Replace(".", ",")), 1)
+        Return FormatNumber(tmpMultipler * data, 1)
     End Function
 
 

@@ -417,7 +417,9 @@ Partial Public Class frmParameters557
                 ElseIf counter = 35 Then
                     High_Rpm_Shutdown = formatDataValueReverse(CDbl(pControl.Text), "1")
                     counter += 1
-                ElseIf counter = 36 Then
+                ElseIf counter = 36 And (OSChooseDevice = "309" Or OSChooseDevice = "309-J" Or OSChooseDevice = "553") Then
+                    ' Rows 36 on are the fan and J1939 rows only where initComponents shows them; otherwise the
+                    ' boxes from here on are the secondary-genset rows, which this loop does not read back.
                     Fan_Temp_On = formatDataValueReverse(CDbl(pControl.Text), "1")
                     counter += 1
                 ElseIf counter = 37 Then
