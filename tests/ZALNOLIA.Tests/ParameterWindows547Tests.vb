@@ -41,7 +41,7 @@ Public Class ParameterWindows547Tests
 
     Private Shared Sub Done()
         mainForm.btnDisconnect.PerformClick()
-        mainForm.Close()
+        mainForm.Hide()
         answerer.Dispose()
     End Sub
 
@@ -73,7 +73,7 @@ Public Class ParameterWindows547Tests
     Private Shared Sub PrmRoundTrip(Of T As Form)(save As Func(Of T, MenuItem), open As Func(Of T, MenuItem), box As String, address As Integer, length As Integer)
         File.Delete(Prm)
         InWindow(Of T)(Sub(f)
-                           f.GetType().GetMethod("MenuItem2_Click", Hidden).Invoke(f, {Nothing, EventArgs.Empty})
+                           Read(f)
                            save(f).PerformClick()
                        End Sub)
         Assert.Contains(LangBufferHash("strMainSaved"), Messages)
@@ -89,12 +89,13 @@ Public Class ParameterWindows547Tests
 
     ''' <summary>Reads the device into the window, runs its print-to-file item: parameters.txt holds the boxes' values
     ''' and goes to Notepad.</summary>
-    Private Shared Sub PrintsToFile(Of T As Form)(print As Func(Of T, MenuItem), box As String)
+    Private Shared Sub PrintsToFile(Of T As Form)(model As String, print As Func(Of T, MenuItem), box As String)
+        Connect(model)
         Dim log = Path.Combine(Path.GetTempPath(), "w11-notepad.log")
         File.Delete(log)
         Environment.SetEnvironmentVariable("NOTEPAD_LOG", log)
         InWindow(Of T)(Sub(f)
-                           f.GetType().GetMethod("MenuItem2_Click", Hidden).Invoke(f, {Nothing, EventArgs.Empty})
+                           Read(f)
                            Dim shown = f.Controls.Find(box, True).First().Text
                            print(f).PerformClick()
                            Assert.Contains(LangBufferHash("strParamFileCreated"), Messages)
@@ -102,22 +103,26 @@ Public Class ParameterWindows547Tests
                        End Sub)
         Pump(1000)
         Assert.EndsWith("parameters.txt", File.ReadAllText(log).Trim())
+        Done()
     End Sub
 
     ''' <summary>Reads the device into the window, runs its print item: the default printer (cups-pdf) takes a job.</summary>
-    Private Shared Sub Prints(Of T As Form)(print As Func(Of T, MenuItem))
+    Private Shared Sub Prints(Of T As Form)(model As String, print As Func(Of T, MenuItem))
+        Connect(model)
         Dim jobs = Function() Process.Start(New ProcessStartInfo("lpstat", "-W all -o PDF") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length
         Dim before = jobs()
         InWindow(Of T)(Sub(f)
-                           f.GetType().GetMethod("MenuItem2_Click", Hidden).Invoke(f, {Nothing, EventArgs.Empty})
+                           Read(f)
                            print(f).PerformClick()
                        End Sub)
         Assert.Equal(before + 1, jobs())
+        Done()
     End Sub
 
     ''' <summary>Logo item: the logo editor reads a picture with one black pixel (0,0) and writes it: 32 logo parts
     ''' (code 0x36) reach the stand-in, the first starting with that pixel's bit.</summary>
-    Private Shared Sub SendsTheLogo(Of T As Form)(logo As Func(Of T, MenuItem))
+    Private Shared Sub SendsTheLogo(Of T As Form)(model As String, logo As Func(Of T, MenuItem))
+        Connect(model)
         fileAnswer = Path.Combine(Path.GetTempPath(), "w11-logo.bmp")
         Using bmp As New Bitmap(128, 64)
             Graphics.FromImage(bmp).Clear(Color.White)
@@ -143,6 +148,11 @@ Public Class ParameterWindows547Tests
         Dim parts = Ctl("rx 60").Split("|"c).Select(Function(x) x.Trim()).Where(Function(x) x.StartsWith("AA 22 36")).ToList()
         Assert.Equal(32, parts.Count)
         Assert.StartsWith("AA 22 36 00 00 01 00", parts(0))
+        Done()
+    End Sub
+
+    Private Shared Sub Read(f As Form)
+        f.GetType().GetMethod("MenuItem2_Click", Hidden).Invoke(f, {Nothing, EventArgs.Empty})
     End Sub
 
     Private Shared Function Box(f As Form, name As String) As Control
@@ -150,70 +160,111 @@ Public Class ParameterWindows547Tests
     End Function
 
 
+    ''' <summary>Read (MenuItem2): HOLDOFF (image 208) shown; changed and written with write: the stand-in holds it;
+    ''' then the .prm round trip.</summary>
+    Private Shared Sub ReadsWritesAndRoundTrips(Of T As Form)(model As String, write As Func(Of T, MenuItem), save As Func(Of T, MenuItem), open As Func(Of T, MenuItem), Optional box As String = "txtpgm04")
+        Connect(model)
+        InWindow(Of T)(Sub(f)
+                           Read(f)
+                           Assert.Equal(CInt("&H" & Ctl("peek 208 1")).ToString(), Box(f, box).Text)
+                           Box(f, box).Text = "17"
+                           write(f).PerformClick()
+                           Assert.Equal("11", Ctl("peek 208 1"))
+                       End Sub)
+        PrmRoundTrip(save, open, box, 208, 768)
+        Done()
+    End Sub
+
     <Fact>
-    Public Sub Window547ReadsShowsWritesAndRoundTripsPrm()
-        Ui.Run(Sub()
-                   Connect("547")
-                   InWindow(Of frmParameters547)(Sub(f)
-                                                     f.MenuItem2.PerformClick()
-                                                     Assert.Equal(CInt("&H" & Ctl("peek 208 1")).ToString(), Box(f, "txtpgm04").Text)
-                                                     Box(f, "txtpgm04").Text = "17"
-                                                     f.miSavingToDevice.PerformClick()
-                                                     Assert.Equal("11", Ctl("peek 208 1"))
-                                                 End Sub)
-                   PrmRoundTrip(Of frmParameters547)(Function(f) f.MenuItem6, Function(f) f.MenuItem17, "txtpgm04", 208, 768)
-                   Done()
-               End Sub)
+    Public Sub Window547ReadsWritesAndRoundTripsPrm()
+        Ui.Run(Sub() ReadsWritesAndRoundTrips(Of frmParameters547)("GPK-540", Function(f) f.miSavingToDevice, Function(f) f.MenuItem6, Function(f) f.MenuItem17))
     End Sub
 
     <Fact>
     Public Sub Window547PrintsToFile()
-        Ui.Run(Sub()
-                   Connect("547")
-                   PrintsToFile(Of frmParameters547)(Function(f) f.MenuItem12, "txtpgm04")
-                   Done()
-               End Sub)
+        Ui.Run(Sub() PrintsToFile(Of frmParameters547)("547", Function(f) f.MenuItem12, "txtpgm04"))
     End Sub
 
     <Fact>
     Public Sub Window547Prints()
-        Ui.Run(Sub()
-                   Connect("547")
-                   Prints(Of frmParameters547)(Function(f) f.MenuItem13)
-                   Done()
-               End Sub)
+        Ui.Run(Sub() Prints(Of frmParameters547)("547", Function(f) f.MenuItem13))
     End Sub
 
     <Fact>
     Public Sub Window547SendsTheLogo()
-        Ui.Run(Sub()
-                   Connect("547")
-                   SendsTheLogo(Of frmParameters547)(Function(f) f.MenuItem18)
-                   Done()
-               End Sub)
+        Ui.Run(Sub() SendsTheLogo(Of frmParameters547)("547", Function(f) f.MenuItem18))
     End Sub
 
     <Fact>
-    Public Sub Window557ReadsShowsWritesAndRoundTripsPrm()
-        Ui.Run(Sub()
-                   Connect("557")
-                   InWindow(Of frmParameters557)(Sub(f)
-                                                     f.MenuItem2.PerformClick()
-                                                     Assert.Equal(CInt("&H" & Ctl("peek 208 1")).ToString(), Box(f, "txtpgm04").Text)
-                                                     Box(f, "txtpgm04").Text = "17"
-                                                     f.miSavingToDevice.PerformClick()
-                                                     Assert.Equal("11", Ctl("peek 208 1"))
-                                                 End Sub)
-                   PrmRoundTrip(Of frmParameters557)(Function(f) f.MenuItem6, Function(f) f.MenuItem17, "txtpgm04", 208, 768)
-                   Done()
-               End Sub)
+    Public Sub Window557ReadsWritesAndRoundTripsPrm()
+        Ui.Run(Sub() ReadsWritesAndRoundTrips(Of frmParameters557)("557", Function(f) f.MenuItem5, Function(f) f.MenuItem6, Function(f) f.MenuItem3))
     End Sub
 
     <Fact>
     Public Sub Window557SendsTheLogo()
+        Ui.Run(Sub() SendsTheLogo(Of frmParameters557)("557", Function(f) f.MenuItem18))
+    End Sub
+
+    <Fact>
+    Public Sub Window543ReadsWritesAndRoundTripsPrm()
+        Ui.Run(Sub() ReadsWritesAndRoundTrips(Of frmParameters543)("543", Function(f) f.miSavingToDevice, Function(f) f.MenuItem6, Function(f) f.MenuItem17))
+    End Sub
+
+    <Fact>
+    Public Sub Window543PrintsToFile()
+        Ui.Run(Sub() PrintsToFile(Of frmParameters543)("543", Function(f) f.MenuItem12, "txtpgm04"))
+    End Sub
+
+    <Fact>
+    Public Sub Window543Prints()
+        Ui.Run(Sub() Prints(Of frmParameters543)("543", Function(f) f.MenuItem13))
+    End Sub
+
+    <Fact>
+    Public Sub Window543SendsTheLogo()
+        Ui.Run(Sub() SendsTheLogo(Of frmParameters543)("543", Function(f) f.MenuItem18))
+    End Sub
+
+    <Fact>
+    Public Sub Window553ReadsWritesAndRoundTripsPrm()
+        Ui.Run(Sub() ReadsWritesAndRoundTrips(Of frmParameters553)("553", Function(f) f.miSavingToDevice, Function(f) f.MenuItem6, Function(f) f.MenuItem14))
+    End Sub
+
+    <Fact>
+    Public Sub Window553SendsTheLogo()
+        Ui.Run(Sub() SendsTheLogo(Of frmParameters553)("553", Function(f) f.MenuItem15))
+    End Sub
+
+    <Theory>
+    <InlineData("309-CAN", "txtpgm04")>
+    <InlineData("379", "txtpgm03")>
+    <InlineData("209", "txtpgm04")>
+    Public Sub Window309ReadsWritesAndRoundTripsPrm(model As String, box As String)
+        Ui.Run(Sub() ReadsWritesAndRoundTrips(Of frmParameters309)(model, Function(f) f.miSavingToDevice, Function(f) f.MenuItem6, Function(f) f.MenuItem14, box))
+    End Sub
+
+    <Fact>
+    Public Sub Window309SendsTheLogo()
+        Ui.Run(Sub() SendsTheLogo(Of frmParameters309)("309", Function(f) f.MenuItem15))
+    End Sub
+
+    ''' <summary>Event log item: the log is read from the stand-in and written as the .xls report.</summary>
+    <Fact>
+    Public Sub Window309WritesTheEventLogReport()
         Ui.Run(Sub()
-                   Connect("557")
-                   SendsTheLogo(Of frmParameters557)(Function(f) f.MenuItem18)
+                   Connect("309")
+                   fileAnswer = Path.Combine(Path.GetTempPath(), "w11-events.xls")
+                   File.Delete(fileAnswer)
+                   Try
+                       InWindow(Of frmParameters309)(Sub(f)
+                                                         f.mItemEventLog.PerformClick()
+                                                         Pump(1000)
+                                                     End Sub)
+                       Dim report = File.ReadAllLines(fileAnswer)
+                       Assert.StartsWith("EVENT TYPE" & vbTab & "DATE", report(0))
+                   Finally
+                       fileAnswer = Prm
+                   End Try
                    Done()
                End Sub)
     End Sub
