@@ -107,6 +107,7 @@ Partial Public Class frmParameters543
         Call createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_GEN_HIGH"), "V", "x2", 1, 200, TabIndex, CStr(GEN_HIGH), 0, 0) : TabIndex += 1
         Call createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_BAT_LOW"), "V", "x0.2", 1, 200, TabIndex, CStr(BAT_LOW), 0, 0) : TabIndex += 1
         Call createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_BAT_WARN"), "V", "x0.2", 1, 200, TabIndex, CStr(BAT_WARN), 0, 0) : TabIndex += 1
+        Call createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_BAT_STOP"), "V", "x0.2", 1, 200, TabIndex, CStr(BAT_STOP), 0, 0) : TabIndex += 1
         Call createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_LINE_TIM"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_min"), "x0.5", 1, 200, TabIndex, CStr(LINE_TIM), 0, 0) : TabIndex += 1
         Call createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_GC_TIM"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_sec"), "1", 1, 200, TabIndex, CStr(GC_TIM), 0, 0) : TabIndex += 1
         Call createTabControl("pgm1", LangugaeManagment.LangBufferHash("Prm_MC_TIM"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_sec"), "1", 1, 200, TabIndex, CStr(MC_TIM), 0, 0) : TabIndex += 1

@@ -33,6 +33,7 @@ Public Class ParameterWindows547Tests
         OpenMainWindow(model)
         mainForm.btnConnect.PerformClick()
         Pump(800)
+        Console.WriteLine("DBG " & mainForm.IsDisposed & " " & mainForm.txtStatus.IsDisposed & " " & saveOptions & " " & mainForm.GetHashCode())
         Assert.True(isDeviceConnected)
         Messages.Clear()
     End Sub
@@ -41,7 +42,13 @@ Public Class ParameterWindows547Tests
 
     Private Shared Sub Done()
         mainForm.btnDisconnect.PerformClick()
-        mainForm.Hide()
+        mainForm.Close()
+        Try
+            File.Open("J89W01.LOG", FileMode.Append).Close()
+            Console.WriteLine("DBG log free " & Application.OpenForms.Count)
+        Catch ex As Exception
+            Console.WriteLine("DBG log held " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(x) x.Name & x.Visible)))
+        End Try
         answerer.Dispose()
     End Sub
 
@@ -64,6 +71,7 @@ Public Class ParameterWindows547Tests
             tm.Start()
             mainForm.btnParamSettings2.PerformClick()
         End Using
+        Console.WriteLine("DBG after " & mainForm.IsDisposed & " " & mainForm.txtStatus.IsDisposed)
         Assert.True(ran, "no parameter window opened")
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
@@ -162,16 +170,16 @@ Public Class ParameterWindows547Tests
 
     ''' <summary>Read (MenuItem2): HOLDOFF (image 208) shown; changed and written with write: the stand-in holds it;
     ''' then the .prm round trip.</summary>
-    Private Shared Sub ReadsWritesAndRoundTrips(Of T As Form)(model As String, write As Func(Of T, MenuItem), save As Func(Of T, MenuItem), open As Func(Of T, MenuItem), Optional box As String = "txtpgm04")
+    Private Shared Sub ReadsWritesAndRoundTrips(Of T As Form)(model As String, write As Func(Of T, MenuItem), save As Func(Of T, MenuItem), open As Func(Of T, MenuItem), Optional boxName As String = "txtpgm04")
         Connect(model)
         InWindow(Of T)(Sub(f)
                            Read(f)
-                           Assert.Equal(CInt("&H" & Ctl("peek 208 1")).ToString(), Box(f, box).Text)
-                           Box(f, box).Text = "17"
+                           Assert.Equal(CInt("&H" & Ctl("peek 208 1")).ToString(), Box(f, boxName).Text)
+                           Box(f, boxName).Text = "17"
                            write(f).PerformClick()
                            Assert.Equal("11", Ctl("peek 208 1"))
                        End Sub)
-        PrmRoundTrip(save, open, box, 208, 768)
+        PrmRoundTrip(save, open, boxName, 208, 768)
         Done()
     End Sub
 
@@ -239,8 +247,8 @@ Public Class ParameterWindows547Tests
     <InlineData("309-CAN", "txtpgm04")>
     <InlineData("379", "txtpgm03")>
     <InlineData("209", "txtpgm04")>
-    Public Sub Window309ReadsWritesAndRoundTripsPrm(model As String, box As String)
-        Ui.Run(Sub() ReadsWritesAndRoundTrips(Of frmParameters309)(model, Function(f) f.miSavingToDevice, Function(f) f.MenuItem6, Function(f) f.MenuItem14, box))
+    Public Sub Window309ReadsWritesAndRoundTripsPrm(model As String, boxName As String)
+        Ui.Run(Sub() ReadsWritesAndRoundTrips(Of frmParameters309)(model, Function(f) f.miSavingToDevice, Function(f) f.MenuItem6, Function(f) f.MenuItem14, boxName))
     End Sub
 
     <Fact>
