@@ -817,7 +817,7 @@ Partial Class frmParameters309
             TabControl1.TabPages.Item(3).Controls.Add(grbx)
 
             'Page 4  Input Definitions"
-            Dim indef() As String = Split(LangugaeManagment.LangBufferHash.Item("StrParamIndef"), ",")
+            Dim indefTitles() As String = Split(LangugaeManagment.LangBufferHash.Item("StrParamIndef"), ",")
             Dim indefDesc() As String = Split(LangugaeManagment.LangBufferHash.Item("strParamIndefDesc547"), ",")
 
             ' Header row: the first seven entries of StrParamIndef plus a fixed "Terminal" column.
@@ -825,7 +825,7 @@ Partial Class frmParameters309
             ' one position per header, eight in all.
             ReDim tab(7)
             For count = 0 To 6
-                tab(count) = indef(count)
+                tab(count) = indefTitles(count)
             Next
             tab(7) = "Terminal"
 
@@ -1022,14 +1022,14 @@ Partial Class frmParameters309
             TabControl1.TabPages.Item(4).Controls.Add(grbx)
 
             'Page 5  Input Definitions"
-            Dim indef() As String = Split(LangugaeManagment.LangBufferHash.Item("StrParamIndef"), ",")
+            Dim indefTitles() As String = Split(LangugaeManagment.LangBufferHash.Item("StrParamIndef"), ",")
             Dim indefDesc() As String = Split(LangugaeManagment.LangBufferHash.Item("strParamIndefDesc547"), ",")
 
             ' Same header rule as the 209 branch: seven entries from StrParamIndef plus
             ' "Terminal", placed at the eight positions of leftPos.
             ReDim tab(7)
             For count = 0 To 6
-                tab(count) = indef(count)
+                tab(count) = indefTitles(count)
             Next
             tab(7) = "Terminal"
 
