@@ -7,7 +7,7 @@ Public Class ParameterWindows547Tests
     Private Shared ReadOnly Prm As String = Path.Combine(Path.GetTempPath(), "w11-test.prm")
     Private Shared fileAnswer As String = Prm
     Private Const Hidden = BindingFlags.NonPublic Or BindingFlags.Instance
-    Private Shared ReadOnly Messages As New List(Of String)
+    Private Shared ReadOnly Messages As New List(Of String), seen As New Dictionary(Of Form, Date)
 
     ''' <summary>Answers the modal dialogs a job shows: message boxes are noted and closed, file dialogs take Prm.</summary>
     Private Shared Sub Answer()
@@ -16,6 +16,10 @@ Public Class ParameterWindows547Tests
                 Messages.Add(CStr(f.GetType().GetField("msgbox_text", Hidden).GetValue(f)))
                 f.Close()
             ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso TypeOf f.GetType().GetField("owner", Hidden).GetValue(f) Is FileDialog Then
+                ' Answered once the dialog has listed its folder (closing it while it lists can hang Mono's dialog).
+                If Not seen.ContainsKey(f) Then seen(f) = Date.Now
+                If Date.Now < seen(f).AddSeconds(1.5) Then Continue For
+                seen.Remove(f)
                 Dim d = f.GetType().GetField("owner", Hidden).GetValue(f)
                 CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(d), ComboBox).Text = fileAnswer
                 CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(d), Button).PerformClick()
@@ -131,7 +135,7 @@ Public Class ParameterWindows547Tests
     ''' (code 0x36) reach the stand-in, the first starting with that pixel's bit.</summary>
     Private Shared Sub SendsTheLogo(Of T As Form)(model As String, logo As Func(Of T, MenuItem))
         Connect(model)
-        fileAnswer = Path.Combine(Path.GetTempPath(), "w11-logo.bmp")
+        fileAnswer = Path.Combine(Path.GetTempPath(), "w11-logo.dat")
         Using bmp As New Bitmap(128, 64)
             Graphics.FromImage(bmp).Clear(Color.White)
             bmp.SetPixel(0, 0, Color.Black)
