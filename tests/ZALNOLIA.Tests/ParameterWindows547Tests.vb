@@ -34,25 +34,25 @@ Public Class ParameterWindows547Tests
         StartDevice(model)
         answerer = New Timer With {.Interval = 50, .Enabled = True}
         AddHandler answerer.Tick, AddressOf Answer
-        OpenMainWindow(model)
+        ' A late Log call of an earlier (closed) main window reopens the log file; the new window's Load needs it free.
+        For Each m In mains
+            Try
+                m.closeLogFile()
+            Catch
+            End Try
+        Next
+        mains.Add(OpenMainWindow(model))
         mainForm.btnConnect.PerformClick()
         Pump(800)
-        Console.WriteLine("DBG " & mainForm.IsDisposed & " " & mainForm.txtStatus.IsDisposed & " " & saveOptions & " " & mainForm.GetHashCode())
         Assert.True(isDeviceConnected)
         Messages.Clear()
     End Sub
 
-    Private Shared answerer As Timer
+    Private Shared answerer As Timer, mains As New List(Of frmMain)
 
     Private Shared Sub Done()
         mainForm.btnDisconnect.PerformClick()
         mainForm.Close()
-        Try
-            File.Open("J89W01.LOG", FileMode.Append).Close()
-            Console.WriteLine("DBG log free " & Application.OpenForms.Count)
-        Catch ex As Exception
-            Console.WriteLine("DBG log held " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(x) x.Name & x.Visible)))
-        End Try
         answerer.Dispose()
     End Sub
 
@@ -75,7 +75,6 @@ Public Class ParameterWindows547Tests
             tm.Start()
             mainForm.btnParamSettings2.PerformClick()
         End Using
-        Console.WriteLine("DBG after " & mainForm.IsDisposed & " " & mainForm.txtStatus.IsDisposed)
         Assert.True(ran, "no parameter window opened")
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
@@ -274,6 +273,7 @@ Public Class ParameterWindows547Tests
                                                      End Sub)
                        Dim report = File.ReadAllLines(fileAnswer)
                        Assert.StartsWith("EVENT TYPE" & vbTab & "DATE", report(0))
+                       Assert.StartsWith("Mode Change" & vbTab, report(1))
                    Finally
                        fileAnswer = Prm
                    End Try
