@@ -1,0 +1,100 @@
+Imports System.Reflection
+
+''' <summary>Parameter windows of the 509, 519, 319 and 319-CAN groups, opened from the main window, against the stand-in.</summary>
+Public Class ParameterWindows509Tests
+    Private Const Hidden = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    ''' <summary>Answers the modal dialogs a job shows: message boxes are closed (texts kept), file dialogs take the next name.</summary>
+    Private Class Dialogs
+        Implements IDisposable
+        Public ReadOnly Messages As New List(Of String), Files As New Queue(Of String)
+        Private WithEvents Tmr As New Timer With {.Interval = 50, .Enabled = True}
+
+        Private Sub Answer() Handles Tmr.Tick
+            For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+                If f.GetType().Name = "MessageBoxForm" Then
+                    Messages.Add(CStr(f.GetType().GetField("msgbox_text", Hidden).GetValue(f)))
+                    f.Close()
+                ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso Files.Count > 0 Then
+                    Dim d = f.GetType().GetField("owner", Hidden).GetValue(f)
+                    If Not TypeOf d Is FileDialog Then Continue For
+                    CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(d), ComboBox).Text = Files.Dequeue()
+                    CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(d), Button).PerformClick()
+                End If
+            Next
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Tmr.Dispose()
+        End Sub
+    End Class
+
+    ''' <summary>Stand-in and main window for the model, connected.</summary>
+    Private Shared Sub Connect(model As String)
+        StartDevice(model)
+        OpenMainWindow(model)
+        mainForm.btnConnect.PerformClick()
+        Pump(800)
+        Assert.True(isDeviceConnected)
+    End Sub
+
+    ''' <summary>Opens the model's window with btnParamSettings2 and runs the body inside its modal loop.</summary>
+    Private Shared Sub InWindow(Of T As Form)(body As Action(Of T))
+        Dim failure As Exception = Nothing, ran = False
+        Using tmr As New Timer With {.Interval = 100}
+            AddHandler tmr.Tick, Sub()
+                                     Dim w = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                     If w Is Nothing OrElse ran Then Return
+                                     ran = True
+                                     tmr.Stop()
+                                     Try
+                                         body(w)
+                                     Catch ex As Exception
+                                         failure = ex
+                                     End Try
+                                     If Not w.IsDisposed AndAlso w.Visible Then w.Close()
+                                 End Sub
+            tmr.Start()
+            mainForm.btnParamSettings2.PerformClick()
+        End Using
+        Assert.True(ran, GetType(T).Name & " did not open")
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    Private Shared Function Box(w As Form, name As String) As TextBox
+        Return CType(w.Controls.Find(name, True).First(), TextBox)
+    End Function
+
+    Private Shared Function Peek(address As Integer) As Integer
+        Return Convert.ToInt32(Ctl("peek " & address & " 1"), 16)
+    End Function
+
+    <Fact>
+    Public Sub Window509ReadsChangesWritesAndRoundTripsAPrmFile()
+        Ui.Run(Sub()
+                   Connect("509")
+                   Dim prm = Path.Combine(Path.GetTempPath(), "w509.prm")
+                   File.Delete(prm)
+                   Using d As New Dialogs
+                       InWindow(Of frmParameters509)(Sub(w)
+                                                         w.MenuItem2.PerformClick()
+                                                         Assert.Equal(CStr(Peek(208)), Box(w, "txtpgm04").Text)
+                                                         Box(w, "txtpgm04").Text = "9"
+                                                         w.MenuItem5.PerformClick()
+                                                         Assert.Equal(9, Peek(208))
+                                                         d.Files.Enqueue(prm)
+                                                         w.MenuItem6.PerformClick()
+                                                     End Sub)
+                       Assert.Equal(Ctl("peek 0 768"), BitConverter.ToString(File.ReadAllBytes(prm), 0, 768).Replace("-", " "))
+                       Ctl("poke 208 05")
+                       InWindow(Of frmParameters509)(Sub(w)
+                                                         d.Files.Enqueue(prm)
+                                                         w.MenuItem14.PerformClick()
+                                                         Assert.Equal("9", Box(w, "txtpgm04").Text)
+                                                         w.MenuItem8.PerformClick()
+                                                         Assert.False(w.Visible)
+                                                     End Sub)
+                   End Using
+               End Sub)
+    End Sub
+End Class
