@@ -765,7 +765,7 @@ Partial Public Class frmParameter319J
         End Select
         Return FormatNumber(tmpMultipler * data, 1)
     End Function
-    Private Function formatDataValueReverse(ByVal data As Double, ByVal dataType As String) As Double
+    Private Function formatDataValueReverse(ByVal data As String, ByVal dataType As String) As Double
         Dim tmpMultipler As Double = 1
         Select Case dataType
             Case "0"
@@ -785,7 +785,7 @@ Partial Public Class frmParameter319J
             Case Else
                 tmpMultipler = 1
         End Select
-        Return FormatNumber(tmpMultipler * data, 1)
+        Return FormatNumber(tmpMultipler * CDbl(data.Replace(".", ",")), 1)
     End Function
     Private Function assignLimits(ByVal limitValue As String, ByVal currentValue As String) As String
         Dim firstLimit As Integer

@@ -4,6 +4,19 @@ Imports ADODB
 Partial Public Class frmParameter319J
 	Inherits System.Windows.Forms.Form
 
+    Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
+        Try
+            parameterHoursModified = True
+            restoreParameters()
+            saveParametersToDevice = False
+            saveParametersToFile = True
+            saveAsParametersToFile = False
+            Me.Close()
+        Catch ex As Exception
+            MsgBox(LangBufferHash("paramWriteFailFile"))
+            Me.Close()
+        End Try
+    End Sub
     Private Sub MenuItem8_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem8.Click
         Me.Close()
     End Sub

@@ -44,6 +44,8 @@ Partial Public Class frmParameter319J
     ''' </summary>
     Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
         DownloadFail = False
+        ' Cleared before the read: the write's last read-back leaves it set.
+        downloadFlag = False
         ' Writing is blocked until the read has finished and succeeded.
         miSavingToDevice.Enabled = False
         MenuItem2.Enabled = False

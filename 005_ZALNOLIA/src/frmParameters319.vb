@@ -42,6 +42,8 @@ Partial Public Class frmParameters319
     Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
 
         DownloadFail = False
+        ' Cleared before the read: the write's last read-back leaves it set.
+        downloadFlag = False
         Me.miSavingToDevice.Enabled = False
         Me.MenuItem2.Enabled = False
         Me.TabControl1.SelectedTab = Me.TabControl1.TabPages.Item(0)
@@ -183,6 +185,19 @@ Partial Public Class frmParameters319
         Else
             MsgBox(LangugaeManagment.LangBufferHash.Item("nothingToDownload"))
         End If
+    End Sub
+    Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
+        Try
+            parameterHoursModified = True
+            restoreParameters()
+            saveParametersToDevice = False
+            saveParametersToFile = True
+            saveAsParametersToFile = False
+            Me.Close()
+        Catch ex As Exception
+            MsgBox(LangBufferHash("paramWriteFailFile"))
+            Me.Close()
+        End Try
     End Sub
     Private Sub MenuItem8_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem8.Click
         Me.Close()

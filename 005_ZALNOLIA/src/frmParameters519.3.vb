@@ -805,10 +805,11 @@ Partial Public Class frmParameters519
     End Function
 
     ''' <summary>
-    ''' Inverse of formatDataValue, so 2.5 with "x0.1" gives 25.
+    ''' Inverse of formatDataValue, so 2.5 with "x0.1" gives 25. The dot that volt and bar boxes show is read
+    ''' as the decimal comma of the program's culture.
     ''' </summary>
-    Private Function formatDataValueReverse(ByVal data As Double, ByVal dataType As String) As Double
-        Return FormatNumber(data / dataScale(dataType), 1)
+    Private Function formatDataValueReverse(ByVal data As String, ByVal dataType As String) As Double
+        Return FormatNumber(CDbl(data.Replace(".", ",")) / dataScale(dataType), 1)
     End Function
 
     Private Function dataScale(ByVal dataType As String) As Double

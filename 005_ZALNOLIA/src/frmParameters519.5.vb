@@ -51,6 +51,19 @@ Partial Public Class frmParameters519
         End If
     End Sub
 
+    Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
+        Try
+            parameterHoursModified = True
+            restoreParameters()
+            saveParametersToDevice = False
+            saveParametersToFile = True
+            saveAsParametersToFile = False
+            Me.Close()
+        Catch ex As Exception
+            MsgBox(LangBufferHash("paramWriteFailFile"))
+            Me.Close()
+        End Try
+    End Sub
     Private Sub MenuItem15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem15.Click
         frmLogo.ShowDialog(Me)
     End Sub

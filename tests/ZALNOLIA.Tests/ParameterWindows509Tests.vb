@@ -15,14 +15,22 @@ Public Class ParameterWindows509Tests
                 If f.GetType().Name = "MessageBoxForm" Then
                     Messages.Add(CStr(f.GetType().GetField("msgbox_text", Hidden).GetValue(f)))
                     f.Close()
-                ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso Files.Count > 0 Then
+                ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso Files.Count > 0 AndAlso Shown(f) Then
                     Dim d = f.GetType().GetField("owner", Hidden).GetValue(f)
                     If Not TypeOf d Is FileDialog Then Continue For
                     CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(d), ComboBox).Text = Files.Dequeue()
                     CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(d), Button).PerformClick()
+                    Seen.Remove(f)
                 End If
             Next
         End Sub
+
+        ' A file dialog is answered once it has shown for half a second, after its folder listing.
+        Private ReadOnly Seen As New Dictionary(Of Form, Date)
+        Private Function Shown(f As Form) As Boolean
+            If Not Seen.ContainsKey(f) Then Seen(f) = Now
+            Return (Now - Seen(f)).TotalMilliseconds > 500
+        End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
             Tmr.Dispose()
@@ -39,11 +47,11 @@ Public Class ParameterWindows509Tests
     End Sub
 
     ''' <summary>Opens the model's window with btnParamSettings2 and runs the body inside its modal loop.</summary>
-    Private Shared Sub InWindow(Of T As Form)(body As Action(Of T))
+    Private Shared Sub InWindow(body As Action(Of Form))
         Dim failure As Exception = Nothing, ran = False
         Using tmr As New Timer With {.Interval = 100}
             AddHandler tmr.Tick, Sub()
-                                     Dim w = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                     Dim w = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Name.StartsWith("frmParameter"))
                                      If w Is Nothing OrElse ran Then Return
                                      ran = True
                                      tmr.Stop()
@@ -57,8 +65,12 @@ Public Class ParameterWindows509Tests
             tmr.Start()
             mainForm.btnParamSettings2.PerformClick()
         End Using
-        Assert.True(ran, GetType(T).Name & " did not open")
+        Assert.True(ran, "no parameter window opened")
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    Private Shared Sub Click(w As Form, item As String)
+        CType(w.GetType().GetProperty(item, Hidden).GetValue(w), MenuItem).PerformClick()
     End Sub
 
     Private Shared Function Box(w As Form, name As String) As TextBox
@@ -69,31 +81,37 @@ Public Class ParameterWindows509Tests
         Return Convert.ToInt32(Ctl("peek " & address & " 1"), 16)
     End Function
 
-    <Fact>
-    Public Sub Window509ReadsChangesWritesAndRoundTripsAPrmFile()
+    <Theory>
+    <InlineData("509", "frmParameters509", "MenuItem14")>
+    <InlineData("519-J", "frmParameters519", "MenuItem14")>
+    <InlineData("317-MPU", "frmParameters319", "MenuItem17")>
+    <InlineData("517-CAN", "frmParameter319J", "MenuItem17")>
+    Public Sub WindowReadsChangesWritesAndRoundTripsAPrmFile(model As String, window As String, openItem As String)
         Ui.Run(Sub()
-                   Connect("509")
-                   Dim prm = Path.Combine(Path.GetTempPath(), "w509.prm")
-                   File.Delete(prm)
                    Using d As New Dialogs
-                       InWindow(Of frmParameters509)(Sub(w)
-                                                         w.MenuItem2.PerformClick()
-                                                         Assert.Equal(CStr(Peek(208)), Box(w, "txtpgm04").Text)
-                                                         Box(w, "txtpgm04").Text = "9"
-                                                         w.MenuItem5.PerformClick()
-                                                         Assert.Equal(9, Peek(208))
-                                                         d.Files.Enqueue(prm)
-                                                         w.MenuItem6.PerformClick()
-                                                     End Sub)
+                       Connect(model)
+                       Dim prm = Path.Combine(Path.GetTempPath(), "w12a.prm")
+                       File.Delete(prm)
+                       InWindow(Sub(w)
+                                    Assert.Equal(window, w.Name)
+                                    Click(w, "MenuItem2")
+                                    Assert.Equal(CStr(Peek(208)), Box(w, "txtpgm04").Text)
+                                    Box(w, "txtpgm04").Text = "9"
+                                    Click(w, "miSavingToDevice")
+                                    Assert.Equal(9, Peek(208))
+                                    d.Files.Enqueue(prm)
+                                    Click(w, "MenuItem6")
+                                End Sub)
                        Assert.Equal(Ctl("peek 0 768"), BitConverter.ToString(File.ReadAllBytes(prm), 0, 768).Replace("-", " "))
                        Ctl("poke 208 05")
-                       InWindow(Of frmParameters509)(Sub(w)
-                                                         d.Files.Enqueue(prm)
-                                                         w.MenuItem14.PerformClick()
-                                                         Assert.Equal("9", Box(w, "txtpgm04").Text)
-                                                         w.MenuItem8.PerformClick()
-                                                         Assert.False(w.Visible)
-                                                     End Sub)
+                       InWindow(Sub(w)
+                                    d.Files.Enqueue(prm)
+                                    Click(w, openItem)
+                                    Assert.Equal("9", Box(w, "txtpgm04").Text)
+                                    Click(w, "MenuItem8")
+                                    Assert.False(w.Visible)
+                                End Sub)
+                       Assert.Contains(LangBufferHash("strMainSaved"), d.Messages)
                    End Using
                End Sub)
     End Sub
