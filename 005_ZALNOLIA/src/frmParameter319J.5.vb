@@ -33,6 +33,7 @@ Partial Public Class frmParameter319J
         ' Disabled so a second click cannot start another download before this handler finishes;
         ' it is re-enabled at the end.
         mItemEventLog.Enabled = False
+        createEventLogDataTable()
         mainForm.downloadParametersForEventLOG()
         parameterHoursModified = False
         MenuItem5.Enabled = True

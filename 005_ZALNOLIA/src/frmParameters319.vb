@@ -207,6 +207,7 @@ Partial Public Class frmParameters319
     End Sub
     Private Sub mItemEventLog_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mItemEventLog.Click
         mItemEventLog.Enabled = False
+        createEventLogDataTable()
         mainForm.downloadParametersForEventLOG()
         parameterHoursModified = False
         MenuItem5.Enabled = True

@@ -233,6 +233,7 @@ Partial Public Class frmParameters509
 
     Private Sub miEventLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miEventLog.Click
         miEventLog.Enabled = False
+        createEventLogDataTable()
         mainForm.downloadParametersForEventLOG()
 
         MenuItem2.Enabled = False
@@ -260,6 +261,7 @@ Partial Public Class frmParameters509
 
     Private Sub mItemEventLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mItemEventLog.Click
         mItemEventLog.Enabled = False
+        createEventLogDataTable()
         mainForm.downloadParametersForEventLOG()
 
         parameterHoursModified = False

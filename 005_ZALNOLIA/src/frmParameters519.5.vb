@@ -77,6 +77,7 @@ Partial Public Class frmParameters519
         ' Disabled first so a second click cannot start another download while this one runs; it
         ' is re-enabled only at the end.
         mItemEventLog.Enabled = False
+        createEventLogDataTable()
         mainForm.downloadParametersForEventLOG()
         parameterHoursModified = False
 

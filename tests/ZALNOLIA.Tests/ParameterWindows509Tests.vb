@@ -1,4 +1,5 @@
 Imports System.Reflection
+Imports System.Drawing
 
 ''' <summary>Parameter windows of the 509, 519, 319 and 319-CAN groups, opened from the main window, against the stand-in.</summary>
 Public Class ParameterWindows509Tests
@@ -48,10 +49,15 @@ Public Class ParameterWindows509Tests
 
     ''' <summary>Opens the model's window with btnParamSettings2 and runs the body inside its modal loop.</summary>
     Private Shared Sub InWindow(body As Action(Of Form))
+        Inside("frmParameter", AddressOf mainForm.btnParamSettings2.PerformClick, body)
+    End Sub
+
+    ''' <summary>Runs open, and the body inside the modal loop of the form it shows (name starts with prefix).</summary>
+    Private Shared Sub Inside(prefix As String, open As Action, body As Action(Of Form))
         Dim failure As Exception = Nothing, ran = False
         Using tmr As New Timer With {.Interval = 100}
             AddHandler tmr.Tick, Sub()
-                                     Dim w = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Name.StartsWith("frmParameter"))
+                                     Dim w = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Name.StartsWith(prefix) AndAlso f.Visible)
                                      If w Is Nothing OrElse ran Then Return
                                      ran = True
                                      tmr.Stop()
@@ -63,9 +69,9 @@ Public Class ParameterWindows509Tests
                                      If Not w.IsDisposed AndAlso w.Visible Then w.Close()
                                  End Sub
             tmr.Start()
-            mainForm.btnParamSettings2.PerformClick()
+            open()
         End Using
-        Assert.True(ran, "no parameter window opened")
+        Assert.True(ran, prefix & " did not open")
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
@@ -112,6 +118,58 @@ Public Class ParameterWindows509Tests
                                     Assert.False(w.Visible)
                                 End Sub)
                        Assert.Contains(LangBufferHash("strMainSaved"), d.Messages)
+                   End Using
+               End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData("509-CAN", "MenuItem15")>
+    <InlineData("519", "MenuItem15")>
+    <InlineData("319", "MenuItem18")>
+    <InlineData("319-CAN", "MenuItem18")>
+    Public Sub LogoReadFromAPictureIsSentToTheDevice(model As String, logoItem As String)
+        Ui.Run(Sub()
+                   Using d As New Dialogs
+                       Connect(model)
+                       Dim png = Path.Combine(Path.GetTempPath(), "w12a-logo.png")
+                       Using bmp As New Bitmap(128, 64), g = Graphics.FromImage(bmp)
+                           g.Clear(Color.White)
+                           g.FillRectangle(Brushes.Black, 0, 0, 64, 64)
+                           bmp.Save(png)
+                       End Using
+                       InWindow(Sub(w) Inside("frmLogo", Sub() Click(w, logoItem), Sub(logo)
+                                                                                     d.Files.Enqueue(png)
+                                                                                     CType(logo.Controls("btnRead"), Button).PerformClick()
+                                                                                     Pump(1000)
+                                                                                     CType(logo.Controls("btnWrite"), Button).PerformClick()
+                                                                                 End Sub))
+                       Dim sent = Ctl("rx 40").Split("|"c).Select(Function(f) f.Trim()).Where(Function(f) f.StartsWith("AA 22 36")).ToList()
+                       Assert.Equal(32, sent.Count)
+                       Assert.StartsWith("AA 22 36 00 00 " & String.Join(" ", Enumerable.Repeat("FF", 32)), sent(0))
+                   End Using
+               End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData("TJ-509", "mItemEventLog")>
+    <InlineData("509-MPU", "miEventLog")>
+    <InlineData("519-CAN", "mItemEventLog")>
+    <InlineData("319-MPU", "mItemEventLog")>
+    <InlineData("317-CAN", "mItemEventLog")>
+    Public Sub EventLogIsReadAndWrittenAsTheXlsReport(model As String, item As String)
+        Ui.Run(Sub()
+                   Using d As New Dialogs
+                       Connect(model)
+                       Dim xls = Path.Combine(Path.GetTempPath(), "w12a-events.xls")
+                       File.Delete(xls)
+                       InWindow(Sub(w)
+                                    d.Files.Enqueue(xls)
+                                    Click(w, item)
+                                End Sub)
+                       Assert.True(File.Exists(xls), String.Join(" | ", d.Messages))
+                       Dim lines = File.ReadAllLines(xls)
+                       Assert.StartsWith("EVENT TYPE", lines(0))
+                       Assert.Contains(d.Messages, Function(m) m.StartsWith("Event Log Reported To"))
                    End Using
                End Sub)
     End Sub
