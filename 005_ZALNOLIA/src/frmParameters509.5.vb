@@ -14,6 +14,8 @@ Partial Public Class frmParameters509
     End Sub
     Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
         DownloadFail = False
+        ' Cleared before the read: the write's last read-back leaves it set.
+        downloadFlag = False
         miSavingToDevice.Enabled = False
         TabControl1.SelectedTab = TabControl1.TabPages(0)
         MenuItem2.Enabled = False

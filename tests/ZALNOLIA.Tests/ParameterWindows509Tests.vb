@@ -105,6 +105,8 @@ Public Class ParameterWindows509Tests
                                     Box(w, "txtpgm04").Text = "9"
                                     Click(w, "miSavingToDevice")
                                     Assert.Equal(9, Peek(208))
+                                    Click(w, "MenuItem2")
+                                    Assert.Equal("9", Box(w, "txtpgm04").Text)
                                     d.Files.Enqueue(prm)
                                     Click(w, "MenuItem6")
                                 End Sub)
