@@ -4,6 +4,19 @@ Imports ADODB
 Partial Public Class frmParameter319J
 	Inherits System.Windows.Forms.Form
 
+    Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
+        Try
+            parameterHoursModified = True
+            restoreParameters()
+            saveParametersToDevice = False
+            saveParametersToFile = True
+            saveAsParametersToFile = False
+            Me.Close()
+        Catch ex As Exception
+            MsgBox(LangBufferHash("paramWriteFailFile"))
+            Me.Close()
+        End Try
+    End Sub
     Private Sub MenuItem8_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem8.Click
         Me.Close()
     End Sub
@@ -20,6 +33,7 @@ Partial Public Class frmParameter319J
         ' Disabled so a second click cannot start another download before this handler finishes;
         ' it is re-enabled at the end.
         mItemEventLog.Enabled = False
+        createEventLogDataTable()
         mainForm.downloadParametersForEventLOG()
         parameterHoursModified = False
         MenuItem5.Enabled = True
