@@ -2,7 +2,7 @@
 # Builds every part and runs every test; the last line is "N passed, N failed".
 set -o pipefail
 cd "$(dirname "$0")/.."
-export MONO_IOMAP=all
+export MONO_IOMAP=all PATH="$PWD/stubs/notepad:$PATH"
 log=$(mktemp)
 rc=0
 for p in 001_Updater/src/Updater.csproj 002_RainbowTools/src/Rainbow.Tools.csproj \
@@ -13,6 +13,7 @@ done
 dotnet test tests/Rainbow.Tests 2>&1 | tee -a "$log" || rc=1
 # ZALNOLIA reads its files from the folder of the process's exe: its tests run in xunit's console runner
 # beside them, on a display, against the device stand-in over its pty (LD_PRELOAD: stubs/device/ptyshim.c).
+bash scripts/start-printer.sh
 if dotnet build tests/ZALNOLIA.Tests -nologo -v q && bash stubs/device/start.sh >/dev/null; then
   [ -n "$DISPLAY" ] || { pgrep -f "Xvfb :99" >/dev/null || { Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 & sleep 1; }; export DISPLAY=:99; }
   ( cd tests/ZALNOLIA.Tests/bin/Debug/net48 && LD_PRELOAD=$PWD/../../../../../stubs/device/bin/ptyshim.so \

@@ -5,9 +5,11 @@ set -e
 cd "$(dirname "$0")/.."
 dotnet build 005_ZALNOLIA/src/ZALNOLIA.vbproj -nologo -v q
 bash stubs/device/start.sh
+bash scripts/start-printer.sh
 if [ -z "$DISPLAY" ]; then
   pgrep -f "Xvfb :99" >/dev/null || { Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 & sleep 1; }
   export DISPLAY=:99
 fi
+export PATH="$PWD/stubs/notepad:$PATH"
 cd 005_ZALNOLIA/src/bin/Debug/net48
 MONO_IOMAP=all LD_PRELOAD="$PWD/../../../../../stubs/device/bin/ptyshim.so" exec mono Rainbow.exe
