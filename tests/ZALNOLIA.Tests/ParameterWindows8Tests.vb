@@ -1,0 +1,111 @@
+Imports System.Reflection
+
+''' <summary>The parameter windows of the 8-byte models, opened from the main window's btnParamSettings2, each job
+''' through the window's own menu against the device stand-in.</summary>
+Public Class ParameterWindows8Tests
+    ' While the modal windows run, one timer answers the dialogs (file dialogs get the next name of files, message
+    ' boxes are noted in shown and closed, the print dialog is confirmed) and one runs the steps in the window.
+    Private ReadOnly files As New Queue(Of String), shown As New List(Of String), steps As New Queue(Of Action(Of Form))
+    Private failure As Exception
+    Private ReadOnly prm As String = Path.Combine(Path.GetTempPath(), "w8-" & Process.GetCurrentProcess().Id & ".prm")
+
+    Private Shared Function Field(o As Object, name As String) As Object
+        Dim t = o.GetType()
+        Do Until t.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance) IsNot Nothing
+            t = t.BaseType
+        Loop
+        Return t.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o)
+    End Function
+
+    Private Sub Answer(sender As Object, e As EventArgs)
+        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+            If f.GetType().Name = "DialogForm" AndAlso f.Visible Then
+                Dim owner = Field(f, "owner")
+                If TypeOf owner Is FileDialog AndAlso files.Count > 0 Then
+                    CType(Field(owner, "fileNameComboBox"), ComboBox).Text = files.Dequeue()
+                    CType(Field(owner, "openSaveButton"), Button).PerformClick()
+                ElseIf TypeOf owner Is PrintDialog Then
+                    CType(Field(owner, "accept_button"), Button).PerformClick()
+                End If
+            ElseIf f.GetType().Name = "MessageBoxForm" Then
+                shown.Add(CStr(Field(f, "msgbox_text")))
+                f.Close()
+            End If
+        Next
+    End Sub
+
+    Private Sub NextStep(sender As Object, e As EventArgs)
+        Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible)
+        If f Is Nothing OrElse Not f.Name.StartsWith("frmParameter") OrElse steps.Count = 0 Then Return
+        Try
+            steps.Dequeue()(f)
+        Catch ex As Exception
+            failure = ex
+            steps.Clear()
+            f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>Opens the model's parameter window from the main window and runs the steps in it.</summary>
+    Private Sub InWindow(ParamArray body() As Action(Of Form))
+        For Each s In body : steps.Enqueue(s) : Next
+        Using t As New Timer With {.Interval = 100}, d As New Timer With {.Interval = 50}
+            AddHandler t.Tick, AddressOf NextStep
+            AddHandler d.Tick, AddressOf Answer
+            t.Start()
+            d.Start()
+            mainForm.btnParamSettings2.PerformClick()
+            Pump(300)
+        End Using
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+        Assert.Empty(steps)
+    End Sub
+
+    Private Shared Function Box(f As Form, name As String) As Control
+        Return f.Controls.Find(name, True).Single()
+    End Function
+
+    Private Shared Sub Click(f As Form, item As String)
+        CType(f.GetType().GetProperty(item, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(f), MenuItem).PerformClick()
+    End Sub
+
+    Private Shared Sub Connect(model As String)
+        StartDevice(model)
+        OpenMainWindow(model)
+        mainForm.btnConnect.PerformClick()
+        Pump(800)
+    End Sub
+
+    ''' <summary>Read, shown values, one value changed and written, .prm saved and opened again.</summary>
+    Private Sub ReadWriteSaveOpen(model As String, name As String, addr As Integer, shownAs As Func(Of Integer, String), newText As String, newByte As Integer)
+        Connect(model)
+        Dim before = Convert.ToInt32(Ctl("peek " & addr & " 1"), 16)
+        InWindow(Sub(f) Click(f, "MenuItem2"),
+                 Sub(f)
+                     Assert.Equal(shownAs(before), Box(f, name).Text)
+                     Box(f, name).Text = newText
+                     Click(f, "MenuItem5")
+                 End Sub)
+        Pump(500)
+        Assert.Equal(newByte.ToString("X2"), Ctl("peek " & addr & " 1"))
+        File.Delete(prm)
+        files.Enqueue(prm)
+        InWindow(Sub(f) Click(f, "MenuItem2"), Sub(f) Click(f, "MenuItem6"))
+        Dim image = File.ReadAllBytes(prm)
+        Assert.Equal(Ctl("peek 0 256"), BitConverter.ToString(image, 0, 256).Replace("-", " "))
+        image(addr) = CByte(before)
+        File.WriteAllBytes(prm, image)
+        files.Enqueue(prm)
+        InWindow(Sub(f) Click(f, "MenuItem3"),
+                 Sub(f)
+                     Assert.Equal(shownAs(before), Box(f, name).Text)
+                     Click(f, "MenuItem8")
+                 End Sub)
+        Assert.Contains(LangBufferHash("strMainSaved"), shown)
+    End Sub
+
+    <Fact>
+    Public Sub GenericWindowReadsWritesSavesAndOpens()
+        Ui.Run(Sub() ReadWriteSaveOpen("307", "txtpgm6", 218, Function(v) FormatNumber(v * 2, 1), "360", 180))
+    End Sub
+End Class
