@@ -49,11 +49,9 @@ Public Class ParameterWindows8Tests
     ''' <summary>Opens the model's parameter window from the main window and runs the steps in it.</summary>
     Private Sub InWindow(ParamArray body() As Action(Of Form))
         For Each s In body : steps.Enqueue(s) : Next
-        Using t As New Timer With {.Interval = 100}, d As New Timer With {.Interval = 50}
+        Using t As New Timer With {.Interval = 100}
             AddHandler t.Tick, AddressOf NextStep
-            AddHandler d.Tick, AddressOf Answer
             t.Start()
-            d.Start()
             mainForm.btnParamSettings2.PerformClick()
             Pump(300)
         End Using
@@ -69,7 +67,23 @@ Public Class ParameterWindows8Tests
         CType(f.GetType().GetProperty(item, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(f), MenuItem).PerformClick()
     End Sub
 
+    ''' <summary>The stand-in and the main window for the model, connected; the body runs while the dialogs are answered.</summary>
+    Private Sub Connected(model As String, body As Action)
+        Ui.Run(Sub()
+                   Using d As New Timer With {.Interval = 50}
+                       AddHandler d.Tick, AddressOf Answer
+                       d.Start()
+                       Connect(model)
+                       body()
+                   End Using
+               End Sub)
+    End Sub
+
     Private Shared Sub Connect(model As String)
+        If mainForm IsNot Nothing AndAlso mainForm.Visible Then
+            mainForm.btnDisconnect.PerformClick()
+            mainForm.Close()
+        End If
         StartDevice(model)
         OpenMainWindow(model)
         mainForm.btnConnect.PerformClick()
@@ -77,8 +91,7 @@ Public Class ParameterWindows8Tests
     End Sub
 
     ''' <summary>Read, shown values, one value changed and written, .prm saved and opened again.</summary>
-    Private Sub ReadWriteSaveOpen(model As String, name As String, addr As Integer, shownAs As Func(Of Integer, String), newText As String, newByte As Integer)
-        Connect(model)
+    Private Sub ReadWriteSaveOpen(name As String, addr As Integer, shownAs As Func(Of Integer, String), newText As String, newByte As Integer)
         Dim before = Convert.ToInt32(Ctl("peek " & addr & " 1"), 16)
         InWindow(Sub(f) Click(f, "MenuItem2"),
                  Sub(f)
@@ -104,8 +117,14 @@ Public Class ParameterWindows8Tests
         Assert.Contains(LangBufferHash("strMainSaved"), shown)
     End Sub
 
-    <Fact>
-    Public Sub GenericWindowReadsWritesSavesAndOpens()
-        Ui.Run(Sub() ReadWriteSaveOpen("307", "txtpgm6", 218, Function(v) FormatNumber(v * 2, 1), "360", 180))
+    <Theory>
+    <InlineData("307", "txtpgm6")>
+    <InlineData("517", "txtpgm4")>
+    <InlineData("217", "txtpgm6")>
+    <InlineData("215", "txtpgm4")>
+    <InlineData("227", "txtpgm4")>
+    <InlineData("327", "txtpgm6")>
+    Public Sub WindowReadsWritesSavesAndOpens(model As String, genLow As String)
+        Connected(model, Sub() ReadWriteSaveOpen(genLow, 218, Function(v) FormatNumber(v * 2, 1), "360", 180))
     End Sub
 End Class
