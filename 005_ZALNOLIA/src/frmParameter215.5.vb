@@ -67,6 +67,8 @@ Partial Public Class frmParameter215
         Else
             selectedSteadyLed = make8BitString(LED2)
         End If
+        ' The boxes are read back before the pages are cleared.
+        If downloaded = True Then restoreParameters307()
 
         TabControl1.SelectedTab = TabControl1.TabPages(0)
         MenuItem2.Enabled = False
@@ -94,7 +96,6 @@ Partial Public Class frmParameter215
         ' Values are copied into the device fields only after a download. The save is then flagged
         ' for the device rather than the file.
         If downloaded = True Then
-            restoreParameters307()
             saveParametersToDevice = True
             saveParametersToFile = False
         Else
