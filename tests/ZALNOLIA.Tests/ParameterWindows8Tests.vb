@@ -82,6 +82,7 @@ Public Class ParameterWindows8Tests
     Private Shared Sub Connect(model As String)
         If mainForm IsNot Nothing AndAlso mainForm.Visible Then
             mainForm.btnDisconnect.PerformClick()
+            mainForm.SerialPortOne.Close()
             mainForm.Close()
         End If
         StartDevice(model)
@@ -126,5 +127,40 @@ Public Class ParameterWindows8Tests
     <InlineData("327", "txtpgm6")>
     Public Sub WindowReadsWritesSavesAndOpens(model As String, genLow As String)
         Connected(model, Sub() ReadWriteSaveOpen(genLow, 218, Function(v) FormatNumber(v * 2, 1), "360", 180))
+    End Sub
+
+    <Theory>
+    <InlineData("307")>
+    <InlineData("215")>
+    <InlineData("217")>
+    <InlineData("227")>
+    Public Sub PrintToFileWritesParametersTxtAndHandsItToNotepad(model As String)
+        Dim log = Path.GetTempFileName()
+        Environment.SetEnvironmentVariable("NOTEPAD_LOG", log)
+        File.Delete("parameters.txt")
+        Connected(model, Sub()
+                             InWindow(Sub(f) Click(f, "MenuItem2"), Sub(f) Click(f, "MenuItem12"), Sub(f) Click(f, "MenuItem8"))
+                             Assert.Contains(FormatNumber(Convert.ToInt32(Ctl("peek 218 1"), 16) * 2, 1), File.ReadAllText("parameters.txt"))
+                         End Sub)
+        Assert.EndsWith("parameters.txt", File.ReadAllText(log).Trim())
+    End Sub
+
+    <Theory>
+    <InlineData("307")>
+    <InlineData("215")>
+    <InlineData("217")>
+    <InlineData("227")>
+    Public Sub PrintSendsTheParametersToTheChosenPrinter(model As String)
+        Dim pdf = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim start = DateTime.Now
+        Dim printed = Function() Directory.Exists(pdf) AndAlso Directory.GetFiles(pdf).Any(Function(x) File.GetLastWriteTime(x) > start)
+        Connected(model, Sub()
+                             InWindow(Sub(f) Click(f, "MenuItem2"), Sub(f) Click(f, "MenuItem13"), Sub(f) Click(f, "MenuItem8"))
+                             For i = 1 To 50
+                                 If printed() Then Exit For
+                                 Pump(200)
+                             Next
+                         End Sub)
+        Assert.True(printed())
     End Sub
 End Class
