@@ -654,7 +654,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub btnParamSettings_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnParamSettings_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnParamSettings2.Click
 
         System.GC.Collect()
         showParameterWindow()
