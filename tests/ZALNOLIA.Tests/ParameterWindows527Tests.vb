@@ -1,0 +1,117 @@
+Imports System.Reflection
+
+Public Class ParameterWindows527Tests
+    Private Const Hidden = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    ''' <summary>Answers the modal dialogs a job shows: message boxes are closed (texts kept), file dialogs take the next name.</summary>
+    Private Class Dialogs
+        Implements IDisposable
+        Public ReadOnly Messages As New List(Of String), Files As New Queue(Of String)
+        Private WithEvents Tmr As New Timer With {.Interval = 50, .Enabled = True}
+
+        Private Sub Answer() Handles Tmr.Tick
+            For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+                If f.GetType().Name = "MessageBoxForm" Then
+                    Messages.Add(CStr(f.GetType().GetField("msgbox_text", Hidden).GetValue(f)))
+                    f.Close()
+                ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso Files.Count > 0 Then
+                    Dim d = f.GetType().GetField("owner", Hidden).GetValue(f)
+                    If Not TypeOf d Is FileDialog Then Continue For
+                    CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(d), ComboBox).Text = Files.Dequeue()
+                    CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(d), Button).PerformClick()
+                End If
+            Next
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Tmr.Dispose()
+        End Sub
+    End Class
+
+    ''' <summary>Stand-in and main window for the model, connected.</summary>
+    Private Shared Sub Connect(model As String)
+        StartDevice(model)
+        OpenMainWindow(model)
+        mainForm.btnConnect.PerformClick()
+        Pump(800)
+        Assert.True(isDeviceConnected)
+    End Sub
+
+    ''' <summary>Opens the model's window with btnParamSettings2 and runs the body inside its modal loop.</summary>
+    Private Shared Sub InWindow(body As Action(Of Form))
+        Dim failure As Exception = Nothing, ran = False
+        Using tmr As New Timer With {.Interval = 100}
+            AddHandler tmr.Tick, Sub()
+                                     Dim w = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Name.StartsWith("frmParameter"))
+                                     If w Is Nothing OrElse ran Then Return
+                                     ran = True
+                                     tmr.Stop()
+                                     Try
+                                         body(w)
+                                     Catch ex As Exception
+                                         failure = ex
+                                     End Try
+                                     If Not w.IsDisposed AndAlso w.Visible Then w.Close()
+                                 End Sub
+            tmr.Start()
+            mainForm.btnParamSettings2.PerformClick()
+        End Using
+        Assert.True(ran, "no parameter window opened")
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    Private Shared Function Box(w As Form, name As String) As TextBox
+        Return CType(w.Controls.Find(name, True).First(), TextBox)
+    End Function
+
+    Private Shared Function Item(w As Form, name As String) As MenuItem
+        Return CType(w.GetType().GetProperty(name, Hidden).GetValue(w), MenuItem)
+    End Function
+
+    Private Shared Function Peek(address As Integer) As Integer
+        Return Convert.ToInt32(Ctl("peek " & address & " 1"), 16)
+    End Function
+
+    <Theory>
+    <InlineData("527", "frmParameter527")>
+    <InlineData("TJ-507", "frmParameters507J")>
+    <InlineData("517-J", "frmParameters517J")>
+    Public Sub WindowReadsChangesWritesAndRoundTripsAPrmFile(model As String, window As String)
+        Ui.Run(Sub()
+                   Using d As New Dialogs
+                       Connect(model)
+                       Dim prm = Path.Combine(Path.GetTempPath(), "w10-" & model & ".prm")
+                       File.Delete(prm)
+                       ' Read, check a shown value against the stand-in, change the hold-off timer (byte 208) and write.
+                       InWindow(Sub(w)
+                                    Assert.Equal(window, w.Name)
+                                    Item(w, "MenuItem2").PerformClick()
+                                    Console.WriteLine(model & " read: " & String.Join(" | ", d.Messages))
+                                    Assert.Equal(Peek(208).ToString(), Box(w, "txtpgm23").Text)
+                                    Box(w, "txtpgm23").Text = "12"
+                                    Item(w, "MenuItem5").PerformClick()
+                                End Sub)
+                       Console.WriteLine(model & " write: " & String.Join(" | ", d.Messages))
+                       Assert.Equal(12, Peek(208))
+                       ' Read again and save to a .prm file; the file holds the device image.
+                       d.Files.Enqueue(prm)
+                       InWindow(Sub(w)
+                                    Item(w, "MenuItem2").PerformClick()
+                                    Item(w, "MenuItem6").PerformClick()
+                                End Sub)
+                       Console.WriteLine(model & " save: " & String.Join(" | ", d.Messages))
+                       Dim image = File.ReadAllBytes(prm)
+                       Assert.Equal(Ctl("peek 0 256"), String.Join(" ", image.Take(256).Select(Function(b) b.ToString("X2"))))
+                       ' Open the file in a fresh window: its values are shown.
+                       image(208) = 33
+                       File.WriteAllBytes(prm, image)
+                       d.Files.Enqueue(prm)
+                       InWindow(Sub(w)
+                                    Item(w, "MenuItem3").PerformClick()
+                                    Assert.Equal("33", Box(w, "txtpgm23").Text)
+                                End Sub)
+                       Console.WriteLine(model & " open: " & String.Join(" | ", d.Messages))
+                   End Using
+               End Sub)
+    End Sub
+End Class
