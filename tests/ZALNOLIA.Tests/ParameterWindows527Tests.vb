@@ -14,11 +14,15 @@ Public Class ParameterWindows527Tests
                 If f.GetType().Name = "MessageBoxForm" Then
                     Messages.Add(CStr(f.GetType().GetField("msgbox_text", Hidden).GetValue(f)))
                     f.Close()
-                ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso Files.Count > 0 Then
+                ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible Then
                     Dim d = f.GetType().GetField("owner", Hidden).GetValue(f)
-                    If Not TypeOf d Is FileDialog Then Continue For
-                    CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(d), ComboBox).Text = Files.Dequeue()
-                    CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(d), Button).PerformClick()
+                    If TypeOf d Is PrintDialog Then
+                        CType(GetType(PrintDialog).GetField("accept_button", Hidden).GetValue(d), Button).PerformClick()
+                    ElseIf TypeOf d Is FileDialog AndAlso Files.Count > 0 Then
+                        CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(d), ComboBox).Text = Files.Dequeue()
+                        CType(GetType(FileDialog).GetField("mwfFileView", Hidden).GetValue(d), ListView).SelectedItems.Clear()
+                        CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(d), Button).PerformClick()
+                    End If
                 End If
             Next
         End Sub
@@ -26,7 +30,8 @@ Public Class ParameterWindows527Tests
         Public Sub Dispose() Implements IDisposable.Dispose
             Tmr.Dispose()
         End Sub
-    End Class
+    
+End Class
 
     ''' <summary>Stand-in and main window for the model, connected.</summary>
     Private Shared Sub Connect(model As String)
@@ -73,10 +78,10 @@ Public Class ParameterWindows527Tests
     End Function
 
     <Theory>
-    <InlineData("527", "frmParameter527")>
-    <InlineData("TJ-507", "frmParameters507J")>
-    <InlineData("517-J", "frmParameters517J")>
-    Public Sub WindowReadsChangesWritesAndRoundTripsAPrmFile(model As String, window As String)
+    <InlineData("GPK-500", "frmParameter527", "txtpgm23")>
+    <InlineData("TJ-507", "frmParameters507J", "txtpgm23")>
+    <InlineData("517-J", "frmParameters517J", "txtpgm21")>
+    Public Sub WindowReadsChangesWritesAndRoundTripsAPrmFile(model As String, window As String, holdOff As String)
         Ui.Run(Sub()
                    Using d As New Dialogs
                        Connect(model)
@@ -87,8 +92,8 @@ Public Class ParameterWindows527Tests
                                     Assert.Equal(window, w.Name)
                                     Item(w, "MenuItem2").PerformClick()
                                     Console.WriteLine(model & " read: " & String.Join(" | ", d.Messages))
-                                    Assert.Equal(Peek(208).ToString(), Box(w, "txtpgm23").Text)
-                                    Box(w, "txtpgm23").Text = "12"
+                                    Assert.Equal(Peek(208).ToString(), Box(w, holdOff).Text)
+                                    Box(w, holdOff).Text = "12"
                                     Item(w, "MenuItem5").PerformClick()
                                 End Sub)
                        Console.WriteLine(model & " write: " & String.Join(" | ", d.Messages))
@@ -108,10 +113,59 @@ Public Class ParameterWindows527Tests
                        d.Files.Enqueue(prm)
                        InWindow(Sub(w)
                                     Item(w, "MenuItem3").PerformClick()
-                                    Assert.Equal("33", Box(w, "txtpgm23").Text)
+                                    Assert.Equal("33", Box(w, holdOff).Text)
                                 End Sub)
                        Console.WriteLine(model & " open: " & String.Join(" | ", d.Messages))
                    End Using
                End Sub)
     End Sub
+    <Theory>
+    <InlineData("507-J")>
+    <InlineData("517-J")>
+    Public Sub PrintToFileWritesParametersTxtAndHandsItToNotepad(model As String)
+        Ui.Run(Sub()
+                   Dim log = Path.Combine(Path.GetTempPath(), "w10-notepad.log")
+                   File.Delete(log)
+                   Environment.SetEnvironmentVariable("NOTEPAD_LOG", log)
+                   Using d As New Dialogs
+                       Connect(model)
+                       InWindow(Sub(w)
+                                    Item(w, "MenuItem2").PerformClick()
+                                    File.Delete("parameters.txt")
+                                    Item(w, "MenuItem12").PerformClick()
+                                    Assert.Contains(vbTab & Box(w, "txtpgm2").Text & vbCrLf, File.ReadAllText("parameters.txt"))
+                                End Sub)
+                   End Using
+                   For i = 1 To 50
+                       If File.Exists(log) Then Exit For
+                       Pump(100)
+                   Next
+                   Assert.EndsWith("parameters.txt", File.ReadAllText(log).Trim())
+               End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData("507-J")>
+    <InlineData("517-J")>
+    Public Sub PrintSendsTheParametersToThePrinterChosenInThePrintDialog(model As String)
+        Ui.Run(Sub()
+                   Dim before = Jobs()
+                   Using d As New Dialogs
+                       Connect(model)
+                       InWindow(Sub(w)
+                                    Item(w, "MenuItem2").PerformClick()
+                                    Item(w, "MenuItem13").PerformClick()
+                                End Sub)
+                   End Using
+                   Assert.True(Jobs() > before, "no print job")
+               End Sub)
+    End Sub
+
+    ''' <summary>Number of jobs the print spooler has seen.</summary>
+    Private Shared Function Jobs() As Integer
+        Dim p = Process.Start(New ProcessStartInfo("lpstat", "-W all -o") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim n = p.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length
+        p.WaitForExit()
+        Return n
+    End Function
 End Class
