@@ -133,7 +133,7 @@ End Class
                                     Item(w, "MenuItem2").PerformClick()
                                     File.Delete("parameters.txt")
                                     Item(w, "MenuItem12").PerformClick()
-                                    Assert.Contains(vbTab & Box(w, "txtpgm2").Text & vbCrLf, File.ReadAllText("parameters.txt"))
+                                    Assert.Contains(vbTab & Box(w, "txtpgm2").Text & Environment.NewLine, File.ReadAllText("parameters.txt"))
                                 End Sub)
                    End Using
                    For i = 1 To 50
