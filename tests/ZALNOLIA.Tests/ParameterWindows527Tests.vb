@@ -91,12 +91,10 @@ End Class
                        InWindow(Sub(w)
                                     Assert.Equal(window, w.Name)
                                     Item(w, "MenuItem2").PerformClick()
-                                    Console.WriteLine(model & " read: " & String.Join(" | ", d.Messages))
                                     Assert.Equal(Peek(208).ToString(), Box(w, holdOff).Text)
                                     Box(w, holdOff).Text = "12"
                                     Item(w, "MenuItem5").PerformClick()
                                 End Sub)
-                       Console.WriteLine(model & " write: " & String.Join(" | ", d.Messages))
                        Assert.Equal(12, Peek(208))
                        ' Read again and save to a .prm file; the file holds the device image.
                        d.Files.Enqueue(prm)
@@ -104,18 +102,19 @@ End Class
                                     Item(w, "MenuItem2").PerformClick()
                                     Item(w, "MenuItem6").PerformClick()
                                 End Sub)
-                       Console.WriteLine(model & " save: " & String.Join(" | ", d.Messages))
+                       Assert.Contains(LangBufferHash("strMainSaved"), d.Messages)
                        Dim image = File.ReadAllBytes(prm)
                        Assert.Equal(Ctl("peek 0 256"), String.Join(" ", image.Take(256).Select(Function(b) b.ToString("X2"))))
-                       ' Open the file in a fresh window: its values are shown.
+                       ' Open the file in a fresh window: its values are shown; Close closes it.
                        image(208) = 33
                        File.WriteAllBytes(prm, image)
                        d.Files.Enqueue(prm)
                        InWindow(Sub(w)
                                     Item(w, "MenuItem3").PerformClick()
                                     Assert.Equal("33", Box(w, holdOff).Text)
+                                    Item(w, "MenuItem8").PerformClick()
+                                    Assert.False(w.Visible)
                                 End Sub)
-                       Console.WriteLine(model & " open: " & String.Join(" | ", d.Messages))
                    End Using
                End Sub)
     End Sub
