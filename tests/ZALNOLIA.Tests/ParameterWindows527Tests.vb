@@ -1,5 +1,6 @@
 Imports System.Reflection
 
+''' <summary>Parameter windows of the 527/537 models (frmParameter527, frmParameters507J, frmParameters517J), opened from the main window, against the stand-in.</summary>
 Public Class ParameterWindows527Tests
     Private Const Hidden = BindingFlags.NonPublic Or BindingFlags.Instance
 
@@ -30,8 +31,7 @@ Public Class ParameterWindows527Tests
         Public Sub Dispose() Implements IDisposable.Dispose
             Tmr.Dispose()
         End Sub
-    
-End Class
+    End Class
 
     ''' <summary>Stand-in and main window for the model, connected.</summary>
     Private Shared Sub Connect(model As String)
@@ -118,6 +118,7 @@ End Class
                    End Using
                End Sub)
     End Sub
+
     <Theory>
     <InlineData("507-J")>
     <InlineData("517-J")>
