@@ -19,14 +19,23 @@ Public Class ParameterWindows527Tests
                     Dim d = f.GetType().GetField("owner", Hidden).GetValue(f)
                     If TypeOf d Is PrintDialog Then
                         CType(GetType(PrintDialog).GetField("accept_button", Hidden).GetValue(d), Button).PerformClick()
-                    ElseIf TypeOf d Is FileDialog AndAlso Files.Count > 0 Then
+                    ElseIf TypeOf d Is FileDialog AndAlso Files.Count > 0 AndAlso Seen(f) Then
                         CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(d), ComboBox).Text = Files.Dequeue()
                         CType(GetType(FileDialog).GetField("mwfFileView", Hidden).GetValue(d), ListView).SelectedItems.Clear()
                         CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(d), Button).PerformClick()
+                        shown.Remove(f)
                     End If
                 End If
             Next
         End Sub
+
+        ' A file dialog is answered once it has been open a second: Mono lists its folder on a worker thread
+        ' that fails when the dialog is gone before it ends.
+        Private ReadOnly shown As New Dictionary(Of Form, Date)
+        Private Function Seen(f As Form) As Boolean
+            If Not shown.ContainsKey(f) Then shown(f) = Now
+            Return (Now - shown(f)).TotalSeconds > 1
+        End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
             Tmr.Dispose()
@@ -85,7 +94,7 @@ Public Class ParameterWindows527Tests
         Ui.Run(Sub()
                    Using d As New Dialogs
                        Connect(model)
-                       Dim prm = Path.Combine(Path.GetTempPath(), "w10-" & model & ".prm")
+                       Dim prm = Path.Combine(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "prm527")).FullName, model & ".prm")
                        File.Delete(prm)
                        ' Read, check a shown value against the stand-in, change the hold-off timer (byte 208) and write.
                        InWindow(Sub(w)
