@@ -263,6 +263,8 @@ Partial Public Class frmParameters109
         ' Disable the parameter event log download itself
         mItemEventLog.Enabled = False
 
+        createEventLogDataTable()
+
         ' Get the parameters from the controller EEProm
         mainForm.downloadParametersForEventLOG()
 

@@ -160,6 +160,7 @@ Partial Public Class frmParameters119
         ' The item is disabled while the event-log fetch runs, so a second click cannot start
         ' another fetch.
         mItemEventLog.Enabled = False
+        createEventLogDataTable()
         mainForm.downloadParametersForEventLOG()
         parameterHoursModified = False
         MenuItem5.Enabled = True

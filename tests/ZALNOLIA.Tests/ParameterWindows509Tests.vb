@@ -6,7 +6,7 @@ Public Class ParameterWindows509Tests
     Private Const Hidden = BindingFlags.NonPublic Or BindingFlags.Instance
 
     ''' <summary>Answers the modal dialogs a job shows: message boxes are closed (texts kept), file dialogs take the next name.</summary>
-    Private Class Dialogs
+    Friend Class Dialogs
         Implements IDisposable
         Public ReadOnly Messages As New List(Of String), Files As New Queue(Of String)
         Private WithEvents Tmr As New Timer With {.Interval = 50, .Enabled = True}
@@ -39,7 +39,7 @@ Public Class ParameterWindows509Tests
     End Class
 
     ''' <summary>Stand-in and main window for the model, connected.</summary>
-    Private Shared Sub Connect(model As String)
+    Friend Shared Sub Connect(model As String)
         StartDevice(model)
         OpenMainWindow(model)
         mainForm.btnConnect.PerformClick()
@@ -48,7 +48,7 @@ Public Class ParameterWindows509Tests
     End Sub
 
     ''' <summary>Opens the model's window with btnParamSettings2 and runs the body inside its modal loop.</summary>
-    Private Shared Sub InWindow(body As Action(Of Form))
+    Friend Shared Sub InWindow(body As Action(Of Form))
         Inside("frmParameter", AddressOf mainForm.btnParamSettings2.PerformClick, body)
     End Sub
 
@@ -75,7 +75,7 @@ Public Class ParameterWindows509Tests
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
-    Private Shared Sub Click(w As Form, item As String)
+    Friend Shared Sub Click(w As Form, item As String)
         CType(w.GetType().GetProperty(item, Hidden).GetValue(w), MenuItem).PerformClick()
     End Sub
 
@@ -83,7 +83,7 @@ Public Class ParameterWindows509Tests
         Return CType(w.Controls.Find(name, True).First(), TextBox)
     End Function
 
-    Private Shared Function Peek(address As Integer) As Integer
+    Friend Shared Function Peek(address As Integer) As Integer
         Return Convert.ToInt32(Ctl("peek " & address & " 1"), 16)
     End Function
 
