@@ -3,6 +3,7 @@ Imports System.Net.Sockets
 ''' <summary>Starts the program as Sub main joins it, against the device stand-in of stubs/device.</summary>
 Public Module Program
     Public ReadOnly Root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", ".."))
+    Private ReadOnly windows As New List(Of frmMain)
     Public ReadOnly Tty As String = If(Environment.GetEnvironmentVariable("DEVICE_TTY"), "/dev/ttyUSB9")
     Private ReadOnly CtlPort As Integer = CInt(If(Environment.GetEnvironmentVariable("DEVICE_CTL"), "7010"))
 
@@ -30,21 +31,28 @@ Public Module Program
 
     ''' <summary>The settings window saved with this model and the stand-in's port, then the main window shown.</summary>
     Public Function OpenMainWindow(model As String, Optional choose As Action(Of frmSettings) = Nothing) As frmMain
-        If mainForm IsNot Nothing AndAlso mainForm.Visible Then
-            ' The window of an earlier test is closed as its user closes it, and a hidden one stands
-            ' in its place for the settings window, as at the program's start.
-            ' Its timers are stopped first, as the end of the program stops them, so that none
-            ' of them writes to its log once it is closed.
-            If mainForm.SerialPortOne.IsOpen Then mainForm.btnDisconnect.PerformClick()
+        ' The windows of earlier tests are closed as their user closes them, their timers stopped first,
+        ' as the end of the program stops them, so that none of them writes to the log once it is closed;
+        ' a hidden one stands in their place for the settings window, as at the program's start.
+        For Each w In windows
+            If Not w.IsDisposed AndAlso w.SerialPortOne.IsOpen Then w.btnDisconnect.PerformClick()
+            w.SerialPortOne.Close()
             For Each field In GetType(frmMain).GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public)
-                Dim timer = field.GetValue(mainForm)
+                Dim timer = field.GetValue(w)
                 If TypeOf timer Is Timer Then CType(timer, Timer).Stop()
                 If TypeOf timer Is Timers.Timer Then CType(timer, Timers.Timer).Stop()
             Next
-            Pump(300)
-            mainForm.Close()
-            mainForm = New frmMain()
-        End If
+        Next
+        Pump(300)
+        For Each w In windows
+            If Not w.IsDisposed Then w.Close()
+            Try
+                w.closeLogFile()
+            Catch
+            End Try
+        Next
+        If windows.Count > 0 Then mainForm = New frmMain()
+        windows.Clear()
         mainSettings = New frmSettings()
         mainSettings.Show()
         Pump(200)
@@ -57,6 +65,7 @@ Public Module Program
         If saveOptions Then
             mainForm = New frmMain()
             mainForm.Show()
+            windows.Add(mainForm)
             Pump(500)
         End If
         Return mainForm
