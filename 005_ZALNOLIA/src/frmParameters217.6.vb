@@ -108,29 +108,51 @@ Partial Public Class frmParameters217
                     START_TIM = formatDataValueReverse(oControl.Text, programTypes(count))
                     count += 1
                 ElseIf count = 27 Then
-                    HEAT_TIM = formatDataValueReverse(oControl.Text, programTypes(count))
+                    ST_WT_TIM = formatDataValueReverse(oControl.Text, programTypes(count))
                     count += 1
                 ElseIf count = 28 Then
+                    HEAT_TIM = formatDataValueReverse(oControl.Text, programTypes(count))
+                    count += 1
+                ElseIf count = 29 Then
                     COOL_TIM = formatDataValueReverse(oControl.Text, programTypes(count))
                     count += 1
-
-                ElseIf count = 29 Then
+                ElseIf count = 30 Then
                     STOP_TIM = formatDataValueReverse(oControl.Text, programTypes(count))
                     count += 1
-                ElseIf count = 30 Then
+                ElseIf count = 31 Then
                     STARTS = formatDataValueReverse(oControl.Text, programTypes(count))
                     count += 1
-                ElseIf count = 31 Then
-                    opmode1_0 = formatDataValueReverse(oControl.Text, programTypes(count))
-                    count += 1
                 ElseIf count = 32 Then
-                    SERV_HOURS = formatDataValueReverse(oControl.Text, programTypes(count))
+                    HORN_TIM = formatDataValueReverse(oControl.Text, programTypes(count))
                     count += 1
                 ElseIf count = 33 Then
+                    opmode1_0 = formatDataValueReverse(oControl.Text, programTypes(count))
+                    count += 1
+                ElseIf count = 34 Then
+                    opmode1_2 = formatDataValueReverse(oControl.Text, programTypes(count))
+                    count += 1
+                ElseIf count = 35 Then
+                    opmode1_3 = formatDataValueReverse(oControl.Text, programTypes(count))
+                    count += 1
+                ElseIf count = 36 Then
+                    opmode1_4 = formatDataValueReverse(oControl.Text, programTypes(count))
+                    count += 1
+                ElseIf count = 37 Then
+                    opmode1_5 = formatDataValueReverse(oControl.Text, programTypes(count))
+                    count += 1
+                ElseIf count = 38 Then
+                    opmode1_6 = formatDataValueReverse(oControl.Text, programTypes(count))
+                    count += 1
+                ElseIf count = 39 Then
+                    opmode2_0 = formatDataValueReverse(oControl.Text, programTypes(count))
+                    count += 1
+                ElseIf count = 40 Then
+                    SERV_HOURS = formatDataValueReverse(oControl.Text, programTypes(count))
+                    count += 1
+                ElseIf count = 41 Then
                     SERV_PER = formatDataValueReverse(oControl.Text, programTypes(count))
                     count += 1
-
-                ElseIf count = 34 Then
+                ElseIf count = 42 Then
                     opmode1_1 = formatDataValueReverse(oControl.Text, programTypes(count))
                     count += 1
                 End If
@@ -336,7 +358,7 @@ Partial Public Class frmParameters217
                     ' that case a message box is shown and the OPMODE values keep whatever they
                     ' held before.
                     Try
-                        ' opmode1_0 and opmode1_1 come from the first tab, positions 31 and 34.
+                        ' opmode1_0 to opmode1_6 come from the first tab, positions 33 to 38 and 42.
                         OPMODE_1 = Convert.ToInt16(opmode1_7.ToString & opmode1_6.ToString & opmode1_5.ToString & opmode1_4.ToString & opmode1_3.ToString & opmode1_2.ToString & opmode1_1.ToString & opmode1_0.ToString, 2)
                         OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & cevrilen2Opmode2_23.ToString & opmode2_1.ToString & opmode2_0.ToString, 2)
                         OPMODE_3 = Convert.ToInt16(opmode3_7.ToString & opmode3_6.ToString & opmode3_5.ToString & opmode3_4.ToString & opmode3_3.ToString & opmode3_2.ToString & cevrilen2Opmode3_01.ToString, 2)
