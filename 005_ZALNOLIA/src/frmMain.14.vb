@@ -638,7 +638,7 @@ Partial Public Class frmMain
         Return result
     End Function
 
-    Private Sub btnModem_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnModem.CheckedChanged
+    Private Sub btnModem_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnModem.CheckedChanged, btnLandMod.CheckedChanged
         ' The download group is hidden for either modem type. For a local link it is shown and
         ' enabled again.
         If btnModem.Checked = True Or btnLandMod.Checked = True Then

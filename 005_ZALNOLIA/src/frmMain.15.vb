@@ -37,7 +37,7 @@ Partial Public Class frmMain
     ''' modemSayaci counts ticks after it. Exceptions are swallowed, so a failed read only shows in
     ''' txtStatus.
     ''' </summary>
-    Private Sub tmrReceiveSendModem_Tick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tmrReceiveSendModem_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrReceiveSendModem.Tick
 
         ' While serialLocked is set, the tick returns before counting, so time spent locked never
         ' counts toward the timeout.

@@ -324,7 +324,7 @@ Partial Public Class frmMain
                 Next
                 SIID = ConvertUnicodeBytesToString(SITE_IDefinitions)
 
-                SIID = SIID.Trim
+                SIID = SIID.Trim(ChrW(0), " "c)
 
             End If
 
@@ -368,7 +368,7 @@ Partial Public Class frmMain
                 End If
 
 
-                If File.Exists(Application.StartupPath & " \Reports\INCOMING\RECEIVE" & Year & Month & Day & ".xml") Then
+                If File.Exists(Application.StartupPath & "\Reports\INCOMING\RECEIVE" & Year & Month & Day & ".xml") Then
                     'xml dosya varsa append et yeni kayìt
                     GoTo Ekle
                 End If
