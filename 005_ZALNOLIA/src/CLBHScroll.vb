@@ -61,34 +61,20 @@ Class CLBHScroll
 
             'add item to the listbox
             mvarListBox.Items.Add(psItemText)
-            'get the temp width of the item
-            hdc = GetDC(m_ListBoxHwnd) ' we need a device context
-            ' Measures in the list box font rather than the device context's default.
-            hOldfont = SelectObject(hdc, m_hItemFont) ' put the font on the device context
-
-            ' find out how wide the text should be:
-            DrawText(hdc, psItemText, -1, lRect, (DT_SINGLELINE Or DT_CALCRECT))
-
-            ' lRect starts at zero and DT_CALCRECT only computes the rectangle, so Right is the
-            ' width. For example, 150 pixels gives an extent of 154, or 150 plus the scroll bar
-            ' width.
-            iTextWidth = lRect.Right_Renamed - lRect.Left_Renamed ' get the temp width of the item
-
-            SelectObject(hdc, hOldfont) ' decommision the font
-            ReleaseDC(m_ListBoxHwnd, hdc) 'release the device context
+            ' The width is measured with the list box font (the user32/gdi32 device-context calls do not
+            ' exist off Windows). For example, 150 pixels gives an extent of 154, or 150 plus the scroll
+            ' bar width.
+            iTextWidth = TextRenderer.MeasureText(psItemText, mvarListBox.Font).Width
 
             If iTextWidth > m_lMaxItemWidth Then
                 m_lMaxItemWidth = iTextWidth 'store the new long width
                 ' Padding by the scroll bar width keeps the end of the longest item from hiding
                 ' behind the vertical bar.
-                bHasVerticalScrollBar = GetWindowLong(m_ListBoxHwnd, GWL_STYLE) And WS_VSCROLL 'use another API call to check for vertical scrollbar
-
-                'send this message to our listbox and set the horizontal extent
-                SendMessageByLong(m_ListBoxHwnd, LB_SETHORIZONTALEXTENT, ((iTextWidth + IIf(bHasVerticalScrollBar, GetSystemMetrics(SM_CXVSCROLL), 4))), 0) '4 for pixel padding, vertical bar otherwise just pad
-
+                bHasVerticalScrollBar = mvarListBox.Items.Count * mvarListBox.ItemHeight > mvarListBox.ClientSize.Height
+                mvarListBox.HorizontalExtent = iTextWidth + IIf(bHasVerticalScrollBar, SystemInformation.VerticalScrollBarWidth, 4)
             End If
             'move to the end of our listbox
-            SendMessageByLong(m_ListBoxHwnd, WM_VSCROLL, SB_BOTTOM, 0)
+            mvarListBox.TopIndex = mvarListBox.Items.Count - 1
 
 
         Catch ex As Exception
