@@ -66,10 +66,11 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Pumps window messages, so the receive and timeout timers run, until the transfer just
     ''' started ends: downloadSta returns to 0 on completion and on failure (timeOutCheck,
-    ''' unplugged port).
+    ''' unplugged port). While an incoming alarm call runs, the transfer never completes
+    ''' (messageService2 and the like), and ReceiveAlarm's steps go on by ticks instead.
     ''' </summary>
     Sub waitUntilDownloadComplete()
-        Do While downloadSta <> 0
+        Do While downloadSta <> 0 And Not tmrReceiveAlarmModem.Enabled
             Application.DoEvents()
             Threading.Thread.Sleep(1)
         Loop
