@@ -9,7 +9,7 @@ Public Class ModemTests
     ''' <summary>The main window in GSM modem mode, connected to the modem, with this site list.</summary>
     Private Function Modem(sites As String) As frmMain
         File.WriteAllText(Path.Combine(Dir, "BASELIST.xml"), "<NewDataSet>" & sites & "</NewDataSet>")
-        For Each f In Directory.GetFiles(Path.Combine(Dir, "reports"), "*" & Today & "*", SearchOption.AllDirectories) : File.Delete(f) : Next
+        For Each f In Directory.GetFiles(Dir, "*" & Today & "*", SearchOption.AllDirectories) : File.Delete(f) : Next
         StartDevice("547", "DEVICE_MODEM=1")
         Dim main = OpenMainWindow("547", Sub(s) s.chkSameGSM.Checked = True)
         main.btnModem.Checked = True
@@ -146,7 +146,7 @@ Public Class ModemTests
                        Assert.True(Until(60000, Function() Ctl("sms") = "1"))
                        Assert.StartsWith("05321112233" & vbTab, Ctl("sms 1"))
                        Assert.Contains("SITE-0001", Ctl("sms 1"))
-                       Assert.Contains("<siteId>SITE-0001</siteId>", File.ReadAllText(Path.Combine(Dir, "reports", "INCOMING", "RECEIVE" & Today & ".xml")))
+                       Assert.Contains("<siteId>SITE-0001</siteId>", File.ReadAllText(Path.Combine(Dir, "Reports", "INCOMING", "RECEIVE" & Today & ".xml")))
                        main.btnIncoming.PerformClick()
                        Assert.Equal(1, main.lstGelenAramalar.Items.Count)
                    Finally
