@@ -11,22 +11,28 @@ for p in 001_Updater/src/Updater.csproj 002_RainbowTools/src/Rainbow.Tools.cspro
   dotnet build "$p" -nologo -v q || rc=1
 done
 dotnet test tests/Rainbow.Tests 2>&1 | tee -a "$log" || rc=1
-# The VB test classes seen to pass together in one run; the others (DeviceTests, ToolsTests, ModemTests,
-# ParameterWindows8/109/509/527Tests) each pass on their own but are not yet seen to pass in one run with the
-# rest (a file dialog of a logo test once stayed open): set VB_TEST_CLASSES= (empty) to run them all.
-VB_TEST_CLASSES=${VB_TEST_CLASSES--class ZALNOLIA.Tests.StartTests -class ZALNOLIA.Tests.ParameterWindows547Tests}
 # ZALNOLIA reads its files from the folder of the process's exe: its tests run in xunit's console runner
-# beside them, on a display, against the device stand-in over its pty (LD_PRELOAD: stubs/device/ptyshim.c).
+# beside them, on a display, against the device stand-in over its pty (LD_PRELOAD: stubs/device/ptyshim.c);
+# each test class in a process of its own, stopped after 20 minutes (all of them after an hour).
+# VB_TEST_CLASSES (class names, space-separated) runs fewer.
+VB_TEST_CLASSES=${VB_TEST_CLASSES-StartTests DeviceTests ParameterWindows8Tests ParameterWindows527Tests ParameterWindows547Tests
+  ParameterWindows509Tests ParameterWindows109Tests ModemTests ToolsTests}
 bash scripts/start-printer.sh
 if dotnet build tests/ZALNOLIA.Tests -nologo -v q && bash stubs/device/start.sh >/dev/null; then
   [ -n "$DISPLAY" ] || { pgrep -f "Xvfb :99" >/dev/null || { Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 & sleep 1; }; export DISPLAY=:99; }
-  ( cd tests/ZALNOLIA.Tests/bin/Debug/net48 && LD_PRELOAD=$PWD/../../../../../stubs/device/bin/ptyshim.so \
-    mono xunit.console.exe ZALNOLIA.Tests.dll -noappdomain $VB_TEST_CLASSES ) 2>&1 | tee -a "$log" || rc=1
+  end=$((SECONDS + 3600))
+  for c in $VB_TEST_CLASSES; do
+    t=$((end - SECONDS)); [ $t -gt 1200 ] && t=1200; [ $t -lt 1 ] && t=1
+    ( cd tests/ZALNOLIA.Tests/bin/Debug/net48 && LD_PRELOAD=$PWD/../../../../../stubs/device/bin/ptyshim.so \
+      timeout -k 10 $t mono xunit.console.exe ZALNOLIA.Tests.dll -noappdomain -class ZALNOLIA.Tests.$c \
+      || { [ $? -lt 124 ] || echo "$c: stopped after $t s"; false; } ) 2>&1 | tee -a "$log" || rc=1
+  done
 else
   rc=1
 fi
 awk '/(Passed|Failed)! +- +Failed:/ { gsub(",",""); f+=$4; p+=$6 }
      /Total: [0-9]+, Errors:/ { gsub(",",""); for (i=1;i<=NF;i++) { if ($i=="Total:") t=$(i+1); if ($i=="Errors:") e=$(i+1); if ($i=="Failed:") x=$(i+1); if ($i=="Skipped:") s=$(i+1) } p+=t-e-x-s; f+=e+x }
+     /: stopped after [0-9]+ s$/ { f++ }
      END { printf "%d passed, %d failed\n", p, f }' "$log"
 rm -f "$log"
 exit $rc

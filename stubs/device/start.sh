@@ -14,7 +14,9 @@ cmd=${1:-start}; [ $# -gt 0 ] && shift
 
 if [ "$cmd" = stop ]; then
   if alive link; then l=$(cat "$RUN/link.pid"); kids=$(pgrep -P "$l"); kill "$l"; [ -n "$kids" ] && kill $kids 2>/dev/null; fi
-  alive standin && kill "$(cat "$RUN/standin.pid")"
+  alive standin && { s=$(cat "$RUN/standin.pid"); kill "$s"; }
+  # socat removes its pty link as it ends, the stand-in frees its ports: waited for, before a new start.
+  for p in $l $kids $s; do for i in $(seq 50); do kill -0 "$p" 2>/dev/null || break; sleep 0.1; done; done
   rm -f "$RUN/link.pid" "$RUN/standin.pid"; [ -L "$TTY" ] && rm -f "$TTY"
   echo "device stand-in stopped"; exit 0
 fi

@@ -19,10 +19,10 @@ Public Class DeviceTests
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToArray()
-                                   Dim all = Descendants(f)
-                                   Dim box = all.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-                                   If box IsNot Nothing Then box.Text = file : reply = DialogResult.OK
-                                   Dim b = all.OfType(Of Button)().FirstOrDefault(Function(x) x.DialogResult = reply OrElse x.Text = If(box Is Nothing, reply.ToString(), "Save"))
+                                   If f.GetType().Name = "DialogForm" AndAlso TypeOf f.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f) Is FileDialog Then
+                                       AnswerFileDialog(f, file) : Continue For
+                                   End If
+                                   Dim b = Descendants(f).OfType(Of Button)().FirstOrDefault(Function(x) x.DialogResult = reply OrElse x.Text = reply.ToString())
                                    If b IsNot Nothing Then b.PerformClick() Else f.Close()
                                Next
                            End Sub
@@ -40,6 +40,7 @@ Public Class DeviceTests
 
     ''' <summary>Sets the stand-in's clock to 1 Jan 2001 with a clock write over the link.</summary>
     Private Sub SetDeviceClockTo2001()
+        Pump(500) ' the link makes a new pty a moment after the last port on it closed
         Using p As New SerialPort(Tty, 9600)
             p.Open()
             Dim f() As Byte = {&HAA, 9, 3, &H80, 1, 1, 1, 0, 0, 0, 0, 0, 0}

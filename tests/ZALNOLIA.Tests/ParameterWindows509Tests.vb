@@ -16,22 +16,11 @@ Public Class ParameterWindows509Tests
                 If f.GetType().Name = "MessageBoxForm" Then
                     Messages.Add(CStr(f.GetType().GetField("msgbox_text", Hidden).GetValue(f)))
                     f.Close()
-                ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso Files.Count > 0 AndAlso Shown(f) Then
-                    Dim d = f.GetType().GetField("owner", Hidden).GetValue(f)
-                    If Not TypeOf d Is FileDialog Then Continue For
-                    CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(d), ComboBox).Text = Files.Dequeue()
-                    CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(d), Button).PerformClick()
-                    Seen.Remove(f)
+                ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso Files.Count > 0 AndAlso TypeOf f.GetType().GetField("owner", Hidden).GetValue(f) Is FileDialog Then
+                    If AnswerFileDialog(f, Files.Peek()) Then Files.Dequeue()
                 End If
             Next
         End Sub
-
-        ' A file dialog is answered once it has shown for half a second, after its folder listing.
-        Private ReadOnly Seen As New Dictionary(Of Form, Date)
-        Private Function Shown(f As Form) As Boolean
-            If Not Seen.ContainsKey(f) Then Seen(f) = Now
-            Return (Now - Seen(f)).TotalMilliseconds > 500
-        End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
             Tmr.Dispose()

@@ -19,23 +19,13 @@ Public Class ParameterWindows527Tests
                     Dim d = f.GetType().GetField("owner", Hidden).GetValue(f)
                     If TypeOf d Is PrintDialog Then
                         CType(GetType(PrintDialog).GetField("accept_button", Hidden).GetValue(d), Button).PerformClick()
-                    ElseIf TypeOf d Is FileDialog AndAlso Files.Count > 0 AndAlso Seen(f) Then
-                        CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(d), ComboBox).Text = Files.Dequeue()
+                    ElseIf TypeOf d Is FileDialog AndAlso Files.Count > 0 Then
                         CType(GetType(FileDialog).GetField("mwfFileView", Hidden).GetValue(d), ListView).SelectedItems.Clear()
-                        CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(d), Button).PerformClick()
-                        shown.Remove(f)
+                        If AnswerFileDialog(f, Files.Peek()) Then Files.Dequeue()
                     End If
                 End If
             Next
         End Sub
-
-        ' A file dialog is answered once it has been open a second: Mono lists its folder on a worker thread
-        ' that fails when the dialog is gone before it ends.
-        Private ReadOnly shown As New Dictionary(Of Form, Date)
-        Private Function Seen(f As Form) As Boolean
-            If Not shown.ContainsKey(f) Then shown(f) = Now
-            Return (Now - shown(f)).TotalSeconds > 1
-        End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
             Tmr.Dispose()

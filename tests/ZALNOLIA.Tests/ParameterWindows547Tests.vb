@@ -7,7 +7,7 @@ Public Class ParameterWindows547Tests
     Private Shared ReadOnly Prm As String = Path.Combine(Path.GetTempPath(), "w11-test.prm")
     Private Shared fileAnswer As String = Prm
     Private Const Hidden = BindingFlags.NonPublic Or BindingFlags.Instance
-    Private Shared ReadOnly Messages As New List(Of String), seen As New Dictionary(Of Form, Date)
+    Private Shared ReadOnly Messages As New List(Of String)
 
     ''' <summary>Answers the modal dialogs a job shows: message boxes are noted and closed, file dialogs take Prm.</summary>
     Private Shared Sub Answer()
@@ -16,13 +16,7 @@ Public Class ParameterWindows547Tests
                 Messages.Add(CStr(f.GetType().GetField("msgbox_text", Hidden).GetValue(f)))
                 f.Close()
             ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso TypeOf f.GetType().GetField("owner", Hidden).GetValue(f) Is FileDialog Then
-                ' Answered once the dialog has listed its folder (closing it while it lists can hang Mono's dialog).
-                If Not seen.ContainsKey(f) Then seen(f) = Date.Now
-                If Date.Now < seen(f).AddSeconds(1.5) Then Continue For
-                seen.Remove(f)
-                Dim d = f.GetType().GetField("owner", Hidden).GetValue(f)
-                CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(d), ComboBox).Text = fileAnswer
-                CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(d), Button).PerformClick()
+                AnswerFileDialog(f, fileAnswer)
             ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible AndAlso TypeOf f.GetType().GetField("owner", Hidden).GetValue(f) Is PrintDialog Then
                 CType(GetType(PrintDialog).GetField("accept_button", Hidden).GetValue(f.GetType().GetField("owner", Hidden).GetValue(f)), Button).PerformClick()
             End If

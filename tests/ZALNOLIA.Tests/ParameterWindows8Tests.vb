@@ -22,8 +22,7 @@ Public Class ParameterWindows8Tests
             If f.GetType().Name = "DialogForm" AndAlso f.Visible Then
                 Dim owner = Field(f, "owner")
                 If TypeOf owner Is FileDialog AndAlso files.Count > 0 Then
-                    CType(Field(owner, "fileNameComboBox"), ComboBox).Text = files.Dequeue()
-                    CType(Field(owner, "openSaveButton"), Button).PerformClick()
+                    If AnswerFileDialog(f, files.Peek()) Then files.Dequeue()
                 ElseIf TypeOf owner Is PrintDialog Then
                     CType(Field(owner, "accept_button"), Button).PerformClick()
                 End If

@@ -137,9 +137,7 @@ Public Class ToolsTests
         Every(Function()
                   Dim d = Top()
                   If Not d.Text.StartsWith("Save") And Not d.Text.StartsWith("Open") Then Return False
-                  d.Controls.OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox)).Last().Text = path
-                  d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" Or b.Text = "Open").PerformClick()
-                  Return True
+                  Return Ui.AnswerFileDialog(d, path)
               End Function)
     End Sub
 

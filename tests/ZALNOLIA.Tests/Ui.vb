@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports System.Threading
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -44,4 +45,30 @@ Public Module Ui
             Thread.Sleep(10)
         End While
     End Sub
+
+    Private ReadOnly firstSeen As New Dictionary(Of Form, Date)
+
+    ''' <summary>Fills the file dialog that Mono's dialog form f hosts with path and presses its Open/Save button, once it
+    ''' has listed its folder for a second and its thumbnail thread is stopped (pressed while that thread waits on this
+    ''' one, Mono's dialog deadlocks); False while it is not yet answered.</summary>
+    Public Function AnswerFileDialog(f As Form, path As String) As Boolean
+        Const Hidden = BindingFlags.NonPublic Or BindingFlags.Instance
+        If Not firstSeen.ContainsKey(f) Then firstSeen(f) = Date.Now
+        If Date.Now < firstSeen(f).AddSeconds(1) Then Return False
+        Dim d = f.GetType().GetField("owner", Hidden).GetValue(f)
+        Dim view = GetType(FileDialog).GetField("mwfFileView", Hidden).GetValue(d)
+        Dim creator = view.GetType().GetField("thumbCreator", Hidden).GetValue(view)
+        If creator IsNot Nothing Then
+            Dim lock = creator.GetType().GetField("lockobject", Hidden).GetValue(creator), stopped = creator.GetType().GetField("stopped", Hidden)
+            If Not Monitor.TryEnter(lock) Then Return False
+            Dim wasStopped = CBool(stopped.GetValue(creator))
+            stopped.SetValue(creator, True)
+            Monitor.Exit(lock)
+            If Not wasStopped Then Return False
+        End If
+        firstSeen.Remove(f)
+        CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(d), ComboBox).Text = path
+        CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(d), Button).PerformClick()
+        Return True
+    End Function
 End Module
