@@ -2,7 +2,7 @@
 # Builds every part and runs every test; the last line is "N passed, N failed".
 set -o pipefail
 cd "$(dirname "$0")/.."
-export MONO_IOMAP=all PATH="$PWD/stubs/notepad:$PATH"
+export MONO_IOMAP=all PATH="$PWD/stubs/notepad:$PATH" ALSA_CONFIG_PATH="/usr/share/alsa/alsa.conf:$PWD/stubs/sound/asound.conf"
 log=$(mktemp)
 rc=0
 for p in 001_Updater/src/Updater.csproj 002_RainbowTools/src/Rainbow.Tools.csproj \

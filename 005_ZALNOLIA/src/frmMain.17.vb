@@ -417,7 +417,7 @@ Kaydet:
 
 Ekle:
                 ds.ReadXml(Application.StartupPath & "\Reports\INCOMING\RECEIVE" & Year & Month & Day & ".xml")
-                If ds.Tables(0).Rows.Count > 1 Then
+                If ds.Tables(0).Rows.Count > 0 Then
                     For sira_no = 0 To ds.Tables(0).Rows.Count - 1
                         ' The scan keeps the largest id seen in the file.
                         If ds.Tables(0).Rows(sira_no).Item("id") >= i Then

@@ -147,7 +147,7 @@ Partial Public Class frmMain
                     If isDeviceConnected Then
                         If downloadSta = 0 And GaugeAcik Then
                             getRTC()
-                            b4 = CLng("200" & Hex(systemRTC.Year) & Hex(systemRTC.Month) & Hex(systemRTC.Day) & Hex(systemRTC.Hour) & Hex(systemRTC.Minute) & Hex(systemRTC.Second)) 'RTC
+                            b4 = CLng(Hex(systemRTC.Year) & Hex(systemRTC.Month) & Hex(systemRTC.Day) & Hex(systemRTC.Hour) & Hex(systemRTC.Minute) & Hex(systemRTC.Second)) 'RTC
                             b3 = CLng(RTC.Year & RTC.Month & RTC.Day & RTC.Hour & RTC.Minute & RTC.Second)
                             ' Both clocks are joined field by field into one number, and a gap
                             ' above 30 between them triggers a clock write.

@@ -108,7 +108,8 @@ Public Class ModemTests
                        Assert.True(Until(150000, Function() main.btnDailyCall.Enabled))
                        Assert.True(File.Exists(Path.Combine(Dir, "reports", "OUTGOING", "Izmir2325551234" & Today & ".txt")))
                        Assert.True(File.Exists(Path.Combine(Dir, "reports", "OUTGOING", "LOG" & Today & ".txt")))
-                       Assert.DoesNotContain("Modem Error", File.ReadAllText(Path.Combine(Dir, "BASELIST.xml")))
+                       Assert.Contains("<durum>Normal</durum>", File.ReadAllText(Path.Combine(Dir, "BASELIST.xml")))
+                       Assert.Single(File.ReadAllLines(Path.Combine(Dir, "reports", "OUTGOING", "LOG" & Today & ".txt")).Where(Function(l) l.Contains("-- 5551234 : ")))
                        main.ChkBoxArsiv.Checked = True
                        main.btnChange.PerformClick()
                        Assert.Equal(1, main.lstNoktalar.Items.Count)
@@ -138,7 +139,7 @@ Public Class ModemTests
     End Sub
 
     <Fact>
-    Public Sub IncomingAlarmCallIsAnsweredRecordedAndForwardedBySmsToTheSitesGsmNumber()
+    Public Sub IncomingAlarmCallsAreAnsweredRecordedAndForwardedBySmsToTheSitesGsmNumber()
         Ui.Run(Sub()
                    Dim main = Modem(Site)
                    Try
@@ -147,8 +148,10 @@ Public Class ModemTests
                        Assert.StartsWith("05321112233" & vbTab, Ctl("sms 1"))
                        Assert.Contains("SITE-0001", Ctl("sms 1"))
                        Assert.Contains("<siteId>SITE-0001</siteId>", File.ReadAllText(Path.Combine(Dir, "Reports", "INCOMING", "RECEIVE" & Today & ".xml")))
+                       Ctl("ring 4")
+                       Assert.True(Until(60000, Function() Ctl("sms") = "2"))
                        main.btnIncoming.PerformClick()
-                       Assert.Equal(1, main.lstGelenAramalar.Items.Count)
+                       Assert.Equal(2, main.lstGelenAramalar.Items.Count)
                    Finally
                        Done(main)
                    End Try

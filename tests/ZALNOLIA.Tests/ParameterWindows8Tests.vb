@@ -115,6 +115,7 @@ Public Class ParameterWindows8Tests
                      Click(f, "MenuItem8")
                  End Sub)
         Assert.Contains(LangBufferHash("strMainSaved"), shown)
+        Assert.DoesNotContain(LangBufferHash("createTabControlRelDef_ex"), shown)
     End Sub
 
     <Theory>
