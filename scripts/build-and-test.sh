@@ -19,7 +19,9 @@ VB_TEST_CLASSES=${VB_TEST_CLASSES-StartTests DeviceTests ParameterWindows8Tests 
   ParameterWindows509Tests ParameterWindows109Tests ModemTests ToolsTests}
 bash scripts/start-printer.sh
 if dotnet build tests/ZALNOLIA.Tests -nologo -v q && bash stubs/device/start.sh >/dev/null; then
-  [ -n "$DISPLAY" ] || { pgrep -f "Xvfb :99" >/dev/null || { Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 & sleep 1; }; export DISPLAY=:99; }
+  # -noreset: a class's process that connects while Xvfb resets after the last one left gets no display
+  [ -n "$DISPLAY" ] || { pgrep -f "Xvfb :99" >/dev/null || { Xvfb :99 -screen 0 1280x1024x24 -noreset >/dev/null 2>&1 & }; export DISPLAY=:99; }
+  for i in $(seq 50); do xdpyinfo >/dev/null 2>&1 && break; sleep 0.2; done
   end=$((SECONDS + 3600))
   for c in $VB_TEST_CLASSES; do
     t=$((end - SECONDS)); [ $t -gt 1200 ] && t=1200; [ $t -lt 1 ] && t=1
