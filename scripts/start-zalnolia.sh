@@ -8,8 +8,9 @@ dotnet build 005_ZALNOLIA/src/ZALNOLIA.vbproj -nologo -v q
 bash stubs/device/start.sh
 bash scripts/start-printer.sh
 if [ -z "$DISPLAY" ]; then
-  pgrep -f "Xvfb :99" >/dev/null || { Xvfb :99 -screen 0 1280x1024x24 -noreset >/dev/null 2>&1 & sleep 1; }
+  pgrep -f "Xvfb :99" >/dev/null || { Xvfb :99 -screen 0 1280x1024x24 -noreset >/dev/null 2>&1 & }
   export DISPLAY=:99
+  for i in $(seq 50); do xdpyinfo >/dev/null 2>&1 && break; sleep 0.2; done
 fi
 export PATH="$PWD/stubs/notepad:$PATH" ALSA_CONFIG_PATH="/usr/share/alsa/alsa.conf:$PWD/stubs/sound/asound.conf"
 cd 005_ZALNOLIA/src/bin/Debug/net48
