@@ -133,6 +133,8 @@ Public Class ModemTests
                        main.btnDailyStop.PerformClick()
                        Assert.True(main.btnDailyCall.Enabled)
                    Finally
+                       ' The schedule is taken off again, else the next test's window starts a round in this minute.
+                       main.chkMainPeryodik.Checked = False : main.btnKaydet.PerformClick()
                        Done(main)
                    End Try
                End Sub)
