@@ -124,6 +124,7 @@ Public Class ModemTests
         Ui.Run(Sub()
                    Dim main = Modem(Site)
                    Try
+                       While Now.Second > 50 : Pump(500) : End While
                        main.cmbSaat.Text = Now.ToString("HH") : main.cmbDakika.Text = Now.ToString("mm")
                        main.chkMainPeryodik.Checked = True
                        main.btnKaydet.PerformClick()
