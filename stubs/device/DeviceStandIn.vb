@@ -101,7 +101,7 @@ Module DeviceStandIn
         Dim tb() As Integer = {10, 0, 52, 20, 88, 40, 124, 60, 153, 80, 180, 100, 1000, 30, 500, 50, 250, 70, 130, 90, 80, 110, 50, 130}
         For a = 0 To 23 : PutW(mem, 130 + 2 * a, tb(a)) : Next
         For a = 0 To 7 : mem(178 + a) = a : mem(564 + a) = a : Next
-        For a = 0 To 17 : mem(186 + a) = a Mod If(fam = "A", 16, 32) : Next ' relay functions: the 307 family's lists hold 16
+        For a = 0 To 17 : mem(186 + a) = If(fam = "A", a Mod 16, a) : Next ' relay functions: the 307 family's lists hold 16
         PutW(mem, 204, 100)
         Dim sv() As Byte = {1, 1, 8, 10, 15, 98, 95, 57, 55, 43, 45, 250, 190, 250, 190, 8, 90, 110, 95, 100, 0, 50, 0,
                             10, 3, 40, 10, 5, 2, 10, 1, 60, 30, 1, 1, 0, 10, 30, 0, 0, 10, 6, 0, 0}
