@@ -292,9 +292,9 @@ Partial Public Class frmMain
                                 Dim audible As Boolean = ini.GetString("Settings", "audible", "")
 
                                 If (audible = True) Then
-                                    ' A new resource stream is assigned for every alert. Play
+                                    ' Every alert gets its own player on a new resource stream. Play
                                     ' returns at once and the sound plays on another thread.
-                                    objPlayer.Stream = GetEmbeddedResourceStream()
+                                    objPlayer = New System.Media.SoundPlayer(GetEmbeddedResourceStream())
                                     objPlayer.Play()
                                 End If
 

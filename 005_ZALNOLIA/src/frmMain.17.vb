@@ -617,6 +617,7 @@ Degis:
                         System.Threading.Thread.Sleep(3500)
                         SerialPortOne.Write("ATH0" & vbCr)
                         System.Threading.Thread.Sleep(1500)
+                        If Not SerialPortTwo.IsOpen Then openGSMPort()
                         If fetch_site.Tables(0).Rows(i_current).Item("GSM1Ara") = "True" And Not i_current = -50 Then
 
                             SerialPortTwo.Write("AT+CMGF=1" & vbCr)

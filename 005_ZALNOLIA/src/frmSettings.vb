@@ -555,7 +555,7 @@ Public Class frmSettings
     End Sub
 
     Private Sub cmbGSMport_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbGSMport.SelectedIndexChanged
-
+        tempGSMDataPort = CType(Me.cmbGSMport.Items(Me.cmbGSMport.SelectedIndex), Mylist)
     End Sub
 
 End Class

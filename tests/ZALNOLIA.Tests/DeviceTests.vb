@@ -208,8 +208,8 @@ Public Class DeviceTests
                    main.timeCounter = 290
                    Pump(2000)
                    Assert.StartsWith(Now.ToString("yyyy-MM-dd HH"), Ctl("clock"))
-                   ' A right clock is not written again (a minute's turn between the two clocks would look wrong).
-                   While Now.Second > 50 : Pump(500) : End While
+                   ' A right clock is not written again (a turn of the seconds' digits between the two clocks would look wrong).
+                   While Now.Second > 50 OrElse Now.Second < 15 : Pump(500) : End While
                    Dim writes = Requests().FindAll(Function(r) r = "03 80").Count
                    main.timeCounter = 290
                    Pump(2000)

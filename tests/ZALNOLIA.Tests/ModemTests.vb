@@ -6,12 +6,12 @@ Public Class ModemTests
     Private ReadOnly Today As String = Now.ToString("yyyyMMdd")
     Const Site As String = "<cdata no=""1""><id>1</id><sehir>Izmir</sehir><alan>232</alan><seri>S1</seri><siteID>SITE-0001</siteID><tel>5551234</tel><model>547</model><kurulus>K</kurulus><santral>Z</santral><aciklama>A</aciklama><durum>Modem Error</durum><peryodikAra>True</peryodikAra><GSM1no>05321112233</GSM1no><GSM1Ara>True</GSM1Ara><GSM2no>2</GSM2no><GSM2Ara>False</GSM2Ara><GSM3no>3</GSM3no><GSM3Ara>False</GSM3Ara></cdata>"
 
-    ''' <summary>The main window in GSM modem mode, connected to the modem, with this site list.</summary>
-    Private Function Modem(sites As String) As frmMain
+    ''' <summary>The main window in GSM modem mode, connected to the modem, with this site list (and these settings).</summary>
+    Private Function Modem(sites As String, Optional choose As Action(Of frmSettings) = Nothing) As frmMain
         File.WriteAllText(Path.Combine(Dir, "BASELIST.xml"), "<NewDataSet>" & sites & "</NewDataSet>")
         For Each f In Directory.GetFiles(Dir, "*" & Today & "*", SearchOption.AllDirectories) : File.Delete(f) : Next
         StartDevice("547", "DEVICE_MODEM=1")
-        Dim main = OpenMainWindow("547", Sub(s) s.chkSameGSM.Checked = True)
+        Dim main = OpenMainWindow("547", If(choose, Sub(s) s.chkSameGSM.Checked = True))
         main.btnModem.Checked = True
         main.btnConnect.PerformClick()
         Return main
@@ -157,6 +157,33 @@ Public Class ModemTests
                        Assert.Equal(2, main.lstGelenAramalar.Items.Count)
                    Finally
                        Done(main)
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WithAlarmSmsByGsmModemTheIncomingCallsSmsGoesOutOnTheGsmPort()
+        Const Gsm As String = "DEVICE_TTY=/dev/ttyUSB8 DEVICE_PORT=7011 DEVICE_RUN=/tmp/rainbow-gsm DEVICE_MODEM=1 DEVICE_SMS=/tmp/rainbow-gsm/sms.txt"
+        Ui.Run(Sub()
+                   Shell("stop", Gsm)
+                   File.Delete("/tmp/rainbow-gsm/sms.txt")
+                   Shell("start", Gsm)
+                   Dim main = Modem(Site, Sub(s)
+                                              s.chkGSM.Checked = True
+                                              s.cmbGSMport.SelectedIndex = s.cmbGSMport.FindStringExact("/dev/ttyUSB8")
+                                          End Sub)
+                   Try
+                       Ctl("ring 4")
+                       Assert.True(Until(60000, Function() File.Exists("/tmp/rainbow-gsm/sms.txt")))
+                       Assert.StartsWith("05321112233" & vbTab, File.ReadAllText("/tmp/rainbow-gsm/sms.txt"))
+                       Assert.Contains("SITE-0001", File.ReadAllText("/tmp/rainbow-gsm/sms.txt"))
+                       Assert.Equal("0", Ctl("sms"))
+                       ' The call ends before the window closes: the next test's window shares modemAcildi.
+                       Assert.True(Until(30000, Function() Not modemAcildi))
+                   Finally
+                       main.SerialPortTwo.Close()
+                       Done(main)
+                       Shell("stop", Gsm)
                    End Try
                End Sub)
     End Sub

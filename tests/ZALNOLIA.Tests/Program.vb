@@ -13,7 +13,7 @@ Public Module Program
         Shell("start", "DEVICE_MODEL='" & model & "' " & extraEnv)
     End Sub
 
-    Private Sub Shell(verb As String, Optional env As String = "")
+    Public Sub Shell(verb As String, Optional env As String = "")
         Dim p = Process.Start(New ProcessStartInfo("bash", "-c ""env " & env & " bash stubs/device/start.sh " & verb & """") With {
             .WorkingDirectory = Root, .UseShellExecute = False, .RedirectStandardOutput = True})
         p.StandardOutput.ReadToEnd()
