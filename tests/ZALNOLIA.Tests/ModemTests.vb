@@ -163,10 +163,11 @@ Public Class ModemTests
 
     <Fact>
     Public Sub WithAlarmSmsByGsmModemTheIncomingCallsSmsGoesOutOnTheGsmPort()
-        Const Gsm As String = "DEVICE_TTY=/dev/ttyUSB8 DEVICE_PORT=7011 DEVICE_RUN=/tmp/rainbow-gsm DEVICE_MODEM=1 DEVICE_SMS=/tmp/rainbow-gsm/sms.txt"
+        Const Sms As String = "/tmp/rainbow-gsm/sms.txt"
+        Const Gsm As String = "DEVICE_TTY=/dev/ttyUSB8 DEVICE_PORT=7011 DEVICE_RUN=/tmp/rainbow-gsm DEVICE_MODEM=1 DEVICE_SMS=" & Sms
         Ui.Run(Sub()
                    Shell("stop", Gsm)
-                   File.Delete("/tmp/rainbow-gsm/sms.txt")
+                   File.Delete(Sms)
                    Shell("start", Gsm)
                    Dim main = Modem(Site, Sub(s)
                                               s.chkGSM.Checked = True
@@ -174,9 +175,10 @@ Public Class ModemTests
                                           End Sub)
                    Try
                        Ctl("ring 4")
-                       Assert.True(Until(60000, Function() File.Exists("/tmp/rainbow-gsm/sms.txt")))
-                       Assert.StartsWith("05321112233" & vbTab, File.ReadAllText("/tmp/rainbow-gsm/sms.txt"))
-                       Assert.Contains("SITE-0001", File.ReadAllText("/tmp/rainbow-gsm/sms.txt"))
+                       Assert.True(Until(60000, Function() File.Exists(Sms)))
+                       Dim sent = File.ReadAllText(Sms)
+                       Assert.StartsWith("05321112233" & vbTab, sent)
+                       Assert.Contains("SITE-0001", sent)
                        Assert.Equal("0", Ctl("sms"))
                        ' The call ends before the window closes: the next test's window shares modemAcildi.
                        Assert.True(Until(30000, Function() Not modemAcildi))
