@@ -173,9 +173,9 @@ Partial Public Class frmParameters217
                 Dim cbox1 As Windows.Forms.ComboBox = oControl
 
                 If count < 36 Then
-                    ' Each selection goes into the bit field for its position Mod 5. HSA and HSB
+                    ' Each selection goes into the bit field for its position Mod 6. HSA and HSB
                     ' are padded with "000" and then cut to their last two digits.
-                    Select Case count Mod 5
+                    Select Case count Mod 6
                         Case 0
                             HSA = "000" + cBIN(cbox1.SelectedIndex)
                             HSA = HSA.Substring(HSA.Length - 2, 2)

@@ -129,6 +129,20 @@ Public Class ParameterWindows8Tests
         Connected(model, Sub() ReadWriteSaveOpen(genLow, 218, Function(v) FormatNumber(v * 2, 1), "360", 180))
     End Sub
 
+    <Fact>
+    Public Sub Window217WritesAnInputDefinitionToTheDevice()
+        Connected("217", Sub()
+                             Assert.Equal("00", Ctl("peek 178 1"))
+                             InWindow(Sub(f) Click(f, "MenuItem2"),
+                                      Sub(f)
+                                          CType(Box(f, "TabControl1"), TabControl).TabPages(1).Controls.OfType(Of ComboBox)().First().SelectedIndex = 3
+                                          Click(f, "MenuItem5")
+                                      End Sub)
+                             Pump(500)
+                             Assert.Equal("03", Ctl("peek 178 1"))
+                         End Sub)
+    End Sub
+
     <Theory>
     <InlineData("307")>
     <InlineData("215")>
