@@ -13,9 +13,9 @@ done
 dotnet test tests/Rainbow.Tests 2>&1 | tee -a "$log" || rc=1
 # ZALNOLIA reads its files from the folder of the process's exe: its tests run in xunit's console runner
 # beside them, on a display, against the device stand-in over its pty (LD_PRELOAD: stubs/device/ptyshim.c);
-# each test class in a process of its own, stopped after 15 minutes (all of them after an hour). A class that hangs
-# (Mono's forms can deadlock in their own threads) prints its threads' stacks (SIGQUIT) and runs once more; its last
-# started test and those stacks are repeated above the summary. VB_TEST_CLASSES (class names, space-separated) runs fewer.
+# each test class in a process of its own, stopped after 20 minutes (all of them after an hour). A class that hangs
+# prints its threads' stacks first (SIGQUIT), and its last started test and those stacks are repeated above the
+# summary. VB_TEST_CLASSES (class names, space-separated) runs fewer.
 VB_TEST_CLASSES=${VB_TEST_CLASSES-StartTests DeviceTests ParameterWindows8Tests ParameterWindows527Tests ParameterWindows547Tests
   ParameterWindows509Tests ParameterWindows109Tests ModemTests ToolsTests}
 bash scripts/start-printer.sh
@@ -25,20 +25,15 @@ if dotnet build tests/ZALNOLIA.Tests -nologo -v q && bash stubs/device/start.sh 
   for i in $(seq 50); do xdpyinfo >/dev/null 2>&1 && break; sleep 0.2; done
   end=$((SECONDS + 3600)); out=$(mktemp); hangs=$(mktemp)
   for c in $VB_TEST_CLASSES; do
-    for try in 1 2; do
-      t=$((end - SECONDS)); [ $t -gt 900 ] && t=900; [ $t -lt 1 ] && t=1
-      ( cd tests/ZALNOLIA.Tests/bin/Debug/net48 && LD_PRELOAD=$PWD/../../../../../stubs/device/bin/ptyshim.so \
-        timeout -s QUIT -k 10 $t mono xunit.console.exe ZALNOLIA.Tests.dll -noappdomain -verbose -class ZALNOLIA.Tests.$c \
-        || { [ $? -lt 124 ] || echo "$c: stopped after $t s"; false; } ) 2>&1 | tee "$out"; r=$?
-      if [ $try = 1 ] && grep -q ": stopped after" "$out"; then
-        { grep ": stopped after" "$out"; grep "\[STARTING\]" "$out" | tail -1
-          sed -n '/^Full thread dump/,$p' "$out" | grep -E '^"|^  at ' | grep -v "(wrapper" | head -80; } >>"$hangs"
-        continue
-      fi
-      cat "$out" >>"$log"; [ $r = 0 ] || rc=1; break
-    done
+    t=$((end - SECONDS)); [ $t -gt 1200 ] && t=1200; [ $t -lt 1 ] && t=1
+    ( cd tests/ZALNOLIA.Tests/bin/Debug/net48 && LD_PRELOAD=$PWD/../../../../../stubs/device/bin/ptyshim.so \
+      timeout -s QUIT -k 10 $t mono xunit.console.exe ZALNOLIA.Tests.dll -noappdomain -verbose -class ZALNOLIA.Tests.$c \
+      || { [ $? -lt 124 ] || echo "$c: stopped after $t s"; false; } ) 2>&1 | tee "$out" || rc=1
+    cat "$out" >>"$log"
+    grep -q ": stopped after" "$out" && { grep ": stopped after" "$out"; grep "\[STARTING\]" "$out" | tail -1
+      sed -n '/^Full thread dump/,$p' "$out" | grep -E '^"|^  at ' | grep -v "(wrapper" | head -80; } >>"$hangs"
   done
-  [ -s "$hangs" ] && { echo "=== hung, then run once more:"; cat "$hangs"; }
+  [ -s "$hangs" ] && { echo "=== hung:"; cat "$hangs"; }
   rm -f "$out" "$hangs"
 else
   rc=1

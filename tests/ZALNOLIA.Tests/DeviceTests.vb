@@ -250,4 +250,20 @@ Public Class DeviceTests
                    Done(main)
                End Sub)
     End Sub
+
+    ''' <summary>A report past maxDataSize (1,000,000 in settings.ini) is halved before the trend log appends to it.</summary>
+    <Fact>
+    Public Sub TrendLogHalvesTheReportOncePastMaxDataSize()
+        Ui.Run(Sub()
+                   StartDevice("509-J")
+                   File.WriteAllText("reports/report.txt", "data_name|data_value|data_date" & String.Concat(Enumerable.Repeat(vbCrLf & "NWVPR|230|20260101000000", 40000)))
+                   Dim main = Connect()
+                   main.tmrLogXML.Interval = 300
+                   Pump(1500)
+                   Dim report = File.ReadAllText("reports/report.txt")
+                   Assert.InRange(report.Length, 500000, 600000)
+                   Assert.Matches("(?m)^NWVPR\|230\|" & Now.ToString("yyyyMMdd") & "\d{6}\r?$", report)
+                   Done(main)
+               End Sub)
+    End Sub
 End Class
