@@ -154,7 +154,9 @@ namespace Updater
                 foreach (ZipArchiveEntry entry in archive.Entries)
                 {
                     //完整路径
-                    string entryFullName = Path.Combine(destinationFullDirectoryName, entry.FullName);
+                    string entryFullName = Path.GetFullPath(Path.Combine(destinationFullDirectoryName, entry.FullName));
+                    if (!entryFullName.StartsWith(destinationFullDirectoryName.TrimEnd(Path.DirectorySeparatorChar) + Path.DirectorySeparatorChar, StringComparison.OrdinalIgnoreCase))
+                        throw new IOException("Entry is outside the target directory: " + entry.FullName);
 
                     //获取文件名的目录部分
                     string entryFilePath = Path.GetDirectoryName(entryFullName);
