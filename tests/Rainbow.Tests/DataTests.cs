@@ -70,6 +70,13 @@ public class DataTests
         Assert.Equal(2, uow.Tickets.List().Count());
         Assert.Equal("Testticket 1", uow.TicketResponses.List().Single().Ticket.Title);
         Assert.Empty(uow.Users);
+        var reseller = new Customer { Number = "00003", CompanyName = "Reseller" };
+        var owner = new Customer { Number = "00004", CompanyName = "Owner" };
+        owner.Domains.Add(new Domain { Name = "owner.example", Reseller = reseller, RegistrarId = registrar.Id });
+        uow.Customers.Add(reseller);
+        uow.Customers.Add(owner);
+        uow.SaveChanges();
+        Assert.Equal("00004", new UnitOfWork().Domains.GetByName("owner.example").Customer.Number);
     }
 
     [Fact]

@@ -10,7 +10,7 @@ namespace Rainbow.Data.Configuration
             // Neither required relationship cascades, so a customer or reseller cannot be deleted
             // while domains still point at it.
             this.HasRequired(d => d.Customer)
-                .WithMany()
+                .WithMany(c => c.Domains)
                 .WillCascadeOnDelete(false);
             this.HasRequired(d => d.Reseller)
                 .WithMany()
