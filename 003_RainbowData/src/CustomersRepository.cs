@@ -20,8 +20,8 @@ namespace Rainbow.Data
 
         public Customer GetByCompanyName(string name)
         {
-            // Company names are not kept unique, so a duplicate name makes this throw.
-            return Context.Customers.SingleOrDefault(c => c.CompanyName == name);
+            // Company names are not kept unique, so a duplicate name returns the first match.
+            return Context.Customers.FirstOrDefault(c => c.CompanyName == name);
         }
     }
 }

@@ -89,7 +89,7 @@ public class DataTests
         uow.Customers.Add(new Customer { Number = "00003", CompanyName = "Sample Engineering KG" });
         uow.Projects.Add(new Project { Name = "Website www.hostingfirm.example", DirectoryName = "x", CustomerId = 1 });
         uow.SaveChanges();
-        Assert.Throws<InvalidOperationException>(() => uow.Customers.GetByCompanyName("Sample Engineering KG"));
+        Assert.Equal("Sample Engineering KG", uow.Customers.GetByCompanyName("Sample Engineering KG").CompanyName);
         Assert.Throws<InvalidOperationException>(() => uow.Projects.GetByName("Website www.hostingfirm.example"));
     }
 
