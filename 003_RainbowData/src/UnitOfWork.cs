@@ -10,7 +10,7 @@ namespace Rainbow.Data
     public class UnitOfWork : IUnitOfWork
     {
         /// <summary>
-        /// Created with the unit and never replaced; the context is not disposed here, only saved.
+        /// Created with the unit and never replaced; the context is disposed with the unit.
         /// </summary>
         private readonly RainbowContext _context = new RainbowContext();
 
@@ -24,12 +24,12 @@ namespace Rainbow.Data
         private ITicketResponsesRepository _ticketResponses;
 
         /// <summary>
-        /// Disposing commits pending changes rather than discarding them, so a using block that
-        /// exits on an exception still saves what was tracked so far.
+        /// Disposing releases the context and discards pending changes, so a using block that
+        /// exits on an exception saves nothing that was not already committed by SaveChanges.
         /// </summary>
         public void Dispose()
         {
-            _context.SaveChanges();
+            _context.Dispose();
         }
 
         public void SaveChanges()

@@ -98,7 +98,7 @@ public class DataTests
     {
         var before = DateTime.Now.AddSeconds(-2);
         int id;
-        using (var uow = new UnitOfWork()) // Dispose saves
+        using (var uow = new UnitOfWork()) // Dispose discards what was not saved
         {
             var registrar = new Registrar { Name = "Second Registrar" };
             uow.Registrars.Add(registrar);
@@ -112,7 +112,7 @@ public class DataTests
         System.Threading.Thread.Sleep(1100);
         var uow2 = new UnitOfWork();
         var loaded = uow2.Registrars.GetById(id);
-        Assert.Equal("Renamed Registrar", loaded.Name);
+        Assert.Equal("Second Registrar", loaded.Name);
         loaded.Name = "Third Registrar";
         uow2.Registrars.Update(loaded);
         uow2.SaveChanges();
