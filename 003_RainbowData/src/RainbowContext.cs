@@ -61,8 +61,7 @@ namespace Rainbow.Data
                     }
                 }
             }
-			var result = base.SaveChanges();
-			return result;
+			return base.SaveChanges();
 		}
 
         public DbSet<TicketResponse> TicketResponses { get; set; }
