@@ -63,7 +63,7 @@ namespace Updater
         #region 背景线程处理
         private void OnBackgroundWork_DoWork(object sender, DoWorkEventArgs e)
         {
-            HttpWebResponse webresponse = (HttpWebResponse)((HttpWebRequest)WebRequest.Create(new Uri(m_strWebUrl))).GetResponse();
+            WebResponse webresponse = WebRequest.Create(new Uri(m_strWebUrl)).GetResponse();
             long filesize = webresponse.ContentLength;
             webresponse.Close();
 
