@@ -1,5 +1,5 @@
 ' Stands in for the generator controller on the program's serial link (frames AA len code payload cs, as
-' frmMain.5/6/9/10 build and check them) and, with --modem, for the GSM/land-line modem in front of it.
+' frmMain's MemoryFramesAndSettings, MessageService, ReceiveTimerAndParser and MessageHandling pieces build and check them) and, with --modem, for the GSM/land-line modem in front of it.
 ' Listens on loopback TCP (socat bridges the pty /dev/ttyUSB9 to it), one client at a time; a second port takes
 ' plain text control commands for tests (see Cmd).
 ' DeviceStandIn.exe [--port 7009] [--ctl 7010] [--model 547] [--image file] [--lang file] [--modem] [--sms file]
@@ -170,7 +170,7 @@ Module DeviceStandIn
         Return If(mode = "AUTO", &H10, If(mode = "OFF", &H20, If(mode = "TEST", &H40, &H80)))
     End Function
 
-    ' Mode byte of the 0x81 write, per chooseDevice (frmMain.5.vb SendMessage).
+    ' Mode byte of the 0x81 write, per chooseDevice (frmMain.MemoryFramesAndSettings.vb SendMessage).
     Function ModeOf(b As Byte) As String
         Dim names() As String = If(dev = "507", {"LOADTEST", "TEST", "OFF", "AUTO"}, If(dev = "217" Or dev = "215", {"AUTO", "TEST", "OFF", "LOADTEST"}, {"AUTO", "OFF", "TEST", "LOADTEST"}))
         Select Case b
@@ -206,7 +206,7 @@ Module DeviceStandIn
         If fam = "C" Then mem(56) = evPtr
     End Sub
 
-    ' The 142-byte code-01 live-value block (frmMain.10.vb handleMessage, message_307_read_measurement_values).
+    ' The 142-byte code-01 live-value block (frmMain.MessageHandling.vb handleMessage, message_307_read_measurement_values).
     Function Live() As Byte()
         Dim b(141) As Byte, r = Running(), l = OnLoad(), d = DevNow()
         For k = 0 To 2
