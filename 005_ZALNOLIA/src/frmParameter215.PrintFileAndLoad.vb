@@ -214,7 +214,7 @@ Partial Public Class frmParameter215
 
     End Sub
 
-    Private Sub frmParameters_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmParameter215_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
 
         Me.Icon = New System.Drawing.Icon(Application.StartupPath & "\" & "genseticonNNnn.ico")

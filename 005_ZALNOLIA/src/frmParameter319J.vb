@@ -102,7 +102,7 @@ Partial Public Class frmParameter319J
     ''' Runs on every close, including the one after a failed connection. It resets the shared state
     ''' on mainForm so the next parameter window starts from zero.
     ''' </summary>
-    Private Sub frmParameters319_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmParameter319J_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         MenuItem5.Enabled = False
         showPGMParam = False
         showFactoryParam = False

@@ -59,7 +59,7 @@ Partial Public Class frmParameters217
         formatParameterLabel = operationString.Substring(0, strLength)
     End Function
 
-    Private Sub frmParameters_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmParameters217_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         MenuItem5.Enabled = False
         showPGMParam = False
         showFactoryParam = False
@@ -77,7 +77,7 @@ Partial Public Class frmParameters217
 
     End Sub
 
-    Private Sub frmParameters_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmParameters217_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
 
         ' The icon file must be in the startup folder, or the Icon constructor throws and the
         ' form fails to load.

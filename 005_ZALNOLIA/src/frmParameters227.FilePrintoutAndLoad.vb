@@ -362,7 +362,7 @@ Partial Public Class frmParameters227
     '/// <param name="e">None.</param>
     '/// <remarks>Updated: 28.09.2012</remarks>
     '///
-    Private Sub frmParameters_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmParameters227_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         '1. set icon and font
         '
@@ -408,7 +408,7 @@ Partial Public Class frmParameters227
     '/// <param name="e">None.</param>
     '/// <remarks>Updated: 28.09.2012</remarks>
     ''
-    Private Sub frmParameters_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmParameters227_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         MenuItem5.Enabled = False
         showPGMparam = False
         showFactoryparam = False

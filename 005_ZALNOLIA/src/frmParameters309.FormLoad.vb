@@ -55,7 +55,7 @@ Partial Public Class frmParameters309
         strTemp = paramaterLabel.Substring(0, strLength)
         Return strTemp
     End Function
-    Private Sub frmParameters_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmParameters309_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         mItemEventLog.Visible = True
         ' This item is only enabled here, never disabled, so without a connection it keeps its
         ' designer state.
@@ -119,6 +119,6 @@ Partial Public Class frmParameters309
         End If 'If (OSChooseDevice = "307-MPU" Or OSChooseDevice = "307-CAN")
 
 
-    End Sub 'Private Sub frmParameters_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    End Sub 'Private Sub frmParameters309_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
 End Class 'Public Class frmParameters309

@@ -37,7 +37,7 @@ Partial Public Class frmParameters309
     ''' Handles Me.FormClosing ties this to every close of this form, whatever the method's name. It
     ''' runs before the form closes and never sets e.Cancel, so the close always goes ahead.
     ''' </summary>
-    Private Sub frmParameters553_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmParameters309_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         Me.MenuItem5.Enabled = False
 

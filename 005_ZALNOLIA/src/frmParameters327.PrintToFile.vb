@@ -296,7 +296,7 @@ Partial Public Class frmParameters327
         Return formattedResult
     End Function
 
-    Private Sub frmParameters_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmParameters327_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         MenuItem5.Enabled = False
         showPGMParam = False
         showFactoryParam = False
@@ -316,7 +316,7 @@ Partial Public Class frmParameters327
 
     End Sub
 
-    Private Sub frmParameters_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmParameters327_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         '****************************************************************
         '  Description: Start When were LOADED

@@ -267,7 +267,7 @@ Partial Public Class frmParameters507J
   ''' Resets the main form's download and serial state so it can communicate again after this window
   ''' closes.
   ''' </summary>
-  Private Sub frmParameters_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+  Private Sub frmParameters507J_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
     MenuItem5.Enabled = False
     showPGMParam = False
     showFactoryParam = False
@@ -285,7 +285,7 @@ Partial Public Class frmParameters507J
     mainForm.cntSerialportwarn = 0
   End Sub
 
-  Private Sub frmParameters_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+  Private Sub frmParameters507J_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
     'Load icon
     Me.Icon = New Icon(Application.StartupPath + "\genseticonNNnn.ico")
 

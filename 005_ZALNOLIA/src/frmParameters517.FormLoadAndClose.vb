@@ -49,7 +49,7 @@ Partial Public Class frmParameters517
     ''' <summary>
     ''' Clears the main form's download counters and progress so the next download starts from zero.
     ''' </summary>
-    Private Sub frmParameters_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmParameters517_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         MenuItem5.Enabled = False
         showPGMParam = False
         showFactoryParam = False
@@ -66,7 +66,7 @@ Partial Public Class frmParameters517
 
     End Sub
 
-    Private Sub frmParameters_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmParameters517_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Icon = New Icon(Application.StartupPath & "\genseticonNNnn.ico")
         With TabControl1
             .Font = New Font("Arial", 8, FontStyle.Bold, GraphicsUnit.Point)

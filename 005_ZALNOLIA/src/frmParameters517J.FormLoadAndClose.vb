@@ -65,7 +65,7 @@ Partial Public Class frmParameters517J
         Return paramaterLabel.Substring(0, strLength)
     End Function
 
-    Private Sub frmParameters_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmParameters517J_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         MenuItem5.Enabled = False
         showPGMParam = False
         showFactoryParam = False
@@ -83,7 +83,7 @@ Partial Public Class frmParameters517J
         mainForm.cntSerialportwarn = 0
     End Sub
 
-    Private Sub frmParameters_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmParameters517J_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Throws if the icon file is missing from the startup folder.
         Me.Icon = New System.Drawing.Icon(Application.StartupPath & "\genseticonNNnn.ico")
         Me.MenuItem10.Visible = False

@@ -243,7 +243,7 @@ Partial Public Class frmParameters543
     ''' Clears the section flags and the main form's download state so the next download starts from
     ''' zero.
     ''' </summary>
-    Private Sub frmParameters547_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmParameters543_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' disable open saved file menu item when any parameter is open
         MenuItem5.Enabled = False
 
@@ -291,7 +291,7 @@ Partial Public Class frmParameters543
 
     End Sub
 
-    Private Sub frmParameters_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmParameters543_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The icon file must exist in the startup folder, or loading the form throws.
         Me.Icon = New System.Drawing.Icon(Application.StartupPath & "\genseticonNNnn.ico")
         MenuItem10.Visible = False

@@ -278,7 +278,7 @@ Partial Public Class frmParameters547
 
     End Sub
 
-    Private Sub frmParameters_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmParameters547_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Me.Icon = New Icon(Application.StartupPath & "\genseticonNNnn.ico")
         MenuItem10.Visible = False

@@ -326,7 +326,7 @@ Partial Public Class frmParameters553
 
     End Function
 
-    Private Sub frmParameters_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmParameters553_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Throws if the icon file is not in the startup folder.
         Me.Icon = New Icon(Application.StartupPath & "\genseticonNNnn.ico")
         MenuItem10.Enabled = False

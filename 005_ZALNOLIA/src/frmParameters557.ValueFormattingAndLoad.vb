@@ -233,7 +233,7 @@ Partial Public Class frmParameters557
         formatParameterLabel = paramaterLabel.Substring(0, strLength)
     End Function
 
-    Private Sub frmParameters_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmParameters557_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The icon file must be in the startup folder, or loading it throws.
         Me.Icon = New Icon(Application.StartupPath & "\genseticonNNnn.ico")
 
