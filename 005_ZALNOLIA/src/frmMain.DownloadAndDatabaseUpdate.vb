@@ -398,9 +398,9 @@ saveToFile_ERROR:
         Dim currentLineStringGaugeModelP As String
         Dim capturedGaugeStringP As String
         Dim tempFileStringP As String
-        Dim writeFileToDelete As TextReader
+        Dim modelFileReader As TextReader
         Dim writeFileRead As TextReader
-        Dim writeFileDeleted As TextWriter
+        Dim databaseFileWriter As TextWriter
 
         Try
             Dim databaseLocal As String = "Temp\temp.xml"
@@ -502,15 +502,15 @@ saveToFile_ERROR:
                 writerP.Close()
                 ' The downloaded file is read whole again here so its tail can be spliced after
                 ' the merged part.
-                writeFileToDelete = System.IO.File.OpenText("TEMP\J89Y01A.xml")
-                fileModelP = writeFileToDelete.ReadToEnd()
-                writeFileToDelete.Close()
+                modelFileReader = System.IO.File.OpenText("TEMP\J89Y01A.xml")
+                fileModelP = modelFileReader.ReadToEnd()
+                modelFileReader.Close()
                 writeFileRead = System.IO.File.OpenText(databaseLocal)
                 tempFileStringP = writeFileRead.ReadToEnd()
                 writeFileRead.Close()
                 alarmIndexPos = 0
                 gaugeCaptureCount = 0
-                writeFileDeleted = System.IO.File.CreateText(databaseLocal)
+                databaseFileWriter = System.IO.File.CreateText(databaseLocal)
 
                 alarmIndexPos = InStr(fileModelP, "<alarmdefinitions>")
                 ' 9 is the length of "</gauges>", so the count reaches past that tag. With the tag
@@ -523,9 +523,9 @@ saveToFile_ERROR:
                     ' in the temp file is still closed.
                     tempFileStringP = tempFileStringP & "</gauges>"
                 End If
-                writeFileDeleted.Write(tempFileStringP)
-                writeFileDeleted.Flush()
-                writeFileDeleted.Close()
+                databaseFileWriter.Write(tempFileStringP)
+                databaseFileWriter.Flush()
+                databaseFileWriter.Close()
 
 
                 Dim parameterDeviceArray(1000) As String
@@ -619,11 +619,11 @@ saveToFile_ERROR:
                 writeFileRead = System.IO.File.OpenText(databaseLocal)
                 tempFileStringP = writeFileRead.ReadToEnd()
                 writeFileRead.Close()
-                writeFileDeleted = System.IO.File.CreateText(databaseLocal)
+                databaseFileWriter = System.IO.File.CreateText(databaseLocal)
                 tempFileStringP = Replace(tempFileStringP, "<alarmdefinitions>", catchingModel)
-                writeFileDeleted.Write(tempFileStringP)
-                writeFileDeleted.Flush()
-                writeFileDeleted.Close()
+                databaseFileWriter.Write(tempFileStringP)
+                databaseFileWriter.Flush()
+                databaseFileWriter.Close()
 
                 ' read dataset data from xml
                 gaugeModelTableP = New DataSet
