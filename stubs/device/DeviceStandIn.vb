@@ -1,5 +1,6 @@
 ' Stands in for the generator controller on the program's serial link (frames AA len code payload cs, as
-' frmMain's MemoryFramesAndSettings, MessageService, ReceiveTimerAndParser and MessageHandling pieces build and check them) and, with --modem, for the GSM/land-line modem in front of it.
+' frmMain's MemoryFramesAndSettings, MessageService, ReceiveTimerAndParser and MessageHandling pieces build and
+' check them) and, with --modem, for the GSM/land-line modem in front of it.
 ' Listens on loopback TCP (socat bridges the pty /dev/ttyUSB9 to it), one client at a time; a second port takes
 ' plain text control commands for tests (see Cmd).
 ' DeviceStandIn.exe [--port 7009] [--ctl 7010] [--model 547] [--image file] [--lang file] [--modem] [--sms file]
