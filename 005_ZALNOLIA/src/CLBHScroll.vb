@@ -33,6 +33,7 @@ Class CLBHScroll
     Private Declare Function DrawText Lib "user32" Alias "DrawTextA" (ByVal hdc As Integer, ByVal lpStr As String, ByVal nCount As Integer, ByRef lpRect As RECT, ByVal wFormat As Integer) As Integer
     Private Declare Function SelectObject Lib "gdi32" (ByVal hdc As Integer, ByVal hObject As Integer) As Integer
     Private Declare Function GetWindowLong Lib "user32" Alias "GetWindowLongA" (ByVal hwnd As Integer, ByVal nIndex As Integer) As Integer
+    Private Declare Function DeleteObject Lib "gdi32" (ByVal hObject As Integer) As Integer
 
     ''' <summary>
     ''' The window and font handles are read only here. A later font change is not reflected, and if
@@ -47,6 +48,7 @@ Class CLBHScroll
         m_ListBoxHwnd = mvarListBox.Handle.ToInt32
         'set our font handle for the API
         Dim lFont As System.Drawing.Font = pListBox.Font
+        If m_hItemFont <> 0 Then DeleteObject(m_hItemFont)
         m_hItemFont = CType(lFont.ToHfont, Integer)
     End Sub
     ''' <summary>
