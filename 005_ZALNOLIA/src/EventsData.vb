@@ -67,6 +67,7 @@ Public Class EventsData
             ' Sized to 144 to match the slot count of the lists above. A list that splits into
             ' more entries would overrun the copy below.
             AlarmTypestr = New String(143) {}
+            strArr = New String(143) {}
         End If
         If language = "en" Then
             strArr = Split(mAlarmStrins, ",")
