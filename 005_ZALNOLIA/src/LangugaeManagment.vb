@@ -20,8 +20,7 @@ Public Module LangugaeManagment
                 docXML.XmlResolver = Nothing
                 docXML.Load(XMLFilePath)
                 ' Controls and Strings go into one table, so a Name that repeats within or across
-                ' the two lists makes Hashtable.Add throw. Entries added before the throw stay,
-                ' and later calls then return early.
+                ' the two lists keeps only its first entry; later entries with that Name are skipped.
                 Dim Controls As XmlNodeList = docXML.GetElementsByTagName("Controls")
                 FillLangBufferWithNodeValues(Controls)
                 Controls = docXML.GetElementsByTagName("Strings")
@@ -36,9 +35,11 @@ Public Module LangugaeManagment
     End Sub
     Public Sub FillLangBufferWithNodeValues(ByVal NodeList As XmlNodeList)
         For i As Integer = 0 To NodeList.Count - 1
-            ' A node without a Name attribute throws here, because Attributes("Name") returns
+            ' A node without a Name attribute is skipped, because Attributes("Name") returns
             ' Nothing.
-            LangBufferHash.Add(NodeList(i).Attributes("Name").InnerText.ToString, NodeList(i).InnerText)
+            Dim nameAttr As XmlAttribute = NodeList(i).Attributes("Name")
+            If nameAttr Is Nothing OrElse LangBufferHash.ContainsKey(nameAttr.InnerText) Then Continue For
+            LangBufferHash.Add(nameAttr.InnerText, NodeList(i).InnerText)
         Next
     End Sub
     Private Sub CreateXMLLangData()
