@@ -91,6 +91,7 @@ Module NetEnum
 
     Private Declare Function WNetGetLastError Lib "mpr.dll" Alias "WNetGetLastErrorA" (ByRef lpError As Integer, ByVal lpErrorBuf As String, ByVal nErrorBufSize As Integer, ByVal lpNameBuf As String, ByVal nNameBufSize As Integer) As Integer
     Private Declare Function WNetOpenEnum Lib "mpr.dll" Alias "WNetOpenEnumA" (ByVal dwScope As Integer, ByVal dwType As Integer, ByVal dwUsage As Integer, ByRef lpNetResource As NETRESOURCE, ByRef lphEnum As Integer) As Integer
+    Private Declare Function WNetOpenEnumRoot Lib "mpr.dll" Alias "WNetOpenEnumA" (ByVal dwScope As Integer, ByVal dwType As Integer, ByVal dwUsage As Integer, ByVal lpNetResource As IntPtr, ByRef lphEnum As Integer) As Integer
     Private Declare Function WNetEnumResource Lib "mpr.dll" Alias "WNetEnumResourceA" (ByVal hEnum As Integer, ByRef lpcCount As Integer, ByVal lpBuffer As Integer, ByRef lpBufferSize As Integer) As Integer
     Private Declare Function WNetCloseEnum Lib "mpr.dll" (ByVal hEnum As Integer) As Integer
 
@@ -133,6 +134,7 @@ Module NetEnum
         Dim n As Integer
         Dim lngQuestion As Integer
         Dim aNR() As NETRESOURCE
+        Dim lngLevelHandle As Integer = lngEnumHandle
 
         'Size of the buffer.
 
@@ -177,7 +179,7 @@ Module NetEnum
         Loop While lngRet = 234
 
         ' Any other nonzero result, including the end-of-list code, frees the buffer and ends this
-        ' level. Only one batch is read per handle.
+        ' level. Further batches are read by calling this sub again on the same handle.
         If lngRet = 0 Then
 
             'Everything went fine, lngEntriesRead indicates the number of entries.
@@ -248,6 +250,9 @@ Module NetEnum
             If lngBuffer <> 0 Then
                 GlobalFree(lngBuffer)
             End If
+
+            ' Read the next batch from the same handle.
+            RecurseNetworkLevels(lngLevelHandle)
 
         End If
     End Sub
@@ -349,7 +354,7 @@ Module NetEnum
         Dim strError As String
 
         If fInit Then
-            lngRet = WNetOpenEnum(RESOURCE_GLOBALNET, RESOURCETYPE_DISK, 0, Nothing, lngHandle)
+            lngRet = WNetOpenEnumRoot(RESOURCE_GLOBALNET, RESOURCETYPE_DISK, 0, IntPtr.Zero, lngHandle)
         Else
             lngRet = WNetOpenEnum(RESOURCE_GLOBALNET, RESOURCETYPE_DISK, 0, nrInit, lngHandle)
         End If
