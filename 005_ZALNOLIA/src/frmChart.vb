@@ -15,7 +15,7 @@ Public Class frmChart
             For Each ctl In chartForm.Controls
                 If ctl.GetType().ToString() = "System.Windows.Forms.GroupBox" Then
                     ' ctl2 is typed RadioButton, so every control inside such a group box must be
-                    ' one, or the cast throws and loading ends in the empty handler.
+                    ' one, or the cast throws and loading ends in the handler's message.
                     For Each ctl2 In ctl.Controls
                         ' At most three checked gauges are taken, in control order.
                         If graphCount >= 3 Then Exit For
@@ -34,6 +34,7 @@ Public Class frmChart
             Next
             drawChartByDate()
         Catch ex As Exception
+            MsgBox("Invalid parameter set in frmChart_Load():" & ex.Message)
         End Try
     End Sub
 
