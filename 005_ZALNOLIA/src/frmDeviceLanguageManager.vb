@@ -112,6 +112,7 @@ Public Class frmDeviceLanguageManager
             ' ReadBytes returns fewer bytes for a shorter file and stops at 32768 for a longer
             ' one.
             LangugaeManagment.DeviceLangBuffer.RawData = _tmpReader.ReadBytes(32768)
+            _tmpReader.Close()
 
             ' Devide to data packet.
             If fInfo.Length = 32768 Then
@@ -142,8 +143,8 @@ Public Class frmDeviceLanguageManager
 
     End Sub
     ''' <summary>
-    ''' Same steps as OpenLngFile, but returns 1 on success and -1 when the dialog is cancelled or
-    ''' an error occurs. A change to one belongs in both.
+    ''' Same steps as OpenLngFile, but returns 1 on success and -1 when the dialog is cancelled, the
+    ''' file is not 32768 bytes long, or an error occurs. A change to one belongs in both.
     ''' </summary>
     Public Function OpenLngFileF()
 
@@ -165,6 +166,7 @@ Public Class frmDeviceLanguageManager
             End If
 
             LangugaeManagment.DeviceLangBuffer.RawData = _tmpReader.ReadBytes(32768)
+            _tmpReader.Close()
 
             ' Devide to data packet.
             If fInfo.Length = 32768 Then
@@ -178,6 +180,8 @@ Public Class frmDeviceLanguageManager
                 Next
 
 
+            Else
+                Return -1
             End If
 
             tmpDeviceLangBuffer.PackageState = LangugaeManagment.DeviceLangRWState.FullRead
@@ -217,7 +221,7 @@ Public Class frmDeviceLanguageManager
                 Dim tmpDataItem As New LangugaeManagment.DeviceLangBlockDataItem
                 tmpDataItem.index = (i * StrCount * LangCount) + Ofset
 
-                tmpDataItem.index_HByte = CByte(tmpDataItem.index / 256)
+                tmpDataItem.index_HByte = CByte(tmpDataItem.index \ 256)
                 tmpDataItem.index_LByte = CByte(tmpDataItem.index Mod 256)
 
                 For j As Integer = 0 To StrCount - 1
@@ -443,7 +447,7 @@ Public Class frmDeviceLanguageManager
                 If OperationCancel = True Then
                     DebugScreen(LangugaeManagment.LangBufferHash.Item("frm_LangEdit_OperationCancel"), 15)
                     UpdateStatusStripAfterCancel()
-                    Exit Function
+                    Return -1
                 End If
 
                 LangugaeManagment.DeviceLangBuffer.isPackageRecieved = False  'Reset Rx flag
@@ -506,7 +510,7 @@ Public Class frmDeviceLanguageManager
     End Sub
     ''' <summary>
     ''' For each packet, writes until answered (more than 12 sends returns -1), then reads it back
-    ''' (more than 6 sends returns -1), and repeats while the loop condition holds. After five
+    ''' (more than 6 sends returns -1), and repeats while the read-back differs. After five
     ''' rounds it returns -1.
     ''' </summary>
     Public Function WriteToDeviceWithCheck()
@@ -581,7 +585,7 @@ Public Class frmDeviceLanguageManager
                 Loop While isRecived < 0
 
 
-            Loop While CompareILangDataObj(LangugaeManagment.DeviceLangBuffer.DataPack(i), LangugaeManagment.DeviceLangBuffer.DataWriteResponce(i))
+            Loop While CompareILangDataObj(LangugaeManagment.DeviceLangBuffer.DataPack(i), LangugaeManagment.DeviceLangBuffer.DataWriteResponce(i)) < 0
 
             'Package is recieved so show on process window...
             ProgressBar.Value = Convert.ToInt16(i / 511 * 100)
