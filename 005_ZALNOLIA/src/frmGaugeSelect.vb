@@ -154,8 +154,8 @@ doItAgain:
             readingDataSet.Clear()
             readingDataSet = Nothing
             enableButtons()
+            MsgBox(LocRM.GetString("strListUpdated"), MsgBoxStyle.Information)
         End If
-        MsgBox(LocRM.GetString("strListUpdated"), MsgBoxStyle.Information)
     End Sub
 
     Private Sub cmdSelectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSelectAll.Click
