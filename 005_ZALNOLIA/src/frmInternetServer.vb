@@ -16,12 +16,15 @@ Public Class frmInternetServer
         getRequest.Proxy = WebRequest.DefaultWebProxy
 
         ' Get the response object.
-        Dim getResponse As WebResponse = getRequest.GetResponse()
+        Dim getResponse As WebResponse = Nothing
+        Dim reader As StreamReader = Nothing
+        Try
+        getResponse = getRequest.GetResponse()
 
         ' Get the output stream from the response and 
         ' construct a stream reader over that socket stream.
         Dim recvStream As Stream = getResponse.GetResponseStream()
-        Dim reader As StreamReader = New StreamReader(recvStream)
+        reader = New StreamReader(recvStream)
 
         Dim lineOfServer As String = ""
         btnConnect.Enabled = True
@@ -37,6 +40,11 @@ Public Class frmInternetServer
             End If
 
         End While
+        Catch ex As WebException
+        Finally
+            If reader IsNot Nothing Then reader.Close()
+            If getResponse IsNot Nothing Then getResponse.Close()
+        End Try
         If cmbServerList.Items.Count = 0 Then
             btnConnect.Enabled = False
         End If
@@ -58,6 +66,7 @@ Public Class frmInternetServer
         Dim n As DialogResult
 
         n = frmNetwork.ShowDialog()
+        frmNetwork.Dispose()
         If n = System.Windows.Forms.DialogResult.OK Then
             connectToServer()
         End If
