@@ -45,10 +45,10 @@ Partial Public Class frmMain
                         result = 2
                     Else
                         result = 0
-                        For ndx = 0 To 32
+                        For ndx = 0 To 31
                             ' Part N lands at offset 32 * (N - eventLogStartPartNo), so the start
-                            ' part fills EventLog527 from index 0. mesbuf must hold at least 35
-                            ' bytes, because indexes 2 to 34 are read. An out-of-range index ends
+                            ' part fills EventLog527 from index 0. mesbuf must hold at least 34
+                            ' bytes, because indexes 2 to 33 are read. An out-of-range index ends
                             ' up in the empty Catch and the block is dropped without notice.
                             EventLog527(32 * (eventLogPartNumber - eventLogStartPartNo) + ndx) = mesbuf(2 + ndx)
                         Next
@@ -303,7 +303,8 @@ Partial Public Class frmMain
         ElseIf index = 2 And Type = "Shutdown" Then
             For n = 0 To 7
                 If backString.Substring(n, 1) = 1 Then
-                    ' Unlike the branches above, this one leaves alarmstrtoEvent as it was.
+                    ' Like the branches above, this one sets alarmstrtoEvent.
+                    alarmstrtoEvent = LangBufferHash("FormatAlarm547_ShutDownAlarm") & splitter8(n)
                     alarmString = alarmString & "" & LangBufferHash("FormatAlarm547_ShutDownAlarm") & splitter8(n) & ","
                     Exit For
                 End If
@@ -311,6 +312,7 @@ Partial Public Class frmMain
         ElseIf index = 3 And Type = "Shutdown" Then
             For n = 0 To 7
                 If backString.Substring(n, 1) = 1 Then
+                    alarmstrtoEvent = LangBufferHash("FormatAlarm547_ShutDownAlarm") & splitter9(n)
                     alarmString = alarmString & "" & LangBufferHash("FormatAlarm547_ShutDownAlarm") & splitter9(n) & ","
                     Exit For
                 End If
