@@ -94,6 +94,7 @@ Partial Public Class frmMain
         ElseIf index = 2 And Type = "Shutdown" Then
             For j = 0 To 7
                 If (mystr1.Substring(j, 1) = 1) Then
+                    alarmstrtoEvent = LangBufferHash.Item("FormatAlarm547_ShutDownAlarm") & splitter8(j)
                     alarmString = alarmString & LangBufferHash.Item("FormatAlarm547_ShutDownAlarm") & splitter8(j) & ","
                     Exit For
                 End If
@@ -101,6 +102,7 @@ Partial Public Class frmMain
         ElseIf index = 3 And Type = "Shutdown" Then
             For j = 0 To 7
                 If (mystr1.Substring(j, 1) = 1) Then
+                    alarmstrtoEvent = LangBufferHash.Item("FormatAlarm547_ShutDownAlarm") & splitter9(j)
                     alarmString = alarmString & LangBufferHash.Item("FormatAlarm547_ShutDownAlarm") & splitter9(j) & ","
                     Exit For
                 End If
@@ -145,8 +147,8 @@ Partial Public Class frmMain
             Dim ini As New IniFile(Application.StartupPath & "\settings.ini")
             Dim try_cnt As Integer
             For try_cnt = 0 To 5
-                gaugeDS.ReadXml(Application.StartupPath & "\J33Y01A.xml")
                 If IO.File.Exists(Application.StartupPath & "\J33Y01A.xml") = True Then
+                    gaugeDS.ReadXml(Application.StartupPath & "\J33Y01A.xml")
                     Exit For
 
                 Else
@@ -155,6 +157,7 @@ Partial Public Class frmMain
             Next try_cnt
 
             'depending on the file the necessary devices will be selected to gauge form.
+            If gaugeDS.Tables.Count = 0 Then Exit Sub
             Dim gaugeTable As DataTable = gaugeDS.Tables(0)
 
             Dim gaugesql As String = "type<>0"
@@ -213,6 +216,7 @@ Partial Public Class frmMain
 
 
                 Loop
+                objReader.Close()
 
             Else
                 MsgBox(LangBufferHash.Item("errWebIpError"))
@@ -223,6 +227,9 @@ Partial Public Class frmMain
 
             End If
         Catch ex As Exception
+            If GaugeAcik = False Then
+                sbpStatus.Text = LangBufferHash.Item("errWebServerConErr")
+            End If
         End Try
     End Sub
     Private Sub disconnectFromWebServer()
@@ -249,6 +256,7 @@ Partial Public Class frmMain
                         Exit Do
                     End If
                 Loop
+                objReader.Close()
             End If
 
 
@@ -280,6 +288,7 @@ Partial Public Class frmMain
                 objReader = New IO.StreamReader(objStream)
                 Dim line As String = ""
                 line = objReader.ReadLine
+                objReader.Close()
                 Dim splitted_line() As String = Split(line, "|")
                 return_value = splitted_line(0)
                 remoteServerId = splitted_line(1)
@@ -319,6 +328,7 @@ Partial Public Class frmMain
                 objReq.Proxy = System.Net.WebRequest.DefaultWebProxy
 
                 objStream = objReq.GetResponse.GetResponseStream()
+                objStream.Close()
             Else
                 sbr.CausesValidation = False
                 MsgBox(LangBufferHash.Item("errWebIpError"))
@@ -328,6 +338,9 @@ Partial Public Class frmMain
 
             End If
         Catch ex As Exception
+            If GaugeAcik = False Then
+                sbpStatus.Text = LangBufferHash.Item("errWebServerConErr")
+            End If
         End Try
     End Sub
 
@@ -360,6 +373,7 @@ Partial Public Class frmMain
                         data = data & sLine
                     End If
                 Loop
+                objReader.Close()
 
             Else
                 sbr.CausesValidation = False
