@@ -305,13 +305,12 @@ Check:
 
                 End If
 
-                ' Every fifth save made here disposes the dialog and returns False before the
-                ' read-back check runs.
+                ' Every fifth save made here disposes the dialog before the read-back check
+                ' runs.
                 sayac = sayac + 1
                 If sayac = 5 Then
                     dlgSave.Dispose()
                     sayac = 0
-                    Exit Function
                 End If
                 Dim a As Short
 
@@ -326,6 +325,8 @@ Check:
 
                         If eepromBuf(a) = eepromCheck(a) Then
                             saveToFileCheck(a) = True
+                        Else
+                            saveToFileCheck(a) = False
                         End If
 
                     Next a
@@ -343,6 +344,8 @@ Check:
 
                         If eepromBuf527(a) = eepromCheck527(a) Then
                             saveToFileCheck527(a) = True
+                        Else
+                            saveToFileCheck527(a) = False
                         End If
 
                     Next a
@@ -598,10 +601,10 @@ saveToFile_ERROR:
 
                 catchingModel = ""
 
-                ' Runs only when the downloaded row has more columns than the local one. Shared
-                ' columns keep the local values, and the extra columns are taken from the
-                ' downloaded file.
-                If UBound(parameterDeviceArray) > UBound(parameterModelDeviceArray) Then
+                ' Runs only when the downloaded row has at least as many columns as the local
+                ' one. Shared columns keep the local values, and any extra columns are taken
+                ' from the downloaded file.
+                If UBound(parameterDeviceArray) >= UBound(parameterModelDeviceArray) Then
                     For catching = LBound(parameterDeviceArray) To UBound(parameterModelDeviceArray)
                         If catchingModel <> "" Then catchingModel = catchingModel & vbNewLine
                         catchingModel = catchingModel & parameterModelDeviceArray(catching)
