@@ -113,7 +113,7 @@ Partial Public Class frmMain
                 MessageBox.Show(LangBufferHash.Item("checkSerialPort_msgBoxElse"), LangBufferHash.Item("checkSerialPort_msgBox_firm"), MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
             End If
             btnConnect.Enabled = True
-            isDeviceConnected = True
+            isDeviceConnected = False
             btnStartSoftware.Enabled = False
             closePort()
             tmrRecieveData.Enabled = False
@@ -123,6 +123,7 @@ Partial Public Class frmMain
             btnDisconnect.Enabled = True
             isDeviceConnected = True
             btnStartSoftware.Enabled = True
+            checkSerialPort = True
         End If
     End Function
 
