@@ -343,8 +343,8 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Fills lstGelenAramalar from RECEIVE&lt;yyyyMMdd&gt;.xml, for today or for the picked archive
-    ''' date. A missing file shows FileNotFound, but any other exception leaves the list as far as
-    ''' it got, with no message.
+    ''' date. A missing file or any other exception shows FileNotFound, and the list keeps the
+    ''' items added so far.
     ''' </summary>
     Private Sub listeleGelenler()
 
@@ -425,7 +425,7 @@ Partial Public Class frmMain
             Next
 
         Catch ex As Exception
-
+            MsgBox(LangugaeManagment.LangBufferHash("FileNotFound"))
         End Try
 
     End Sub
