@@ -14,7 +14,8 @@ Partial Public Class frmMain
     ''' 0 restarts the sequence at the port step.
     ''' </summary>
     Private Sub tmrCallModems_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrCallModems.Tick
-        ' The empty Catch ends the tick silently on any exception. Anything changed before the
+        ' The Catch ends the tick on any exception. At the dial step, before the call is placed,
+        ' it logs the error and skips the row. Anything else changed before the
         ' throw, such as a counter or a rewritten file, stays as it is.
         Try
             Dim xPeryodikAra As String = ""
@@ -191,8 +192,8 @@ DOAGAIN:
                 End If
 
                 ' Under Option Strict Off the peryodikAra text is converted to Boolean. "True",
-                ' "False" or a number work, while other text throws and the empty Catch ends the
-                ' tick. False rows are skipped without dialling.
+                ' "False" or a number work, while other text throws and the Catch skips the
+                ' row. False rows are skipped without dialling.
                 If xPeryodikAra Then
                     modemSayaci = 0
                     tmrRS232.Stop()
@@ -454,6 +455,11 @@ DOAGAIN:
             Exit Sub
 
         Catch ex As Exception
+            If callModemsTimeOut = 3 And tmrCallModems.Enabled = True Then
+                Call Log("- " + ex.Message + vbCrLf)
+                peryodikCount = peryodikCount + 1
+                callModemsTimeOut = 2
+            End If
         End Try
 
     End Sub
