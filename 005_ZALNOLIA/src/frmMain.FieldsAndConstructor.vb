@@ -113,8 +113,8 @@ Partial Public Class frmMain
         ' The "/" in the pattern is replaced by the culture's DateSeparator, which for tr-TR is
         ' ".", so the fifth day of the third month shows as 05.03 followed by the year.
         tr2.DateTimeFormat.ShortDatePattern = "dd/MM/yyyy" 'tarih formatini degistiriyoruz
-        ' "hh" is a 12-hour clock, so 13:05 is shown as 01:05:00.
-        tr2.DateTimeFormat.ShortTimePattern = "hh:mm:ss" 'Zaman Formatini degistiriyoruz
+        ' "HH" is a 24-hour clock, so 13:05 is shown as 13:05:00.
+        tr2.DateTimeFormat.ShortTimePattern = "HH:mm:ss" 'Zaman Formatini degistiriyoruz
         ' This affects only the current thread; other threads keep their own culture.
         Thread.CurrentThread.CurrentCulture = tr2
 
