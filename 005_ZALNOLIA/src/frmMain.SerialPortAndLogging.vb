@@ -269,6 +269,7 @@ Partial Public Class frmMain
             End If
             System.Threading.Thread.Sleep(1500)
         Catch ex As Exception
+            MsgBox(LangBufferHash.Item("openPort_ex"))
         End Try
     End Sub
 
@@ -341,7 +342,6 @@ Partial Public Class frmMain
                     Log(".")
                     Dim howMuch As Integer = SerialPortOne.BytesToRead()
                     nDataReceived = howMuch
-                    nDataReceived = SerialPortOne.ReadTimeout
 
                     ' The unplugged check runs only on a direct serial link during a parameter
                     ' download that has already seen failures (failCnt at least 5, or totalFail at
@@ -368,6 +368,7 @@ Partial Public Class frmMain
 
                                     Exit Sub
                                 End If
+                                cntSerialportwarn = 0
                             End If
                         Else
                             isPlugged = True
@@ -507,6 +508,7 @@ skipSend:
             End Try
 
             sLog.BaseStream.Seek(0, SeekOrigin.End)
+            sLog.Write(data)
             sLog.Flush()
         Catch ex As Exception
 
@@ -529,7 +531,11 @@ skipSend:
             End Try
 
             sLog.BaseStream.Seek(0, SeekOrigin.End)
-            sLog.WriteLine(vbNewLine)
+            If lineFeed Then
+                sLog.WriteLine(data)
+            Else
+                sLog.Write(data)
+            End If
             sLog.Flush()
 
             ' A log file opened only for this call is closed again afterwards.
@@ -658,6 +664,7 @@ skipSend:
             ' with its header line before any report is written.
             If Not File.Exists("reports/report.txt") Then
                 Dim fs As FileStream
+                Directory.CreateDirectory("reports")
                 fs = File.Create("reports\report.txt")
                 Dim print As New StreamWriter(fs)
 
