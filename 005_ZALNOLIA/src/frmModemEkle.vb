@@ -87,9 +87,9 @@ Public Class frmModemEkle
             If newDataSet.Tables.Count = 0 Then
                 topno = 0
             Else
-                ' With a single row, topno is 1 whatever that row's id holds.
+                ' With a single row, topno is that row's id.
                 If newDataSet.Tables(0).Rows.Count = 1 Then
-                    topno = 1
+                    topno = CInt(newDataSet.Tables(0).Rows(0)("id"))
                 ElseIf newDataSet.Tables(0).Rows.Count > 1 Then
                     For i = 0 To newDataSet.Tables(0).Rows.Count - 1
                         ' Ids come back from ReadXml as text, so each must be an integer string,
