@@ -57,11 +57,11 @@ Partial Public Class frmMonitor
         myWriter.WriteLine(gbx_GCPV.Text & vbTab & generatorCurrentPhaseV.ToString & vbTab & "A")
         myWriter.WriteLine(gbx_GCPW.Text & vbTab & generatorCurrentPhaseW.ToString & vbTab & "A")
         myWriter.WriteLine(gbx_GF.Text & vbTab & generatorFrequency.ToString & vbTab & "Hz")
-        ' Truncates rather than rounds: any text of four or more characters keeps only its first
-        ' four, so 123.456 is written as "123." and 12.3456 as "12.3". The label shows 12.3456 as
-        ' "12.35 kW", so the report and the screen can differ.
+        ' Truncates rather than rounds: any text of four or more characters keeps its first four,
+        ' or its whole integer part if that is longer, so 123.456 is written as "123." and 12.3456
+        ' as "12.3". The label shows 12.3456 as "12.35 kW", so the report and the screen can differ.
         If Not generatorKW.ToString.Length < 4 Then
-            myWriter.WriteLine(gbx_GKW.Text & vbTab & generatorKW.ToString.Substring(0, 4) & vbTab & "kW")
+            myWriter.WriteLine(gbx_GKW.Text & vbTab & generatorKW.ToString.Substring(0, Math.Max(4, Fix(generatorKW).ToString.Length)) & vbTab & "kW")
         Else
             myWriter.WriteLine(gbx_GKW.Text & vbTab & generatorKW.ToString & vbTab & "kW")
         End If
