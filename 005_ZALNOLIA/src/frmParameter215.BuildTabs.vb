@@ -10,11 +10,11 @@ Partial Class frmParameter215
         'функция кот. очищает все элементы на вкладках для предотвращения дублирования элементов при нажатии кнопокi savein/saveout
         MenuItem10.Enabled = False
 
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
 
         ' Must run before any field is created, because every call below reads the values it
         ' loads.
