@@ -434,7 +434,7 @@ Partial Public Class frmParameter215
             .Width = 125
             .Items.Add(LangBufferHash("createTabControlInDef_cmb1_0"))
             .Items.Add(LangBufferHash("createTabControlInDef_cmb1_1"))
-            .Items.Add(LangBufferHash("createTabControlInDef_cmb1_1"))
+            .Items.Add(LangBufferHash("createTabControlInDef_cmb1_2"))
             .Items.Add(LangBufferHash("createTabControlInDef_cmb1_3"))
             .DropDownStyle = ComboBoxStyle.DropDownList
             ' Slots 3 and 2 form the second two-digit field. With indef 45 this is "11", which
