@@ -200,7 +200,7 @@ Partial Public Class frmParameter215
         ElseIf InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
             limitsByName.Item(key) = programLimits(index) & "_" & dataType
         ElseIf controlName = "pass" Then
-            limitsByName.Item(key) = 255 & "_" & dataType
+            limitsByName.Item(key) = "0x" & Hex(255) & "_" & dataType
             found = True
         ElseIf controlName = "INDEF" Then
             found = True
@@ -223,7 +223,7 @@ Partial Public Class frmParameter215
         ElseIf InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
             limitsByNameOnlyPC.Item(key) = programLimitsOnlyPC(index) & "_" & dataType
         ElseIf controlName = "pass" Then
-            limitsByNameOnlyPC.Item(key) = 255 & "_" & dataType
+            limitsByNameOnlyPC.Item(key) = "0x" & Hex(255) & "_" & dataType
             found = True
         ElseIf controlName = "INDEF" Then
             found = True
@@ -363,9 +363,8 @@ Partial Public Class frmParameter215
             sender.Text = 0
         End If
 
-        valueInt = Convert.ToInt32(sender.Text)
-
         Try
+            valueInt = Convert.ToInt32(sender.Text)
             ' ID boxes always use the PC-only limits table.
             sender.Text = assignLimits(limitsByNameOnlyPC.Item(sender.Name), sender.Text)
             parameterModified = True
