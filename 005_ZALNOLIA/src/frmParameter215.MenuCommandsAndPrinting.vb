@@ -12,20 +12,20 @@ Partial Public Class frmParameter215
     Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
         Try
             parameterHoursModified = False
-            ' Set back to True only after the whole load succeeds, so a failed load leaves it
-            ' False.
-            downloaded = False
             Dim strTokens() As String
             Dim index As Short
             Dim fileName As String
             fileName = ""
 
-            MenuItem2.Enabled = False
             dlgOpen.Filter = "PRM " & LocRM.GetString("strFiles") & "(*.prm)|*.prm"
             dlgOpen.FileName = ""
             dlgOpen.ShowDialog()
             fileName = dlgOpen.FileName
             If fileName = "" Then Exit Sub
+            ' Set back to True only after the whole load succeeds, so a failed load leaves it
+            ' False.
+            downloaded = False
+            MenuItem2.Enabled = False
             Dim byteArray() As Byte
             byteArray = My.Computer.FileSystem.ReadAllBytes(fileName)
             'Read Array
@@ -89,11 +89,11 @@ Partial Public Class frmParameter215
 
         ' All five pages are emptied before the device read, so the TabControl must hold at least
         ' five pages.
-        TabControl1.TabPages.Item(0).Controls.Clear()
-        TabControl1.TabPages.Item(1).Controls.Clear()
-        TabControl1.TabPages.Item(2).Controls.Clear()
-        TabControl1.TabPages.Item(3).Controls.Clear()
-        TabControl1.TabPages.Item(4).Controls.Clear()
+        clearTabPage(TabControl1.TabPages.Item(0))
+        clearTabPage(TabControl1.TabPages.Item(1))
+        clearTabPage(TabControl1.TabPages.Item(2))
+        clearTabPage(TabControl1.TabPages.Item(3))
+        clearTabPage(TabControl1.TabPages.Item(4))
 
         TabControl1.SelectedTab = TabControl1.TabPages(0)
 
