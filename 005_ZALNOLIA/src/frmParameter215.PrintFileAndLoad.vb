@@ -138,7 +138,7 @@ Partial Public Class frmParameter215
 
         If File.Exists("parameters.txt") Then
             ' Shell starts Notepad and returns without waiting for it.
-            Shell("notepad.exe " & Application.StartupPath & "\" & "parameters.txt", AppWinStyle.NormalFocus)
+            Shell("notepad.exe """ & Path.GetFullPath("parameters.txt") & """", AppWinStyle.NormalFocus)
         End If
 
 
