@@ -6,13 +6,13 @@ Partial Public Class frmParameter319J
         ' controls. Running this method again without the clears would stack a second set of
         ' controls on each page. The tab control must have at least seven pages (indices 0 to 6),
         ' or these lines throw.
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
-        TabControl1.TabPages(5).Controls.Clear()
-        TabControl1.TabPages(6).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
+        clearTabPage(TabControl1.TabPages(5))
+        clearTabPage(TabControl1.TabPages(6))
         ' This runs before any control is built. Each call below passes the field's current value
         ' (lcd_contrast, OPMODE_1, WORKOUT and so on) at the moment the control is created, so
         ' anything getParameters sets must already be in place here.
@@ -372,7 +372,7 @@ Partial Public Class frmParameter319J
 
         ' The fuel level table also continues rowTop and reuses x 400 and 490.
         createTabControlSensor2("FUEL_LEV_TBL_", LangugaeManagment.LangBufferHash("strFuelLevel"), LangugaeManagment.LangBufferHash("lblResValue"), "0", StrSipunitOhm, 4, 400, rowTop, FUEL_LEV_SND_TBL(0).Resistor, "")
-        createTabControlSensor2("FUEL_LEV_TBL_", "", LangugaeManagment.LangBufferHash("lblFuelLevel"), "0", "%", 4, 490, rowTop, FUEL_LEV_SND_TBL(0).Value, "")
+        createTabControlSensor2("FUEL_LEV_TBL_2", "", LangugaeManagment.LangBufferHash("lblFuelLevel"), "0", "%", 4, 490, rowTop, FUEL_LEV_SND_TBL(0).Value, "")
         rowTop += 1
         createTabControlSensor2("FUEL_LEV_TBL_", "", "", "0", StrSipunitOhm, 4, 400, rowTop, FUEL_LEV_SND_TBL(1).Resistor, "")
         createTabControlSensor2("FUEL_LEV_TBL_2", "", "", "0", "%", 4, 490, rowTop, FUEL_LEV_SND_TBL(1).Value, "")
