@@ -103,8 +103,8 @@ Partial Public Class frmParameter319J
                         strbytevalue = strbytevalue + ".0"
                     End If
                     ' The value needs at least one digit after the separator. "12,345" becomes
-                    ' "12.3", "7" becomes "7.0", and "12." has too few characters for Substring(0,
-                    ' 4).
+                    ' "12.3", "7" becomes "7.0", and "12." becomes "12.0".
+                    If strbytevalue.EndsWith(".") Then strbytevalue = strbytevalue + "0"
                     Len = strbytevalue.IndexOf(".")
                     strbytevalue = strbytevalue.Substring(0, Len + 2)
                     .Text = strbytevalue
@@ -727,7 +727,7 @@ Partial Public Class frmParameter319J
         ElseIf InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
             limitsByName.Item(key) = programLimits(index) & "_" & dataType
         ElseIf controlName = "pass" Then
-            limitsByName.Item(key) = 255 & "_" & dataType
+            limitsByName.Item(key) = "0x" & Hex(255) & "_" & dataType
         ElseIf controlName = "INDEF" Then
         ElseIf controlName = "RELDEF" Then
         End If
@@ -738,7 +738,7 @@ Partial Public Class frmParameter319J
         ElseIf InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
             limitsByNameOnlyPC.Item(key) = programLimitsOnlyPC(index) & "_" & dataType
         ElseIf controlName = "pass" Then
-            limitsByNameOnlyPC.Item(key) = 255 & "_" & dataType
+            limitsByNameOnlyPC.Item(key) = "0x" & Hex(255) & "_" & dataType
         ElseIf controlName = "INDEF" Then
         ElseIf controlName = "RELDEF" Then
         End If
