@@ -108,8 +108,8 @@ Partial Public Class frmParameter319J
                             OilPressFailURL = LongToBinary(OilPressSndFault, True)
                             OilPressFailURL = OilPressFailURL.Substring(OilPressFailURL.Length - 2, 2)
                         End If
-                        digit += 1
                     End If
+                    digit += 1
                 ElseIf digit = 28 Then
                     If OSChooseDevice = "319" Or OSChooseDevice = "319-CAN" Or _
                     OSChooseDevice = "317-MPU" Or OSChooseDevice = "317-CAN" Then
@@ -120,8 +120,8 @@ Partial Public Class frmParameter319J
                             TempFailURL = LongToBinary(TempSndFault, True)
                             TempFailURL = TempFailURL.Substring(TempFailURL.Length - 2, 2)
                         End If
-                        digit += 1
                     End If
+                    digit += 1
                 ElseIf digit = 29 Then
                     If OSChooseDevice = "319" Or OSChooseDevice = "319-CAN" Or _
                     OSChooseDevice = "317-MPU" Or OSChooseDevice = "317-CAN" Then
@@ -132,8 +132,8 @@ Partial Public Class frmParameter319J
                             FuelLevFailURL = LongToBinary(FuelLevSndFault, True)
                             FuelLevFailURL = FuelLevFailURL.Substring(FuelLevFailURL.Length - 2, 2)
                         End If
-                        digit += 1
                     End If
+                    digit += 1
                 ElseIf digit = 30 Then
                     OilTempSndFault = formatDataValueReverse(txt0.Text, "1")
                     If OilTempSndFault = 0 Or OilTempSndFault = 1 Then
@@ -442,18 +442,18 @@ Partial Public Class frmParameter319J
                 ElseIf digit = 38 Then
                     If OSChooseDevice = "319-CAN" Or OSChooseDevice = "317-CAN" Then
                         High_Oil_Temp_Warning = formatDataValueReverse(txt0.Text, "1")
-                        digit += 1
                     End If
+                    digit += 1
                 ElseIf digit = 39 Then
                     If OSChooseDevice = "319-CAN" Or OSChooseDevice = "317-CAN" Then
                         High_Oil_Temp_Shutdown = formatDataValueReverse(txt0.Text, "1")
-                        digit += 1
                     End If
+                    digit += 1
                 ElseIf digit = 40 Then
                     If OSChooseDevice = "319-CAN" Or OSChooseDevice = "317-CAN" Then
                         OIL_TEMP_SENDER_TYPE = formatDataValueReverse(txt0.Text, "1")
-                        digit += 1
                     End If
+                    digit += 1
                 ElseIf digit = 41 Then
                     sec_genset_low_freq_shut = formatDataValueReverse(txt0.Text, "1")
                     digit += 1
@@ -647,11 +647,11 @@ Partial Public Class frmParameter319J
                 If digit = 0 Then
                     Dim str5 As String = txt0.Text
                     Dim myDec As Decimal
-                    ' Dots are turned into commas before parsing, and Convert.ToDecimal reads the
+                    ' Dots are turned into the culture's decimal separator before parsing, and Convert.ToDecimal reads the
                     ' result under the current culture. Any text that fails to parse sets both the
                     ' stored hours and the box to zero instead of stopping the restore.
                     If str5.Contains(".") Then
-                        str5 = str5.Replace(".", ",")
+                        str5 = str5.Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
                     End If
 
                     Try
