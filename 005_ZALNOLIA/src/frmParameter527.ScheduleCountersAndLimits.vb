@@ -351,7 +351,7 @@ Partial Public Class frmParameter527
 
     Private Sub textChangesID(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        Dim customTextBox As New TextBox
+        Dim customTextBox As TextBox = CType(sender, TextBox)
         Dim locco As Integer
         Dim hicco As Integer
 
@@ -360,7 +360,8 @@ Partial Public Class frmParameter527
 
         If sender.Text = "" Then sender.Text = 0
 
-        Dim value As Integer = Convert.ToInt32(sender.Text)
+        Dim value As Integer
+        Integer.TryParse(CStr(sender.Text), value)
 
         Try
 
