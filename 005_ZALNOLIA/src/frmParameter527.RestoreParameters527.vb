@@ -284,7 +284,7 @@ Partial Public Class frmParameter527
                     ' OPMODE_2 digits run 7, 6, 5, 4, the two-digit cevrilen2Opmode2_23, then 1
                     ' and 0. opmode2_7 (position 59) and opmode2_1 (tab 6) arrive later, so
                     ' OPMODE_2 is rebuilt at 283, 450 and 551.
-                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & cevrilen2Opmode2_23.ToString & opmode2_1.ToString & opmode2_0.ToString, 2)
+                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & cevrilen2Opmode2_23.ToString & (opmode2_1 Mod 2).ToString & opmode2_0.ToString, 2)
                     i += 1
 
                 ElseIf i = 57 Then                                                      '67 out1 ve inden kullanacak gui_60 ve gui_61  de kullanacak
@@ -297,7 +297,7 @@ Partial Public Class frmParameter527
 
                 ElseIf i = 59 Then                                                      '47                    'out1 kullanacak ve d_0 kullanacak
                     opmode2_7 = formatDataValueReverse(c.Text, programTypes(i))
-                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & cevrilen2Opmode2_23.ToString & opmode2_1.ToString & opmode2_0.ToString, 2)
+                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & cevrilen2Opmode2_23.ToString & (opmode2_1 Mod 2).ToString & opmode2_0.ToString, 2)
                     i += 1
 
                 ElseIf i = 60 Then                                                      '51      'twowire kullanacak
@@ -499,7 +499,7 @@ Partial Public Class frmParameter527
                     opmode2_1 = formatDataValueReverse(c.Text, programTypesOnlyPC(i))
                     cevrilen1Opmode2_1 = LongToBinary(opmode2_1, True)
                     cevrilen2Opmode2_1 = cevrilen1Opmode2_1.Substring(cevrilen1Opmode2_1.Length - 1, 1)
-                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & cevrilen2Opmode2_23.ToString & opmode2_1.ToString & opmode2_0.ToString, 2)
+                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & cevrilen2Opmode2_23.ToString & cevrilen2Opmode2_1.ToString & opmode2_0.ToString, 2)
                     i += 1
                 ElseIf i = 3 Then
                     opmode3_01 = formatDataValueReverse(c.Text, programTypesOnlyPC(i))
@@ -518,21 +518,20 @@ Partial Public Class frmParameter527
                     ' 0. Convert.ToInt64 throws on empty or non-numeric text.
                     sayi = Convert.ToInt64(c.Text) * 100
                     If (sayi >= 1048576) Then
-                        ' "/" is floating-point division; assigning the result to an Integer
-                        ' rounds to the nearest value (halves to even) rather than truncating.
-                        milyon = sayi / 1048576
+                        ' "\" is integer division, so each part is truncated toward zero.
+                        milyon = sayi \ 1048576
                         kalanMilyon = sayi Mod 1048576
-                        yuzbin = (sayi - milyon * 1048576) / 4096
+                        yuzbin = (sayi - milyon * 1048576) \ 4096
                         kalanyuzBin = (sayi - milyon * 1048576) Mod 4096
-                        binler = (sayi - milyon * 1048576 - yuzbin * 4096) / 16
+                        binler = (sayi - milyon * 1048576 - yuzbin * 4096) \ 16
                         kalanBinler = (sayi - milyon * 1048576 - yuzbin * 4096) Mod 16
                     ElseIf (sayi >= 4096 And sayi < 1048576) Then
-                        yuzbin = sayi / 4096
+                        yuzbin = sayi \ 4096
                         kalanyuzBin = sayi Mod 4096
-                        binler = (sayi - yuzbin * 4096) / 16
+                        binler = (sayi - yuzbin * 4096) \ 16
                         kalanBinler = (sayi - yuzbin * 4096) Mod 16
                     ElseIf (sayi < 4096) Then
-                        binler = sayi / 16
+                        binler = sayi \ 16
                         kalanBinler = sayi Mod 16
 
                     End If
@@ -596,24 +595,29 @@ Partial Public Class frmParameter527
                         xclkString = "0000000000000000"
                     End If
                     HOURS_Byte40 = Convert.ToInt16(xclkString.Substring(0, 8), 2)
-                    HOURS_Byte41 = Convert.ToInt16(xclkString.Substring(7, 8), 2)
-                    ' These bytes are written only when their part is above zero, so a zero part
-                    ' leaves the value already held. Convert.ToByte throws above 255.
+                    HOURS_Byte41 = Convert.ToInt16(xclkString.Substring(8, 8), 2)
+                    ' A zero part sets its byte to zero. Convert.ToByte throws above 255.
                     If binler > 0 Then
                         HOURS_Byte42 = Convert.ToByte(binler)
+                    Else
+                        HOURS_Byte42 = 0
                     End If
                     If yuzbin > 0 Then
                         HOURS_Byte43 = Convert.ToByte(yuzbin)
+                    Else
+                        HOURS_Byte43 = 0
                     End If
                     If milyon > 0 Then
                         HOURS_Byte44 = Convert.ToByte(milyon)
+                    Else
+                        HOURS_Byte44 = 0
                     End If
 
                     i += 1
                     ' All three mode bytes are rebuilt here because by now every bit source has
                     ' been read, including opmode1_1, opmode2_7 and opmode3_3.
                     OPMODE_1 = Convert.ToInt16(opmode1_7.ToString & opmode1_6.ToString & opmode1_5.ToString & opmode1_4.ToString & opmode1_3.ToString & opmode1_2.ToString & opmode1_1.ToString & opmode1_0.ToString, 2)
-                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & cevrilen2Opmode2_23.ToString & opmode2_1.ToString & opmode2_0.ToString, 2)
+                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & cevrilen2Opmode2_23.ToString & cevrilen2Opmode2_1.ToString & opmode2_0.ToString, 2)
                     OPMODE_3 = Convert.ToInt16(opmode3_7.ToString & opmode3_6.ToString & opmode3_5.ToString & opmode3_4.ToString & opmode3_3.ToString & opmode3_2.ToString & cevrilen2Opmode3_01.ToString, 2)
                 ElseIf i = 5 And chooseDevice = "307m" Then
                     SerialLetter = c.Text
