@@ -183,11 +183,11 @@ Partial Public Class frmParameter527
                     OPMODE_1 = Convert.ToInt16("" & opmode1_7.ToString() & opmode1_6.ToString() & opmode1_5.ToString() & opmode1_4.ToString() & opmode1_3.ToString() & opmode1_2.ToString() & opmode1_1.ToString() & opmode1_0.ToString(), 2)
                     ' OPMODE_2 has seven parts because cevrilen2Opmode2_23 carries two digits for
                     ' bits 3 and 2, which still makes eight bits.
-                    OPMODE_2 = Convert.ToInt16("" & opmode2_7.ToString() & opmode2_6.ToString() & opmode2_5.ToString() & opmode2_4.ToString() & cevrilen2Opmode2_23.ToString() & opmode2_1.ToString() & opmode2_0.ToString(), 2)
+                    OPMODE_2 = Convert.ToInt16("" & opmode2_7.ToString() & opmode2_6.ToString() & opmode2_5.ToString() & opmode2_4.ToString() & cevrilen2Opmode2_23.ToString() & (opmode2_1 Mod 2).ToString() & opmode2_0.ToString(), 2)
                 ElseIf ctr = 48 Then
                     opmode1_1 = formatDataValueReverse(tempControl.Text, programTypes(ctr))
                     OPMODE_1 = Convert.ToInt16("" & opmode1_7.ToString() & opmode1_6.ToString() & opmode1_5.ToString() & opmode1_4.ToString() & opmode1_3.ToString() & opmode1_2.ToString() & opmode1_1.ToString() & opmode1_0.ToString(), 2)
-                    OPMODE_2 = Convert.ToInt16("" & opmode2_7.ToString() & opmode2_6.ToString() & opmode2_5.ToString() & opmode2_4.ToString() & cevrilen2Opmode2_23.ToString() & opmode2_1.ToString() & opmode2_0.ToString(), 2)
+                    OPMODE_2 = Convert.ToInt16("" & opmode2_7.ToString() & opmode2_6.ToString() & opmode2_5.ToString() & opmode2_4.ToString() & cevrilen2Opmode2_23.ToString() & (opmode2_1 Mod 2).ToString() & opmode2_0.ToString(), 2)
                 End If
             End If
         Next
@@ -351,7 +351,7 @@ Partial Public Class frmParameter527
 
 
                     ' OPMODE_2 is rebuilt because bit 1 has just been read from this tab.
-                    OPMODE_2 = Convert.ToInt16("" & opmode2_7.ToString() & opmode2_6.ToString() & opmode2_5.ToString() & opmode2_4.ToString() & cevrilen2Opmode2_23.ToString() & opmode2_1.ToString() & opmode2_0.ToString(), 2)
+                    OPMODE_2 = Convert.ToInt16("" & opmode2_7.ToString() & opmode2_6.ToString() & opmode2_5.ToString() & opmode2_4.ToString() & cevrilen2Opmode2_23.ToString() & cevrilen2Opmode2_1.ToString() & opmode2_0.ToString(), 2)
                     ctr += 1
                 ElseIf ctr = 3 Then
 
@@ -449,7 +449,10 @@ Partial Public Class frmParameter527
 
                     ' The first eight digits of the pattern make the upper byte.
                     HOURS_Byte40 = Convert.ToInt16(baslangic.Substring(0, 8), 2)
-                    HOURS_Byte41 = Convert.ToInt16(baslangic.Substring(7, 8), 2)
+                    HOURS_Byte41 = Convert.ToInt16(baslangic.Substring(8, 8), 2)
+                    HOURS_Byte42 = 0
+                    HOURS_Byte43 = 0
+                    HOURS_Byte44 = 0
                     ' L2 (at most 4095 \ 16 = 255) and L3 (at most 1048575 \ 4096 = 255) always
                     ' fit a byte. Only L4 can overflow Convert.ToByte, which happens from 2684355
                     ' hours upward.
@@ -470,7 +473,7 @@ Partial Public Class frmParameter527
                     ' All three mode bytes are rebuilt here so they include the bits read from
                     ' every tab.
                     OPMODE_1 = Convert.ToInt16("" & opmode1_7.ToString() & opmode1_6.ToString() & opmode1_5.ToString() & opmode1_4.ToString() & opmode1_3.ToString() & opmode1_2.ToString() & opmode1_1.ToString() & opmode1_0.ToString(), 2)
-                    OPMODE_2 = Convert.ToInt16("" & opmode2_7.ToString() & opmode2_6.ToString() & opmode2_5.ToString() & opmode2_4.ToString() & cevrilen2Opmode2_23.ToString() & opmode2_1.ToString() & opmode2_0.ToString(), 2)
+                    OPMODE_2 = Convert.ToInt16("" & opmode2_7.ToString() & opmode2_6.ToString() & opmode2_5.ToString() & opmode2_4.ToString() & cevrilen2Opmode2_23.ToString() & cevrilen2Opmode2_1.ToString() & opmode2_0.ToString(), 2)
                     ' OPMODE_3 has seven parts because cevrilen2Opmode3_01 supplies two digits.
                     OPMODE_3 = Convert.ToInt16("" & opmode3_7.ToString() & opmode3_6.ToString() & opmode3_5.ToString() & opmode3_4.ToString() & opmode3_3.ToString() & opmode3_2.ToString() & cevrilen2Opmode3_01.ToString(), 2)
 
