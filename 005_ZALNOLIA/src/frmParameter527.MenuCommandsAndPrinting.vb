@@ -117,12 +117,12 @@ Partial Public Class frmParameter527
         TabControl1.SelectedTab = TabControl1.TabPages.Item(0)
 
         ' Six pages are cleared, so TabControl1 must hold at least six tab pages or this throws.
-        TabControl1.TabPages.Item(0).Controls.Clear()
-        TabControl1.TabPages.Item(1).Controls.Clear()
-        TabControl1.TabPages.Item(2).Controls.Clear()
-        TabControl1.TabPages.Item(3).Controls.Clear()
-        TabControl1.TabPages.Item(4).Controls.Clear()
-        TabControl1.TabPages.Item(5).Controls.Clear()
+        clearTabPage(TabControl1.TabPages.Item(0))
+        clearTabPage(TabControl1.TabPages.Item(1))
+        clearTabPage(TabControl1.TabPages.Item(2))
+        clearTabPage(TabControl1.TabPages.Item(3))
+        clearTabPage(TabControl1.TabPages.Item(4))
+        clearTabPage(TabControl1.TabPages.Item(5))
 
         TabControl1.SelectedTab = TabControl1.TabPages.Item(0)
 
@@ -175,8 +175,8 @@ Partial Public Class frmParameter527
     Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
 
         Try
-            ' 527, 537 and 547 restore through restoreParameters527.
-            If chooseDevice = 527 Or chooseDevice = 537 Or chooseDevice = 547 Then
+            ' 527, 537, 547, 557 and 543k restore through restoreParameters527.
+            If chooseDevice = "527" Or chooseDevice = "537" Or chooseDevice = "547" Or chooseDevice = "557" Or chooseDevice = "543k" Then
                 restoreParameters527()
             Else
                 restoreParameters307()
@@ -199,7 +199,7 @@ Partial Public Class frmParameter527
     Private Sub MenuItem14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         Try
-            If chooseDevice = 527 Or chooseDevice = 537 Or chooseDevice = 547 Then
+            If chooseDevice = "527" Or chooseDevice = "537" Or chooseDevice = "547" Or chooseDevice = "557" Or chooseDevice = "543k" Then
                 restoreParameters527()
             Else
                 restoreParameters307()
