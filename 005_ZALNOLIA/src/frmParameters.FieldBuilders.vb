@@ -419,7 +419,7 @@ Partial Public Class frmParameters
             .Width = 125
             .Items.Add(LangBufferHash.Item("createTabControlInDef_cmb1_0"))
             .Items.Add(LangBufferHash.Item("createTabControlInDef_cmb1_1"))
-            .Items.Add(LangBufferHash.Item("createTabControlInDef_cmb1_1"))
+            .Items.Add(LangBufferHash.Item("createTabControlInDef_cmb1_2"))
             .Items.Add(LangBufferHash.Item("createTabControlInDef_cmb1_3"))
             .DropDownStyle = ComboBoxStyle.DropDownList
             ' Bits 3 and 2 form a two-bit number from 0 to 3 that picks one of the four items.
@@ -533,7 +533,7 @@ Partial Public Class frmParameters
     ''' </summary>
     Private Sub initComponents()
         For j As Integer = 0 To 5
-            TabControl1.TabPages(j).Controls.Clear()
+            clearTabPage(TabControl1.TabPages(j))
         Next
         getParameters()
         Dim is527 As Boolean = chooseDevice = "527" Or chooseDevice = "537" Or chooseDevice = "547"
