@@ -19,7 +19,7 @@ Partial Public Class frmParameters
             ' Set only after assignLimits returns, so a value that throws inside the Try leaves
             ' the flag as it was.
             parameterModified = True
-            prm_TextBox.Text = FormatNumber(prm_TextBox.Text.Replace(".", ""), 0)
+            sender.Text = FormatNumber(sender.Text.Replace(".", ""), 0)
         Catch ex As Exception
         End Try
     End Sub
