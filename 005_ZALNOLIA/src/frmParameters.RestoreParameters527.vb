@@ -341,12 +341,14 @@ Partial Public Class frmParameters
         For Each c In TabControl1.TabPages(2).Controls
             If (c.GetType.ToString = "System.Windows.Forms.ComboBox") Then
                 e = DirectCast(c, Global.System.Windows.Forms.ComboBox)
-                index = ""
-                str = ""
-                val_1 = ""
-                val_2 = ""
-                val_3 = ""
-                val_4 = ""
+                If ((control_sayac) Mod 6 = 0) Then
+                    index = ""
+                    str = ""
+                    val_1 = ""
+                    val_2 = ""
+                    val_3 = ""
+                    val_4 = ""
+                End If
 
                 ' The first 48 ComboBoxes form eight groups of six for INDEF. Every ComboBox after
                 ' them maps one-to-one onto RELAY_CNF, starting at index 0.
@@ -441,6 +443,7 @@ Partial Public Class frmParameters
                     opmode2_1 = formatDataValueReverse(CDbl(c.Text), programTypesOnlyPC(control_sayac))
                     cevrilen1Opmode2_1 = LongToBinary(opmode2_1, True)
                     cevrilen2Opmode2_1 = cevrilen1Opmode2_1.Substring(cevrilen1Opmode2_1.Length - 1, 1)
+                    opmode2_1 = CByte(cevrilen2Opmode2_1)
 
                     OPMODE_2 = CByte(Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & cevrilen2Opmode2_23.ToString & opmode2_1.ToString & opmode2_0.ToString, 2))
                     control_sayac += 1
@@ -503,12 +506,12 @@ Partial Public Class frmParameters
 
                     HOURS_Byte41 = CByte(Convert.ToInt16(HourBinary.Substring(8, 8), 2))
 
-                    ' A part that works out to zero is not written, so that byte keeps the value
-                    ' it had before. Convert.ToByte throws OverflowException above 255, which only
+                    ' Every part is written, including one that works out to zero. Convert.ToByte
+                    ' throws OverflowException above 255, which only
                     ' byte44Value can exceed, once the input times 100 reaches 268435456.
-                    If (byte42Value > 0) Then HOURS_Byte42 = System.Convert.ToByte(byte42Value)
-                    If (byte43Value > 0) Then HOURS_Byte43 = System.Convert.ToByte(byte43Value)
-                    If (byte44Value > 0) Then HOURS_Byte44 = System.Convert.ToByte(byte44Value)
+                    HOURS_Byte42 = System.Convert.ToByte(byte42Value)
+                    HOURS_Byte43 = System.Convert.ToByte(byte43Value)
+                    HOURS_Byte44 = System.Convert.ToByte(byte44Value)
 
 
                     control_sayac += 1
