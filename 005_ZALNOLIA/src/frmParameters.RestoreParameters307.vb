@@ -299,6 +299,7 @@ Partial Public Class frmParameters
                         ' cevrilen2Opmode2_23 supplies two characters for bits 3 and 2, so the
                         ' string still comes to eight bits.
                         OPMODE_2 = Convert.ToInt16(opmode2_7.ToString() + opmode2_6.ToString() + opmode2_5.ToString() + opmode2_4.ToString() + cevrilen2Opmode2_23.ToString() + opmode2_1.ToString() + opmode2_0.ToString(), 2)
+                        i = i + 1
 
                     ElseIf i = 48 Then
 
@@ -488,8 +489,9 @@ Partial Public Class frmParameters
                         ' ''''''''''' opmode2   1. biti bul 
                         cevrilen1Opmode2_1 = LongToBinary(opmode2_1, True)
                         cevrilen2Opmode2_1 = cevrilen1Opmode2_1.Substring((cevrilen1Opmode2_1.Length) - 1, 1)
+                        opmode2_1 = CByte(cevrilen2Opmode2_1)
 
-                        OPMODE_2 = Convert.ToInt16(opmode2_7.ToString() + opmode2_6.ToString() + opmode2_5.ToString() + opmode2_4.ToString() + cevrilen2Opmode2_23.ToString() + opmode2_1.ToString() + opmode2_0.ToString(), 2)
+                        OPMODE_2 = Convert.ToInt16(opmode2_7.ToString() + opmode2_6.ToString() + opmode2_5.ToString() + opmode2_4.ToString() + cevrilen2Opmode2_23.ToString() + cevrilen2Opmode2_1.ToString() + opmode2_0.ToString(), 2)
 
                         i = i + 1
                     ElseIf i = 3 Then
