@@ -225,7 +225,7 @@ Partial Public Class frmParameters
 
         If IO.File.Exists("parameters.txt") Then
             ' Notepad opens only if the file exists.
-            Shell("notepad.exe " & Application.StartupPath & "\parameters.txt", AppWinStyle.NormalFocus)
+            Shell("notepad.exe """ & IO.Path.GetFullPath("parameters.txt") & """", AppWinStyle.NormalFocus)
         End If
 
 
