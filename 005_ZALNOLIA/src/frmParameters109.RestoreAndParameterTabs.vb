@@ -613,10 +613,12 @@ Partial Public Class frmParameters109
                 ' burada güncellemeyi yapýyoruz register number ýmý, pressure mý görmek adýna bir paket yapmalýyým.
                 ' 0-11 number karþýlýk geliyor ikisi pressure bunlar oil_tbl a karþýlýk gelmeli.
 
-                ComControl.Text = Math.Round(Convert.ToDouble(ComControl.Text))
+                Dim kalibreDeger As Double
+                If Not Double.TryParse(ComControl.Text, kalibreDeger) Then kalibreDeger = 0
+                ComControl.Text = Math.Round(kalibreDeger)
 
                 If (ComControl.Text.Length() > 5) Then
-                    ComControl.Text = ComControl.Text.Substring(ComControl.Text.Length - 5, 5)
+                    If ComControl.Text.StartsWith("-") Then ComControl.Text = "0" Else ComControl.Text = "65535"
                 End If
 
                 If (Convert.ToInt64(CInt(ComControl.Text)) > &HFFFF) Then
@@ -769,17 +771,17 @@ Partial Public Class frmParameters109
                 If (girlenvalue = 0) Then
                     '///////////////////////////////////// HOURS_DecimalValue - 32 bit anlamýnda ////////////////////////////////////////////
                     HourString32 = ComControl.Text
-                    ' The dot is turned into a comma before Convert.ToDecimal, which parses with
-                    ' the current culture. The hour count reads as a fraction only where the comma
-                    ' is that culture's decimal separator.
-                    If HourString32.Contains(".") Then
-                        HourString32 = HourString32.Replace(".", ",")
+                    ' The comma is turned into a dot before Convert.ToDecimal, which parses with
+                    ' the invariant culture, so either a dot or a comma reads as the decimal
+                    ' separator.
+                    If HourString32.Contains(",") Then
+                        HourString32 = HourString32.Replace(",", ".")
                     End If
 
                     ' Any text Convert.ToDecimal rejects sets the counter to 0 and writes "0" back
                     ' to the box. Accepted values are clamped to 0..999999.9 hours before scaling.
                     Try
-                        CheckHOURS_DecimalValue = Convert.ToDecimal(HourString32)
+                        CheckHOURS_DecimalValue = Convert.ToDecimal(HourString32, System.Globalization.CultureInfo.InvariantCulture)
                         If (CheckHOURS_DecimalValue < 0) Then CheckHOURS_DecimalValue = 0 Else If (CheckHOURS_DecimalValue > 999999.9) Then CheckHOURS_DecimalValue = 999999.9
                         ' The hours are scaled to hundredths; converting the Decimal to Int64
                         ' rounds, so 1234.5 becomes 123450.
@@ -930,12 +932,12 @@ Partial Public Class frmParameters109
 
     Private Sub initComponents()
         MenuItem10.Enabled = False
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear() '3 - sensor/indef tabs
-        TabControl1.TabPages(4).Controls.Clear() '4 - relay Programming tab
-        TabControl1.TabPages(5).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3)) '3 - sensor/indef tabs
+        clearTabPage(TabControl1.TabPages(4)) '4 - relay Programming tab
+        clearTabPage(TabControl1.TabPages(5))
         getParameters()
         Dim k As Integer = 0 'Values 0,1,2,3,4,...
         Dim j As Integer  'indefinit array
@@ -1686,7 +1688,7 @@ Partial Public Class frmParameters109
                 .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
                 .Width = 185
                 .DropDownStyle = ComboBoxStyle.DropDownList
-                For i = LBound(relayDefinitions) To UBound(relayDefinitions)
+                For i = LBound(relayDefinitions) To UBound(relayDefinitions) - 1
                     .Items.Add(("000" & CStr(j)).Substring(("000" & (CStr(j))).Length - 3, 3) & ":" & relayDefinitions(i))
                     j = j + 1
                 Next i
@@ -1784,7 +1786,7 @@ Partial Public Class frmParameters109
         ElseIf InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
             limitsByName.Item(key) = programLimits(index) & "_" & dataType
         ElseIf controlName = "pass" Then
-            limitsByName.Item(key) = 255 & "_" & dataType
+            limitsByName.Item(key) = "0x" & Hex(255) & "_" & dataType
         ElseIf controlName = "INDEF" Then
         ElseIf controlName = "RELDEF" Then
         End If
@@ -1795,7 +1797,7 @@ Partial Public Class frmParameters109
         ElseIf InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
             limitsByNameOnlyPC.Item(key) = programLimitsOnlyPC(index) & "_" & dataType
         ElseIf controlName = "pass" Then
-            limitsByNameOnlyPC.Item(key) = 255 & "_" & dataType
+            limitsByNameOnlyPC.Item(key) = "0x" & Hex(255) & "_" & dataType
         ElseIf controlName = "INDEF" Then
         ElseIf controlName = "RELDEF" Then
         End If
