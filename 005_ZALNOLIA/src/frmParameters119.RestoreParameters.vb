@@ -294,7 +294,7 @@ Partial Public Class frmParameters119
                     textboxNo = textboxNo + 1
                 ElseIf textboxNo = 19 Then
                     choke_timer = formatDataValueReverse(ctrl.Text, "1")
-                    textboxNo = textboxNo + 1
+                    textboxNo = textboxNo + 2
                 ElseIf textboxNo = 21 Then
                     SERV_HOURS = formatDataValueReverse(ctrl.Text, "x50")
                     textboxNo = textboxNo + 1
@@ -409,7 +409,7 @@ Partial Public Class frmParameters119
         For Each ctrl As Control In Me.TabControl1.TabPages(3).Controls
             If ctrl.GetType().ToString() = "System.Windows.Forms.TextBox" Then
                 ctrl.Text = Math.Round(Convert.ToDouble(ctrl.Text))
-                If ctrl.Text.Length > 5 Then ctrl.Text = ctrl.Text.Substring(ctrl.Text.Length - 5, 5)
+                If ctrl.Text.Length > 5 Then ctrl.Text = If(ctrl.Text.StartsWith("-"), "0", "65535")
 
                 ' Each entry is clamped to 0 through 65535, the 16-bit range, and the clamped text
                 ' is written back to the box.
@@ -508,9 +508,9 @@ Partial Public Class frmParameters119
                 If textboxNo = 0 Then
 
                     Dim p As String = ctrl.Text
-                    ' A '.' is turned into ',' before Convert.ToDecimal, which parses using the
-                    ' current culture's separators.
-                    If p.Contains(".") = True Then p = p.Replace(".", ",")
+                    ' A '.' is turned into the current culture's decimal separator before
+                    ' Convert.ToDecimal, which parses using the current culture's separators.
+                    If p.Contains(".") = True Then p = p.Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
                     Dim value As Decimal
                     Dim intHour As Long
                     Try
