@@ -21,12 +21,12 @@ Partial Public Class frmParameters119
         MenuItem2.Enabled = False
         ' The form must have at least six tab pages. Old controls are removed so initComponents
         ' can rebuild them.
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
-        TabControl1.TabPages(5).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
+        clearTabPage(TabControl1.TabPages(5))
         TabControl1.SelectedTab = TabControl1.TabPages(0)
         ' The progress picture is added after the clear so it stays on the first tab during
         ' downloadParam.
