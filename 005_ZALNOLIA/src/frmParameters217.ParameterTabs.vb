@@ -354,7 +354,7 @@ Partial Public Class frmParameters217
             .Width = 125
             .Items.Add(LangBufferHash.Item("createTabControlInDef_cmb1_0"))
             .Items.Add(LangBufferHash.Item("createTabControlInDef_cmb1_1"))
-            .Items.Add(LangBufferHash.Item("createTabControlInDef_cmb1_1"))
+            .Items.Add(LangBufferHash.Item("createTabControlInDef_cmb1_2"))
             .Items.Add(LangBufferHash.Item("createTabControlInDef_cmb1_3"))
             .DropDownStyle = ComboBoxStyle.DropDownList
             ' This uses the same two-digit scheme, taken from binary(3) and binary(2).
@@ -452,7 +452,7 @@ Partial Public Class frmParameters217
                 .Width = 185
                 .DropDownStyle = ComboBoxStyle.DropDownList
 
-                For x = LBound(relayDefinitions) To UBound(relayDefinitions)
+                For x = LBound(relayDefinitions) To UBound(relayDefinitions) - 1
                     ' s starts at 0 and rises with x, so each item is prefixed with its own list
                     ' position in three digits. The eighth item reads "007:...", and relValue
                     ' selects the item with that number.
