@@ -72,7 +72,7 @@ Partial Public Class frmParameters217
 
         newDropDown = New ComboBox
         With newDropDown
-            .Name = "cmb" + controlName + CStr(Index) + CStr(2)
+            .Name = "cmb" + controlName + CStr(Index) + CStr(1)
             .Left = xPosition + 85
             .Top = (Index + 1) * 22 + 10
             .Font = New Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
@@ -159,7 +159,7 @@ Partial Public Class frmParameters217
         ElseIf InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
             limitsByName.Item(key) = programLimits(index) & "_" & dataType
         ElseIf controlName = "pass" Then
-            limitsByName.Item(key) = 255 & "_" & dataType
+            limitsByName.Item(key) = "0x" & Hex(255) & "_" & dataType
         ElseIf controlName = "INDEF" Then
 
         ElseIf controlName = "RELDEF" Then
@@ -178,7 +178,7 @@ Partial Public Class frmParameters217
         ElseIf InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
             limitsByNameOnlyPC.Item(key) = programLimitsOnlyPC(index) & "_" & dataType
         ElseIf controlName = "pass" Then
-            limitsByNameOnlyPC.Item(key) = 255 & "_" & dataType
+            limitsByNameOnlyPC.Item(key) = "0x" & Hex(255) & "_" & dataType
         ElseIf controlName = "INDEF" Then
 
         ElseIf controlName = "RELDEF" Then
@@ -193,8 +193,8 @@ Partial Public Class frmParameters217
     ''' </summary>
     Private Function assignLimits(limitValue As String, currentValue As String) As String
         Dim result As String
-        Dim minValue As Integer
-        Dim maxValue As Integer
+        Dim minValue As Double
+        Dim maxValue As Double
 
         ' InStr is 1-based, so dataIndex points just past "_". Substring(dataIndex) is the type,
         ' and Substring(0, dataIndex - 1) is the "MINxMAX" part.
@@ -284,13 +284,13 @@ Partial Public Class frmParameters217
                         newTextBox.Text = FormatNumber(newTextBox.Text.Replace(",", ""), 0)
                         ' Two decimal places put the comma after the second digit, and the text is
                         ' shown with 1 decimal.
-                        newTextBox.Text = FormatNumber(newTextBox.Text.Insert(2, ","), 1)
+                        newTextBox.Text = FormatNumber(newTextBox.Text.PadLeft(2, "0"c).Insert(2, ","), 1)
                         newTextBox = GetControl(Me, "txtpgm2")
                         newTextBox.Text = FormatNumber(newTextBox.Text.Replace(",", ""), 0)
-                        newTextBox.Text = FormatNumber(newTextBox.Text.Insert(2, ","), 1)
+                        newTextBox.Text = FormatNumber(newTextBox.Text.PadLeft(2, "0"c).Insert(2, ","), 1)
                         newTextBox = GetControl(Me, "txtpgm3")
                         newTextBox.Text = FormatNumber(newTextBox.Text.Replace(",", ""), 0)
-                        newTextBox.Text = FormatNumber(newTextBox.Text.Insert(2, ","), 1)
+                        newTextBox.Text = FormatNumber(newTextBox.Text.PadLeft(2, "0"c).Insert(2, ","), 1)
                 End Select
             ElseIf sender.name = "txtpgm53" Then
                 ' txtpgm53 is always a whole number, so both separators are removed.
@@ -309,9 +309,9 @@ Partial Public Class frmParameters217
         Dim MIN_ID_VALUE As Integer = 0
         Dim MAX_ID_VALUE As Integer = 65535
         If sender.Text = "" Then sender.Text = 0
-        Dim senderIDNumber As Integer = Convert.ToInt32(sender.Text)
-
         Try
+            Dim senderIDNumber As Integer = Convert.ToInt32(sender.Text)
+
             sender.Text = assignLimits(limitsByNameOnlyPC.Item(sender.Name), sender.Text)
             parameterModified = True
             newTextBox.Text = FormatNumber(newTextBox.Text.Replace(".", ""), 0)
