@@ -338,12 +338,12 @@ Partial Public Class frmParameters217
         i = 131
         For Each Ctrl In TabControl1.TabPages(3).Controls
             If (Ctrl.GetType.ToString = "System.Windows.Forms.TextBox") Then
-                ' Over-long text is cut to its last five characters, e.g. "1234567" becomes
-                ' "34567". The result is then clamped to 0..65535 and written back into the text
+                ' Over-long text is limited at once, e.g. "1234567" becomes "65535". The
+                ' result is then clamped to 0..65535 and written back into the text
                 ' box, so the user sees the corrected value. Empty or non-numeric text makes CInt
                 ' throw.
                 If (Ctrl.Text.Length > 5) Then
-                    Ctrl.Text = Ctrl.Text.Substring(Ctrl.Text.Length - 5, 5)
+                    Ctrl.Text = Math.Min(Math.Max(CDbl(Ctrl.Text), 0.0), 65535.0).ToString
                 End If
                 If (Convert.ToInt64(CInt(Ctrl.Text)) > 65535) Then
                     Ctrl.Text = "65535"
@@ -388,7 +388,8 @@ Partial Public Class frmParameters217
 
                     ' Only the last binary digit of opmode2_1 is kept here.
                     cevrilen2Opmode2_1 = cevrilen1Opmode2_1.Substring(cevrilen1Opmode2_1.Length - 1, 1)
-                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & cevrilen2Opmode2_23.ToString & opmode2_1.ToString & opmode2_0.ToString, 2)
+                    opmode2_1 = CByte(cevrilen2Opmode2_1)
+                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & cevrilen2Opmode2_23.ToString & cevrilen2Opmode2_1.ToString & opmode2_0.ToString, 2)
                     i += 1
                 ElseIf (i = 3) Then
                     opmode3_01 = formatDataValueReverse(Ctrl.Text, programTypesOnlyPC(i))
@@ -407,22 +408,22 @@ Partial Public Class frmParameters217
                     Dim bin5 As Integer
                     Dim bin6 As Double
                     If deger >= 1048576 Then
-                        bin1 = deger / 1048576
+                        bin1 = deger \ 1048576
                         bin2 = deger Mod 1048576
 
-                        bin3 = (deger - (bin1 * 1048576)) / 4096
+                        bin3 = (deger - (bin1 * 1048576)) \ 4096
                         bin4 = ((deger - (bin1 * 1048576)) Mod 4096)
 
-                        bin5 = (deger - (bin1 * 1048576) - (bin3 * 4096)) / 16
+                        bin5 = (deger - (bin1 * 1048576) - (bin3 * 4096)) \ 16
                         bin6 = (deger - (bin1 * 1048576) - (bin3 * 4096)) Mod 16
                     ElseIf deger >= 4096 And deger < 1048576 Then
-                        bin3 = deger / 4096
+                        bin3 = deger \ 4096
                         bin4 = deger Mod 4096
 
-                        bin5 = (deger - (bin3 * 4096)) / 16
+                        bin5 = (deger - (bin3 * 4096)) \ 16
                         bin6 = (deger - (bin3 * 4096)) Mod 16
                     ElseIf deger < 4096 Then
-                        bin5 = (deger) / 16
+                        bin5 = (deger) \ 16
                         bin6 = (deger) Mod 16
 
                     End If
@@ -450,17 +451,17 @@ Partial Public Class frmParameters217
                     If bin6 = 16 Then binary = "0000000000000000"
 
                     HOURS_Byte40 = Convert.ToInt16(binary.Substring(0, 8), 2)
-                    HOURS_Byte41 = Convert.ToInt16(binary.Substring(7, 8), 2)
+                    HOURS_Byte41 = Convert.ToInt16(binary.Substring(8, 8), 2)
 
-                    ' A part equal to zero is not written, so that HOURS byte keeps whatever value
-                    ' it held before. Convert.ToByte throws if a part exceeds 255.
-                    If bin5 > 0 Then
+                    ' A part equal to zero is written as well, so no HOURS byte keeps a value
+                    ' from before. Convert.ToByte throws if a part exceeds 255.
+                    If bin5 >= 0 Then
                         HOURS_Byte42 = Convert.ToByte(bin5)
                     End If
-                    If bin3 > 0 Then
+                    If bin3 >= 0 Then
                         HOURS_Byte43 = Convert.ToByte(bin3)
                     End If
-                    If bin1 > 0 Then
+                    If bin1 >= 0 Then
                         HOURS_Byte44 = Convert.ToByte(bin1)
                     End If
 
@@ -469,7 +470,7 @@ Partial Public Class frmParameters217
                     ' been read, so all three bytes reflect the current screen. OPMODE_3 takes its
                     ' two low bits from opmode3_01.
                     OPMODE_1 = Convert.ToInt16(opmode1_7.ToString & opmode1_6.ToString & opmode1_5.ToString & opmode1_4.ToString & opmode1_3.ToString & opmode1_2.ToString & opmode1_1.ToString & opmode1_0.ToString, 2)
-                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & cevrilen2Opmode2_23.ToString & opmode2_1.ToString & opmode2_0.ToString, 2)
+                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & cevrilen2Opmode2_23.ToString & cevrilen2Opmode2_1.ToString & opmode2_0.ToString, 2)
                     OPMODE_3 = Convert.ToInt16(opmode3_7.ToString & opmode3_6.ToString & opmode3_5.ToString & opmode3_4.ToString & opmode3_3.ToString & opmode3_2.ToString & cevrilen2Opmode3_01.ToString, 2)
 
                 ElseIf (i = 5 And chooseDevice = "307m") Then
