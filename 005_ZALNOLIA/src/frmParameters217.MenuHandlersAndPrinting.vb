@@ -103,11 +103,11 @@ Partial Public Class frmParameters217
         MenuItem2.Enabled = False
         ' All five tab pages are emptied before the download, so TabControl1 must have at least
         ' five pages.
-        Me.TabControl1.TabPages(0).Controls.Clear()
-        Me.TabControl1.TabPages(1).Controls.Clear()
-        Me.TabControl1.TabPages(2).Controls.Clear()
-        Me.TabControl1.TabPages(3).Controls.Clear()
-        Me.TabControl1.TabPages(4).Controls.Clear()
+        clearTabPage(Me.TabControl1.TabPages(0))
+        clearTabPage(Me.TabControl1.TabPages(1))
+        clearTabPage(Me.TabControl1.TabPages(2))
+        clearTabPage(Me.TabControl1.TabPages(3))
+        clearTabPage(Me.TabControl1.TabPages(4))
         Me.TabControl1.SelectedTab = TabControl1.TabPages(0)
 
         ' The progress picture and percentage label are created after the clear above, so they are
@@ -149,9 +149,8 @@ Partial Public Class frmParameters217
 
     Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
         Try
-            ' Here only 527, 537 and 547 use restoreParameters527. 557 and 543k go to
-            ' restoreParameters307.
-            If (chooseDevice = 527 Or chooseDevice = 537 Or chooseDevice = 547) Then
+            ' Here 527, 537, 547, 557 and 543k use restoreParameters527, as in WriteToDevice.
+            If (chooseDevice = "527" Or chooseDevice = "537" Or chooseDevice = "547" Or chooseDevice = "557" Or chooseDevice = "543k") Then
                 restoreParameters527()
             Else
                 restoreParameters307()
@@ -170,7 +169,7 @@ Partial Public Class frmParameters217
 
     Private Sub MenuItem14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            If (chooseDevice = 527 Or chooseDevice = 537 Or chooseDevice = 547) Then
+            If (chooseDevice = "527" Or chooseDevice = "537" Or chooseDevice = "547" Or chooseDevice = "557" Or chooseDevice = "543k") Then
                 restoreParameters527()
             Else
                 restoreParameters307()
@@ -492,7 +491,7 @@ Partial Public Class frmParameters217
         'Open File using note pad
         If IO.File.Exists("parameters.txt") Then
             ' Window style 1 opens Notepad normally and gives it focus.
-            Shell("notepad.exe " & System.Windows.Forms.Application.StartupPath & "\parameters.txt", 1)
+            Shell("notepad.exe """ & IO.Path.GetFullPath("parameters.txt") & """", 1)
         End If
     End Sub
 #End Region
