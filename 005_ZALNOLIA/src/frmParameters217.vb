@@ -12,11 +12,11 @@ Partial Public Class frmParameters217
         MenuItem10.Enabled = False
         ' Clearing first lets this method run again without stacking a second set of controls on
         ' each tab.
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
 
         ' Must run before any value below is read, because every control is filled from what it
         ' loads.
@@ -162,7 +162,7 @@ Partial Public Class frmParameters217
                 .Validation = "^[A-Za-z0-9]"
                 .BringToFront()
             End With
-            TabControl1.TabPages(4).Controls.Add(lblUnitOfMeasurment)
+            TabControl1.TabPages(4).Controls.Add(lblTitle)
             TabControl1.TabPages(4).Controls.Add(objCodePC)
 
             With obtSerialNum
@@ -198,6 +198,7 @@ Partial Public Class frmParameters217
         ' strParamIndef must split into at most seven items, because each item takes its x
         ' position from arrayPositionIndef. An eighth item would index past the array.
         For counter = LBound(arrayIndef) To UBound(arrayIndef)
+            lblTitle = New System.Windows.Forms.Label
             With lblTitle
                 .AutoSize = True
                 .Visible = True
@@ -232,6 +233,7 @@ Partial Public Class frmParameters217
         ' arrayPositionIndef now has three positions, so strParamRelayDef must split into at most
         ' three items.
         For counter = LBound(arrayRelayDef) To UBound(arrayRelayDef)
+            lblTitle = New System.Windows.Forms.Label
             With lblTitle
                 .AutoSize = True
                 .Visible = True
