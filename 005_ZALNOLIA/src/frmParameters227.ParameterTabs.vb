@@ -75,7 +75,7 @@ Partial Public Class frmParameters227
         Dim i As Integer
         combo1 = New ComboBox
         With combo1
-            .Name = "cmb" & controlName & Index & "2"
+            .Name = "cmb" & controlName & Index & "1"
             .Left = xPosition + 85
             ' Schedule rows are 22 px apart, and the first row sits one step below the top.
             .Top = ((Index + 1) * 22) + 10
@@ -164,7 +164,7 @@ Partial Public Class frmParameters227
         ElseIf InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
             limitsByName.Item(key) = programLimits(index) & "_" & dataType
         ElseIf controlName = "pass" Then
-            limitsByName.Item(key) = 255 & "_" & dataType
+            limitsByName.Item(key) = "0x" & Hex(255) & "_" & dataType
         ElseIf controlName = "INDEF" Then
 
         ElseIf controlName = "RELDEF" Then
@@ -181,7 +181,7 @@ Partial Public Class frmParameters227
         ElseIf InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
             limitsByNameOnlyPC.Item(key) = programLimitsOnlyPC(index) & "_" & dataType
         ElseIf controlName = "pass" Then
-            limitsByNameOnlyPC.Item(key) = 255 & "_" & dataType
+            limitsByNameOnlyPC.Item(key) = "0x" & Hex(255) & "_" & dataType
         ElseIf controlName = "INDEF" Then
 
         ElseIf controlName = "RELDEF" Then
@@ -194,7 +194,7 @@ Partial Public Class frmParameters227
     ''' limitValue is Nothing.
     ''' </summary>
     Private Function assignLimits(ByVal limitValue As String, ByVal currentValue As String) As String
-        Dim limitMax, limitMin As Integer
+        Dim limitMax, limitMin As Double
 
         ' InStr returns 0 for Nothing, so this runs before the Nothing check without throwing.
         Dim dataType As Integer = InStr(limitValue, "_")
@@ -211,7 +211,7 @@ Partial Public Class frmParameters227
                     ' "0x3E8_x0.1" gives 0 and 1000, which scale to 0 and 100.
                     Dim limits() As String = Split(limitValue.Substring(0, dataType - 1), "x")
 
-                    ' Convert the values from Hex to Integers
+                    ' Convert the values from Hex to numbers
                     limitMin = formatDataValue(CDbl("&H" & limits(0)), type)
                     limitMax = formatDataValue(CDbl("&H" & limits(1)), type)
                 End If
@@ -303,13 +303,13 @@ Partial Public Class frmParameters227
                     Case 2
                         txtBox = GetControl(Me, "txtpgm0")
                         txtBox.Text = FormatNumber(txtBox.Text.Replace(",", ""), 0)
-                        txtBox.Text = FormatNumber(txtBox.Text.Insert(2, ","), 1)
+                        txtBox.Text = FormatNumber(txtBox.Text.PadLeft(2, "0"c).Insert(2, ","), 1)
                         txtBox = GetControl(Me, "txtpgm2")
                         txtBox.Text = FormatNumber(txtBox.Text.Replace(",", ""), 0)
-                        txtBox.Text = FormatNumber(txtBox.Text.Insert(2, ","), 1)
+                        txtBox.Text = FormatNumber(txtBox.Text.PadLeft(2, "0"c).Insert(2, ","), 1)
                         txtBox = GetControl(Me, "txtpgm3")
                         txtBox.Text = FormatNumber(txtBox.Text.Replace(",", ""), 0)
-                        txtBox.Text = FormatNumber(txtBox.Text.Insert(2, ","), 1)
+                        txtBox.Text = FormatNumber(txtBox.Text.PadLeft(2, "0"c).Insert(2, ","), 1)
                 End Select
 
             ElseIf sender.name = "txtpgm53" Then
@@ -335,8 +335,8 @@ Partial Public Class frmParameters227
             sender.Text = 0
         End If
 
-        value = Convert.ToInt32(sender.Text)
         Try
+            value = Convert.ToInt32(sender.Text)
             ' assignment of limit values
             sender.Text = assignLimits(limitsByNameOnlyPC.Item(sender.Name), sender.Text)
             parameterModified = True
@@ -474,7 +474,7 @@ Partial Public Class frmParameters227
     ''' </summary>
     Private Sub initComponents()
         For j As Integer = 0 To 5
-            TabControl1.TabPages(j).Controls.Clear()
+            clearTabPage(TabControl1.TabPages(j))
         Next
         getParameters()
         Dim i As Integer
@@ -641,7 +641,7 @@ Partial Public Class frmParameters227
     Private Sub createTabControlRelDef(ByVal controlName As String, ByVal title As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal relValue As Integer)
         Try
             Dim cmb As New ComboBox With {.Name = "cmb" & controlName, .Left = xPosition, .Top = Index * 22 + 10, .Font = New Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel), .Width = 185, .DropDownStyle = ComboBoxStyle.DropDownList, .Enabled = showInputRelayParam}
-            For x As Integer = 0 To UBound(relayDefinitions)
+            For x As Integer = 0 To UBound(relayDefinitions) - 1
                 cmb.Items.Add(Format(x, "000") & ":" & relayDefinitions(x))
             Next
             cmb.SelectedIndex = relValue
