@@ -331,10 +331,10 @@ Partial Public Class frmParameters227
 
         For Each c In TabControl1.TabPages(3).Controls
             If c.GetType.ToString = "System.Windows.Forms.TextBox" Then
-                ' The entry is cut to its last five characters and then limited to 0 to 65535, and
-                ' the result is written back to the box. For example, "1234567" becomes "34567".
+                ' An entry longer than five characters is limited to 0 to 65535 at once, and the
+                ' result is written back to the box. For example, "1234567" becomes "65535".
                 ' CInt throws on non-numeric text.
-                If c.Text.Length > 5 Then c.Text = c.Text.Substring(c.Text.Length - 5, 5)
+                If c.Text.Length > 5 Then c.Text = CStr(Math.Max(0.0, Math.Min(65535.0, CDbl(c.Text))))
                 If Convert.ToInt64(CInt(c.Text)) > 65535 Then c.Text = "65535"
                 If Convert.ToInt64(CInt(c.Text)) < 0 Then c.Text = "0"
 
@@ -374,8 +374,9 @@ Partial Public Class frmParameters227
                     opmode2_1 = formatDataValueReverse(CDbl(c.Text), programTypesOnlyPC(counter))
                     cevrilen1Opmode2_1 = LongToBinary(opmode2_1, True)
                     cevrilen2Opmode2_1 = cevrilen1Opmode2_1.Substring(cevrilen1Opmode2_1.Length - 1, 1)
+                    opmode2_1 = CByte(cevrilen2Opmode2_1)
                     ' opmode2_1 is read only here, so OPMODE_2 is built again to include it.
-                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & cevrilen2Opmode2_23.ToString & opmode2_1.ToString & opmode2_0.ToString, 2)
+                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & cevrilen2Opmode2_23.ToString & cevrilen2Opmode2_1.ToString & opmode2_0.ToString, 2)
                     counter = counter + 1
                 ElseIf counter = 3 Then
                     opmode3_01 = formatDataValueReverse(CDbl(c.Text), programTypesOnlyPC(counter))
@@ -392,24 +393,24 @@ Partial Public Class frmParameters227
                     Dim hiByteOurByte1, loByteOurByte1, loByteOurByte0 As Double
                     If tmp >= 1048576 Then 'this part is to distribute the total entered time into 4 Bytes
                         ' tmp = ourByte1 * 1048576 + ourByte0 * 4096 + hiByteOurByte0 * 16 +
-                        ' loByteOurByte0. CInt on "/" rounds to the nearest whole number rather
-                        ' than truncating. For example, 12 hours gives tmp = 1200, hiByteOurByte0
+                        ' loByteOurByte0. The integer division "\" truncates. For example,
+                        ' 12 hours gives tmp = 1200, hiByteOurByte0
                         ' = 75 and loByteOurByte0 = 0.
-                        ourByte1 = CInt(tmp / 1048576)
+                        ourByte1 = CInt(tmp \ 1048576)
                         hiByteOurByte1 = tmp Mod 1048576
-                        ourByte0 = CInt((tmp - ourByte1 * 1048576) / 4096)
+                        ourByte0 = CInt((tmp - ourByte1 * 1048576) \ 4096)
                         loByteOurByte1 = (tmp - ourByte1 * 1048576) Mod 4096
-                        hiByteOurByte0 = CInt((tmp - ourByte1 * 1048576 - ourByte0 * 4096) / 16)
+                        hiByteOurByte0 = CInt((tmp - ourByte1 * 1048576 - ourByte0 * 4096) \ 16)
                         loByteOurByte0 = (tmp - ourByte1 * 1048576 - ourByte0 * 4096) Mod 16
 
                     ElseIf tmp >= 4096 And tmp < 1048576 Then
-                        ourByte0 = CInt(tmp / 4096)
+                        ourByte0 = CInt(tmp \ 4096)
                         loByteOurByte1 = tmp Mod 4096
-                        hiByteOurByte0 = CInt((tmp - ourByte0 * 4096) / 16)
+                        hiByteOurByte0 = CInt((tmp - ourByte0 * 4096) \ 16)
                         loByteOurByte0 = (tmp - ourByte0 * 4096) Mod 16
 
                     ElseIf tmp < 4096 Then
-                        hiByteOurByte0 = CInt(tmp / 16)
+                        hiByteOurByte0 = CInt(tmp \ 16)
                         loByteOurByte0 = tmp Mod 16
                     End If
 
@@ -473,15 +474,15 @@ Partial Public Class frmParameters227
                     HOURS_Byte40 = Convert.ToInt16(temp.Substring(0, 8), 2)
                     HOURS_Byte41 = Convert.ToInt16(temp.Substring(8, 8), 2)
 
-                    ' A part that works out to zero is not assigned, so the byte keeps whatever
-                    ' value it held before. Convert.ToByte throws if a part exceeds 255.
-                    If hiByteOurByte0 > 0 Then
+                    ' Every part is assigned, including one that works out to zero.
+                    ' Convert.ToByte throws if a part exceeds 255.
+                    If hiByteOurByte0 >= 0 Then
                         HOURS_Byte42 = Convert.ToByte(hiByteOurByte0)
                     End If
-                    If ourByte0 > 0 Then
+                    If ourByte0 >= 0 Then
                         HOURS_Byte43 = Convert.ToByte(ourByte0)
                     End If
-                    If ourByte1 > 0 Then
+                    If ourByte1 >= 0 Then
                         HOURS_Byte44 = Convert.ToByte(ourByte1)
                     End If
 
@@ -491,7 +492,7 @@ Partial Public Class frmParameters227
                     ' and bits 1 and 0 of OPMODE_3. OPMODE_3 is six single digits plus the
                     ' two-digit field, making eight bits.
                     OPMODE_1 = Convert.ToInt16(opmode1_7.ToString & opmode1_6.ToString & opmode1_5.ToString & opmode1_4.ToString & opmode1_3.ToString & opmode1_2.ToString & opmode1_1.ToString & opmode1_0.ToString, 2)
-                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & cevrilen2Opmode2_23.ToString & opmode2_1.ToString & opmode2_0.ToString, 2)
+                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & cevrilen2Opmode2_23.ToString & cevrilen2Opmode2_1.ToString & opmode2_0.ToString, 2)
 
                     OPMODE_3 = Convert.ToInt16(opmode3_7.ToString & opmode3_6.ToString & opmode3_5.ToString & opmode3_4.ToString & opmode3_3.ToString & opmode3_2.ToString & cevrilen2Opmode3_01.ToString, 2)
                 ElseIf counter = 5 And chooseDevice = "307m" Then
