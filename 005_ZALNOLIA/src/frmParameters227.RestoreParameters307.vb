@@ -241,11 +241,12 @@ Partial Public Class frmParameters227
         sirasi = 131
         For Each ctl As Control In TabControl1.TabPages(3).Controls
             If ctl.GetType().ToString = "System.Windows.Forms.TextBox" Then
-                ' Only the last five characters are kept, so "123456" becomes "23456" before the
-                ' clamp. The clamped text is written back to the box. CInt throws on non-numeric
+                ' Text longer than five characters is clamped first, so "123456" becomes "65535".
+                ' The clamped text is written back to the box. CInt throws on non-numeric
                 ' text.
                 If ctl.Text.Length > 5 Then
-                    ctl.Text = ctl.Text.Substring(ctl.Text.Length - 5, 5)
+                    If CDbl(ctl.Text) > 65535 Then ctl.Text = "65535"
+                    If CDbl(ctl.Text) < 0 Then ctl.Text = "0"
 
                 End If
                 If Convert.ToInt64(CInt(ctl.Text)) > 65535 Then
@@ -280,7 +281,7 @@ Partial Public Class frmParameters227
 
         sirasi = 0
         For Each ctl As Control In TabControl1.TabPages(5).Controls
-            If ctl.GetType().ToString = "System.Windows.Forms.TextBox" Or ctl.Text.Contains("{TextBoxValidate.TextBoxValidator}") Then
+            If ctl.GetType().ToString = "System.Windows.Forms.TextBox" Or TypeOf ctl Is NumericUpDown Then
                 If sirasi = 0 Then
                     ExerStartDay = formatDataValueReverse(ctl.Text, programTypesOnlyPC(sirasi))
                     sirasi = sirasi + 1
@@ -291,6 +292,7 @@ Partial Public Class frmParameters227
                     opmode2_1 = formatDataValueReverse(ctl.Text, programTypesOnlyPC(sirasi))
                     cevrilen1Opmode2_1 = LongToBinary(opmode2_1, 1)
                     cevrilen2Opmode2_1 = cevrilen1Opmode2_1.Substring(cevrilen1Opmode2_1.Length - 1, 1)
+                    opmode2_1 = CByte(cevrilen2Opmode2_1)
                     ' OPMODE_2 is also rebuilt after the hours field, so the later value is the
                     ' one that remains.
                     OPMODE_2 = Convert.ToInt16(opmode2_7.ToString() & opmode2_6.ToString() & opmode2_5.ToString() & opmode2_4.ToString() & cevrilen2Opmode2_23.ToString() & opmode2_1.ToString() & opmode2_0.ToString(), 2)
@@ -307,10 +309,14 @@ Partial Public Class frmParameters227
                     Dim WorkTime As NumericUpDown
                     Dim check As Long
                     Try
-                        WorkTime = ctl
-                        ' The hours are scaled to hundredths. If the control cannot be read as a
-                        ' NumericUpDown, the value falls back to 0.
-                        check = Convert.ToInt64(WorkTime.Value * 100)
+                        ' The hours are scaled to hundredths. The hours box is a text box unless it
+                        ' is a NumericUpDown; text that does not parse falls back to 0.
+                        If TypeOf ctl Is NumericUpDown Then
+                            WorkTime = ctl
+                            check = Convert.ToInt64(WorkTime.Value * 100)
+                        Else
+                            check = Convert.ToInt64(Convert.ToDecimal(ctl.Text.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture) * 100)
+                        End If
                     Catch ex As Exception
                         check = 0
                     End Try
@@ -362,11 +368,10 @@ Partial Public Class frmParameters227
                     HOURS_Byte40 = Convert.ToInt16(binDegisken.Substring(0, 8), 2)
                     HOURS_Byte41 = Convert.ToInt16(binDegisken.Substring(8, 8), 2)
 
-                    ' A part that is zero does not assign its byte, so that byte keeps whatever
-                    ' value it already held.
-                    If A17 > 0 Then HOURS_Byte42 = Convert.ToByte(A17)
-                    If A18 > 0 Then HOURS_Byte43 = Convert.ToByte(A18)
-                    If A19 > 0 Then HOURS_Byte44 = Convert.ToByte(A19)
+                    ' Every part assigns its byte, so a part that is zero sets its byte to zero.
+                    HOURS_Byte42 = Convert.ToByte(A17)
+                    HOURS_Byte43 = Convert.ToByte(A18)
+                    HOURS_Byte44 = Convert.ToByte(A19)
                     sirasi = sirasi + 1
 
 
@@ -412,11 +417,10 @@ Partial Public Class frmParameters227
                     If ctl.Text <> "" Then
                         ' This overwrites the SerialLetter text set above with the character's
                         ' code. Convert.ToChar needs exactly one character here. The counter
-                        ' advances only for a non-empty box, so when the first box is empty, the
-                        ' next validator box is also read as the serial letter.
+                        ' advances for every box, so an empty first box leaves SerialLetter as is.
                         SerialLetter = AscW(Convert.ToChar(ctl.Text))
-                        sirasi = sirasi + 1
                     End If
+                    sirasi = sirasi + 1
                 ElseIf sirasi = 1 Then
                     ' PASS is stored as a value plus low and high bytes, in the same way as RATIO,
                     ' OVERCURR and EXC_POWER.
