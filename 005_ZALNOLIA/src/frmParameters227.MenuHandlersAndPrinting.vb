@@ -115,12 +115,12 @@ Partial Public Class frmParameters227
         ' Pages 0 to 5 are cleared by index, so the tab control needs at least six pages. This
         ' leaves the progress picture and label as the only content of the first page during the
         ' download.
-        TabControl1.TabPages.Item(0).Controls.Clear()
-        TabControl1.TabPages.Item(1).Controls.Clear()
-        TabControl1.TabPages.Item(2).Controls.Clear()
-        TabControl1.TabPages.Item(3).Controls.Clear()
-        TabControl1.TabPages.Item(4).Controls.Clear()
-        TabControl1.TabPages.Item(5).Controls.Clear()
+        clearTabPage(TabControl1.TabPages.Item(0))
+        clearTabPage(TabControl1.TabPages.Item(1))
+        clearTabPage(TabControl1.TabPages.Item(2))
+        clearTabPage(TabControl1.TabPages.Item(3))
+        clearTabPage(TabControl1.TabPages.Item(4))
+        clearTabPage(TabControl1.TabPages.Item(5))
         TabControl1.SelectedTab = TabControl1.TabPages(0)
         picProgress = New PictureBox()
         picProgress.Top = 319
@@ -164,8 +164,8 @@ Partial Public Class frmParameters227
 
         Try
             'check device type
-            If chooseDevice = 527 Or chooseDevice = 537 Or chooseDevice = 547 Then
-                ' Only 527, 537 and 547 take restoreParameters527 here.
+            If chooseDevice = "527" Or chooseDevice = "537" Or chooseDevice = "547" Or chooseDevice = "557" Or chooseDevice = "543k" Then
+                ' Only 527, 537, 547, 557 and 543k take restoreParameters527 here.
                 restoreParameters527() 'store parameter values
             Else
                 restoreParameters307()
@@ -185,7 +185,7 @@ Partial Public Class frmParameters227
 
     Private Sub MenuItem14_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            If chooseDevice = 527 Or chooseDevice = 537 Or chooseDevice = 547 Then
+            If chooseDevice = "527" Or chooseDevice = "537" Or chooseDevice = "547" Or chooseDevice = "557" Or chooseDevice = "543k" Then
                 restoreParameters527()
             Else
                 restoreParameters307()
@@ -351,31 +351,30 @@ Partial Public Class frmParameters227
                     str1 = Split(LangBufferHash("strParamIndef"), ",")
                     If i Mod 6 = 0 Then
                         mybuffer = mybuffer + vbNewLine + "INDEF" + CStr((i \ 6)) + " : " + str(i \ 6)
-                        ' In VB, \ ranks below *, so i \ 6 * 6 is i \ 36 and the printed number is
-                        ' 83 + i \ 36 + i Mod 6. For i = 7 that is 83 + 0 + 1 = 84, and for i = 40
-                        ' it is 83 + 1 + 4 = 88.
-                        mybuffer = mybuffer + vbNewLine + formatParameterLabel(CStr(83 + i \ 6 * 6) + ":" + str1(i Mod 6 + 1), 30) _
+                        ' (i \ 6) * 6 is the first index of the group, so the printed number is
+                        ' 83 + i. For i = 7 that is 90, and for i = 40 it is 123.
+                        mybuffer = mybuffer + vbNewLine + formatParameterLabel(CStr(83 + (i \ 6) * 6) + ":" + str1(i Mod 6 + 1), 30) _
                                 + "" + vbTab + cntrl.Text
 
                     ElseIf i Mod 6 = 1 Then
-                        mybuffer = mybuffer + vbNewLine + formatParameterLabel(CStr(83 + i \ 6 * 6 + 1) + ":" + str1(i Mod 6 + 1), 30) _
+                        mybuffer = mybuffer + vbNewLine + formatParameterLabel(CStr(83 + (i \ 6) * 6 + 1) + ":" + str1(i Mod 6 + 1), 30) _
                                 + "" + vbTab + cntrl.Text
                     ElseIf i Mod 6 = 2 Then
-                        mybuffer = mybuffer + vbNewLine + formatParameterLabel(CStr(83 + i \ 6 * 6 + 2) + ":" + str1(i Mod 6 + 1), 30) _
+                        mybuffer = mybuffer + vbNewLine + formatParameterLabel(CStr(83 + (i \ 6) * 6 + 2) + ":" + str1(i Mod 6 + 1), 30) _
                                 + "" + vbTab + cntrl.Text
                     ElseIf i Mod 6 = 3 Then
 
-                        mybuffer = mybuffer + vbNewLine + formatParameterLabel(CStr(83 + i \ 6 * 6 + 3) + ":" + str1(i Mod 6 + 1), 30) _
+                        mybuffer = mybuffer + vbNewLine + formatParameterLabel(CStr(83 + (i \ 6) * 6 + 3) + ":" + str1(i Mod 6 + 1), 30) _
                                 + "" + vbTab + cntrl.Text
 
 
                     ElseIf i Mod 6 = 4 Then
 
-                        mybuffer = mybuffer + vbNewLine + formatParameterLabel(CStr(83 + i \ 6 * 6 + 4) + ":" + str1(i Mod 6 + 1), 30) _
+                        mybuffer = mybuffer + vbNewLine + formatParameterLabel(CStr(83 + (i \ 6) * 6 + 4) + ":" + str1(i Mod 6 + 1), 30) _
                                 + "" + vbTab + cntrl.Text
                     ElseIf i Mod 6 = 5 Then
 
-                        mybuffer = mybuffer + vbNewLine + formatParameterLabel(CStr(83 + i \ 6 * 6 + 5) + ":" + str1(i Mod 6 + 1), 30) _
+                        mybuffer = mybuffer + vbNewLine + formatParameterLabel(CStr(83 + (i \ 6) * 6 + 5) + ":" + str1(i Mod 6 + 1), 30) _
                                 + "" + vbTab + cntrl.Text
 
 
