@@ -201,7 +201,7 @@ Partial Public Class frmParameters227
 
 
                     If cnt Mod 6 = 0 Then
-                        sw.WriteLine("INDEF" & (cnt \ 5) & " : " & labelField((cnt \ 6)))
+                        sw.WriteLine("INDEF" & (cnt \ 6) & " : " & labelField((cnt \ 6)))
 
                         ' The parameter number works out to 83 + cnt, because (cnt \ 6) * 6 plus
                         ' the remainder is cnt itself. For example, cnt 13 prints as 96. valueType
@@ -315,11 +315,11 @@ Partial Public Class frmParameters227
         fs.Close()
 
         MsgBox(LangBufferHash("strParamFileCreated"))
-        ' The file is created in the current directory, but notepad is given the startup folder,
-        ' so both must be the same folder for it to open this report. Style 1 opens notepad normal
+        ' The file is created in the current directory, and notepad is given its full quoted path.
+        ' Style 1 opens notepad normal
         ' and focused, and Shell returns without waiting for it.
         If File.Exists("parameters.txt") Then
-            Shell("notepad.exe" & " " & Application.StartupPath & "\parameters.txt", 1)
+            Shell("notepad.exe" & " """ & Path.GetFullPath("parameters.txt") & """", 1)
         End If
     End Sub
 
