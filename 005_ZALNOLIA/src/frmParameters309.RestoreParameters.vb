@@ -658,9 +658,11 @@ Partial Public Class frmParameters309
         sayac1 = 131
         For Each ctrl As Windows.Forms.Control In Me.TabControl1.TabPages.Item(4).Controls
             If ctrl.GetType.ToString = "System.Windows.Forms.TextBox" Then
-                ctrl.Text = Math.Round(Convert.ToDouble(ctrl.Text))
+                Dim tblValue As Double = 0
+                If Not Double.TryParse(ctrl.Text, tblValue) Then : tblValue = 0 : End If
+                ctrl.Text = Math.Round(tblValue)
                 If ctrl.Text.Length > 5 Then
-                    ctrl.Text = ctrl.Text.Substring(ctrl.Text.Length - 5, 5)
+                    ctrl.Text = If(ctrl.Text.StartsWith("-"), "0", "65535")
                 End If
 
                 If (Convert.ToInt64(ctrl.Text)) > 65535 Then
@@ -786,11 +788,10 @@ Partial Public Class frmParameters309
 
                     Dim str1 As String
                     str1 = ctrl.Text
-                    ' Convert.ToDecimal parses with the current culture, so after this replacement
-                    ' the fraction is read correctly only where the comma is the decimal
-                    ' separator.
+                    ' A dot is turned into the current culture's decimal separator before
+                    ' Convert.ToDecimal, which parses with the current culture.
                     If str1.Contains(".") Then
-                        str1 = str1.Replace(".", ",")
+                        str1 = str1.Replace(".", Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
                     End If
                     Dim deneme As Decimal
                     Dim sayiExt As Long
@@ -943,7 +944,7 @@ Partial Public Class frmParameters309
                     ' TextBox, and only after all the earlier tabs have been read.
                     OPMODE_1 = Convert.ToInt16(opmode1_7.ToString & opmode1_6.ToString & opmode1_5.ToString & opmode1_4.ToString & opmode1_3.ToString & opmode1_2.ToString & opmode1_1.ToString & opmode1_0.ToString, 2)
                     ' Bits 7, 3 and 2 of OPMODE_2 are always written as 0.
-                    OPMODE_2 = Convert.ToInt16("0" & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & "00" & opmode2_1.ToString & opmode2_0.ToString, 2)
+                    OPMODE_2 = Convert.ToInt16("0" & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & "00" & cevrilen2Opmode2_1 & opmode2_0.ToString, 2)
                     ' cevrilen2Opmode3_01 supplies the two low bits, so six single-bit pieces plus
                     ' it make eight bits.
                     OPMODE_3 = Convert.ToInt16(opmode3_7.ToString & opmode3_6.ToString & opmode3_5.ToString & opmode3_4.ToString & opmode3_3.ToString & opmode3_2.ToString & cevrilen2Opmode3_01.ToString, 2)
