@@ -155,7 +155,7 @@ Partial Public Class frmParameters309
                 ElseIf sayac1 = 9 Then
                     opmode4_5 = formatDataValueReverse(vc4.Text, "1")
                     sayac1 += 1
-                ElseIf sayac1 = 9 Then
+                ElseIf sayac1 = 10 Then
                     opmode4_1 = formatDataValueReverse(vc4.Text, "1")
                     sayac1 += 1
                 End If
@@ -238,7 +238,10 @@ Partial Public Class frmParameters309
                     RPM_HIGH_LMT.Value = formatDataValueReverse(vc4.Text, "1")
                     RPM_HIGH_LMT.LowByte = loByte(RPM_HIGH_LMT.Value)
                     RPM_HIGH_LMT.HighByte = hiByte(RPM_HIGH_LMT.Value)
-                    sayac0 += 2
+                    sayac0 += 1
+                ElseIf sayac0 = 31 Then
+                    BAT_CHRG_VOLT = formatDataValueReverse(vc4.Text, "x0.5")
+                    sayac0 += 1
                 ElseIf sayac0 = 32 Then
                     BAT_CHRG_TIME = formatDataValueReverse(vc4.Text, "1")
                     sayac0 += 1
@@ -253,7 +256,7 @@ Partial Public Class frmParameters309
                 ElseIf sayac0 = 35 Then
                     CHRG_THRASHOLD = formatDataValueReverse(vc4.Text, "1")
                     sayac0 += 1
-                ElseIf sayac0 = 34 Then
+                ElseIf sayac0 = 36 Then
                     MUST_STRT_VOLT.Value = formatDataValueReverse(vc4.Text, "x0.1")
                     MUST_STRT_VOLT.LowByte = loByte(MUST_STRT_VOLT.Value)
                     MUST_STRT_VOLT.HighByte = hiByte(MUST_STRT_VOLT.Value)
@@ -266,26 +269,23 @@ Partial Public Class frmParameters309
                 ElseIf sayac1 = 1 Then
                     GEN_HIGH_Warning = formatDataValueReverse(vc4.Text, "x0.5")
                     sayac1 += 1
-                ElseIf sayac1 = 1 Then
+                ElseIf sayac1 = 2 Then
                     GEN_HIGH = formatDataValueReverse(vc4.Text, "x0.5")
                     sayac1 += 1
-                ElseIf sayac1 = 1 Then
+                ElseIf sayac1 = 3 Then
                     BAT_LOW = formatDataValueReverse(vc4.Text, "x0.5")
                     sayac1 += 1
-                ElseIf sayac1 = 1 Then
+                ElseIf sayac1 = 4 Then
                     BAT_WARN = formatDataValueReverse(vc4.Text, "x0.5")
                     sayac1 += 1
-                ElseIf sayac1 = 1 Then
+                ElseIf sayac1 = 5 Then
                     BAT_STOP = formatDataValueReverse(vc4.Text, "x0.5")
                     sayac1 += 1
-                ElseIf sayac1 = 1 Then
+                ElseIf sayac1 = 6 Then
                     BOOST_ENABLE = formatDataValueReverse(vc4.Text, "1")
                     sayac1 += 1
-                ElseIf sayac1 = 1 Then
+                ElseIf sayac1 = 7 Then
                     UNCTRL_CHRG = formatDataValueReverse(vc4.Text, "1")
-                    sayac1 += 1
-                ElseIf sayac1 = 1 Then
-                    BAT_CHRG_VOLT = formatDataValueReverse(vc4.Text, "x0.5")
                     sayac1 += 1
                 End If
             End If
@@ -466,9 +466,11 @@ Partial Public Class frmParameters309
         For Each vc4 In TabControl1.TabPages(4).Controls
 
             If vc4.GetType().ToString = "System.Windows.Forms.TextBox" Then
-                vc4.Text = Math.Round(Convert.ToDouble(vc4.Text))
+                Dim tblValue As Double = 0
+                If Not Double.TryParse(vc4.Text, tblValue) Then : tblValue = 0 : End If
+                vc4.Text = Math.Round(tblValue)
                 If vc4.Text.Length > 5 Then
-                    vc4.Text = vc4.Text.Substring(vc4.Text.Length - 5, 5)
+                    vc4.Text = If(vc4.Text.StartsWith("-"), "0", "65535")
                 End If
                 If (Convert.ToInt64(vc4.Text)) > 65535 Then : vc4.Text = "65535" : End If
                 If (Convert.ToInt64(vc4.Text)) < 0 Then : vc4.Text = "0" : End If
@@ -558,11 +560,11 @@ Partial Public Class frmParameters309
             If vc4.GetType().ToString = "System.Windows.Forms.TextBox" Then
                 If sayac0 = 0 Then
                     Dim Str As String = vc4.Text
-                    ' A dot is turned into a comma before Convert.ToDecimal, which reads the text
-                    ' under the current culture. Text it cannot read gives 0 hours and resets the
-                    ' box to "0".
+                    ' A dot is turned into the current culture's decimal separator before
+                    ' Convert.ToDecimal, which reads the text under the current culture. Text it
+                    ' cannot read gives 0 hours and resets the box to "0".
                     If Str.Contains(".") Then
-                        Str = Str.Replace(".", ",")
+                        Str = Str.Replace(".", Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
                     End If
                     Dim HOUR_SINGLE As Decimal = 0
                     Dim HOUR_LONNG As Long
@@ -678,7 +680,7 @@ Partial Public Class frmParameters309
                     ' only when the first TextBox on the run-hours tab is reached.
                     OPMODE_1 = Convert.ToInt16(opmode1_7.ToString & opmode1_6.ToString & opmode1_5.ToString & opmode1_4.ToString & opmode1_3.ToString & opmode1_2.ToString & opmode1_1.ToString & opmode1_0.ToString, 2)
                     ' Bits 7, 3 and 2 of OPMODE_2 are always written as 0.
-                    OPMODE_2 = Convert.ToInt16("0" & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & "00" & opmode2_1.ToString & opmode2_0.ToString, 2)
+                    OPMODE_2 = Convert.ToInt16("0" & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & "00" & cevrilen2Opmode2_1 & opmode2_0.ToString, 2)
                     ' The two low bits of OPMODE_3 are the last two binary digits of opmode3_01.
                     ' OPMODE_4 takes its top two bits the same way from opmode4_67.
                     OPMODE_3 = Convert.ToInt16(opmode3_7.ToString & opmode3_6.ToString & opmode3_5.ToString & opmode3_4.ToString & opmode3_3.ToString & opmode3_2.ToString & cevrilen2Opmode3_01.ToString, 2)
