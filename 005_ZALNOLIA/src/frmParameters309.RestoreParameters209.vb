@@ -301,9 +301,11 @@ Partial Public Class frmParameters309
         i = 131
         For Each temp1 As Control In TabControl1.TabPages(3).Controls
             If temp1.GetType().ToString() = "System.Windows.Forms.TextBox" Then
-                temp1.Text = Math.Round(Convert.ToDouble(temp1.Text))
+                Dim tblValue As Double = 0
+                If Not Double.TryParse(temp1.Text, tblValue) Then : tblValue = 0 : End If
+                temp1.Text = Math.Round(tblValue)
                 If temp1.Text.Length > 5 Then
-                    temp1.Text = temp1.Text.Substring(temp1.Text.Length - 5, 5)
+                    temp1.Text = If(temp1.Text.StartsWith("-"), "0", "65535")
                 End If
                 ' Int16.MaxValue * 2 + 1 is 65535, the largest unsigned 16-bit value.
                 If Convert.ToInt64(temp1.Text) > Int16.MaxValue * 2 + 1 Then
@@ -405,14 +407,14 @@ Partial Public Class frmParameters309
                     Dim Value As Integer
                     Dim HRWResult As String
 
-                    ' Periods are turned into commas so that either separator parses under a
-                    ' culture that uses the comma for decimals.
-                    If hTime.Contains(".") Then
-                        hTime = hTime.Replace(".", ",")
+                    ' Commas are turned into periods so that either separator parses as the
+                    ' decimal point under the invariant culture.
+                    If hTime.Contains(",") Then
+                        hTime = hTime.Replace(",", ".")
                     End If
 
                     Try
-                        fHours = Convert.ToDecimal(hTime)
+                        fHours = Convert.ToDecimal(hTime, System.Globalization.CultureInfo.InvariantCulture)
                         If fHours < 0 Then
                             fHours = 0
                         ElseIf Convert.ToDouble(fHours) > 999999.9 Then
