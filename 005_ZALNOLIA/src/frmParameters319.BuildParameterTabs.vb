@@ -10,13 +10,13 @@ Partial Public Class frmParameters319
     Private Sub initComponents()
         ' Clearing first lets this method run again without stacking a second set of controls on
         ' each page.
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
-        TabControl1.TabPages(5).Controls.Clear()
-        TabControl1.TabPages(6).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
+        clearTabPage(TabControl1.TabPages(5))
+        clearTabPage(TabControl1.TabPages(6))
 
         Dim lBox As GroupBox
         Dim x As Integer
@@ -247,7 +247,7 @@ Partial Public Class frmParameters319
 
         createTabControl("pgm2", LangBufferHash("Prm_EngineHeatingMethod"), "", "1", 2, 200, Index, getNthBit(OPMODE_1, 0, 0), 0, 0)
         Index = Index + 1
-        createTabControl("pgm2", LangBufferHash("Prm_SERV_HOURS"), LangBufferHash("Prm_UnitOfMeasurment_sec"), "x50", 2, 200, Index, SERV_HOURS, 0, 0)
+        createTabControl("pgm2", LangBufferHash("Prm_SERV_HOURS"), LangBufferHash("Prm_UnitOfMeasurment_hour"), "x50", 2, 200, Index, SERV_HOURS, 0, 0)
         Index = Index + 1
         createTabControl("pgm2", LangBufferHash("Prm_SERV_PER"), LangBufferHash("Prm_UnitOfMeasurment_month"), "1", 2, 200, Index, SERV_PER, 0, 0)
         Index = Index + 1
@@ -433,7 +433,7 @@ Partial Public Class frmParameters319
         Index = Index + 1
 
         createTabControlSensor2("FUEL_LEV_TBL_", LangBufferHash("strFuelLevel"), LangBufferHash("lblResValue"), "0", unit_of_measurment, 4, 400, Index, FUEL_LEV_SND_TBL(0).Resistor, "")
-        createTabControlSensor2("FUEL_LEV_TBL_", "", LangBufferHash("lblFuelLevel"), "0", "%", 4, 490, Index, FUEL_LEV_SND_TBL(0).Value, "")
+        createTabControlSensor2("FUEL_LEV_TBL_2", "", LangBufferHash("lblFuelLevel"), "0", "%", 4, 490, Index, FUEL_LEV_SND_TBL(0).Value, "")
         Index = Index + 1
 
         createTabControlSensor2("FUEL_LEV_TBL_", "", "", "0", unit_of_measurment, 4, 400, Index, FUEL_LEV_SND_TBL(1).Resistor, "")
