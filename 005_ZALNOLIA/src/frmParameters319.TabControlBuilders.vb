@@ -451,7 +451,7 @@ Partial Public Class frmParameters319
             ' The hour items start at "01", so index value \ 6 - 1 shows hour value \ 6. Example:
             ' value 45 shows "07" here and "30" in the minute box, which is 7:30. A value below 6
             ' gives -1, which leaves no hour selected.
-            If (value \ 6) - 1 <= 25 Then
+            If (value \ 6) - 1 <= 23 Then
                 .SelectedIndex = (value \ 6) - 1
             End If
             .Visible = True
@@ -589,6 +589,7 @@ Partial Public Class frmParameters319
                 For i = 0 To UBound(arrValue) : programUnits2(i) = arrValue(i) : ReDim Preserve programUnits2(UBound(programUnits2) + 1) : Next
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
     Private Sub createTabControl(ByVal controlName As String, ByVal title As String, ByVal unit As String, ByVal typeData As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal byteValue As String, Optional ByVal txtlength As Integer = 0, Optional ByVal paramLength As Integer = 0)
