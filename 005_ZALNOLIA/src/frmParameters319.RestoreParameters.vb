@@ -649,12 +649,14 @@ Partial Public Class frmParameters319
             'TextBox var mi kontrol eder
             If c.GetType.ToString = "System.Windows.Forms.TextBox" Then
 
-                c.Text = CStr(Math.Round(Convert.ToDouble(c.Text)))
+                Dim tblValue As Double = 0
+                If Not Double.TryParse(c.Text, tblValue) Then : tblValue = 0 : End If
+                c.Text = CStr(Math.Round(tblValue))
 
-                ' Only the last five characters are kept before the range check, so "1234567"
-                ' becomes "34567".
+                ' More than five characters is out of range, so "1234567" becomes "65535" and
+                ' "-123456" becomes "0".
                 If c.Text.Length > 5 Then
-                    c.Text = c.Text.Substring(c.Text.Length - 5, 5)
+                    c.Text = If(c.Text.StartsWith("-"), "0", "65535")
                 End If
 
                 If Convert.ToInt64(CInt(c.Text)) > 65535 Then
@@ -779,10 +781,10 @@ Partial Public Class frmParameters319
 
                     Dim hoursTextBox As String = c.Text
 
-                    ' The point is turned into a comma before Convert.ToDecimal, which parses with
-                    ' the current culture.
+                    ' The point is turned into the culture's decimal separator before
+                    ' Convert.ToDecimal, which parses with the current culture.
                     If hoursTextBox.Contains(".") Then
-                        hoursTextBox = hoursTextBox.Replace(".", ",")
+                        hoursTextBox = hoursTextBox.Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
                     End If
 
                     Dim hours As Decimal
@@ -941,7 +943,7 @@ Partial Public Class frmParameters319
                     ' value over 255 and CByte throws.
                     OPMODE_1 = CByte(Convert.ToInt16(opmode1_7.ToString & opmode1_6.ToString & opmode1_5.ToString & opmode1_4.ToString & opmode1_3.ToString & opmode1_2.ToString & opmode1_1.ToString & opmode1_0.ToString, 2))
                     ' Bits 3 and 2 of OPMODE_2 are always written as zero.
-                    OPMODE_2 = CByte(Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & "00" & opmode2_1.ToString & opmode2_0.ToString, 2))
+                    OPMODE_2 = CByte(Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & "00" & cevrilen2Opmode2_1 & opmode2_0.ToString, 2))
                     OPMODE_3 = CByte(Convert.ToInt16(opmode3_7.ToString & opmode3_6.ToString & opmode3_5.ToString & opmode3_4.ToString & opmode3_3.ToString & opmode3_2.ToString & cevrilen2Opmode3_01.ToString, 2))
                     ' The top two bits are the two-character string made from OP MODE 4.6-4.7.
                     OPMODE_4 = CByte(Convert.ToInt16(cevrilen2Opmode4_67 & opmode4_5.ToString & opmode4_4.ToString & opmode4_3.ToString & opmode4_2.ToString & opmode4_1.ToString & opmode4_0.ToString, 2))
