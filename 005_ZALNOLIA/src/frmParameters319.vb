@@ -50,15 +50,15 @@ Partial Public Class frmParameters319
 
         'download parameters 
 
-        Me.TabControl1.TabPages.Item(0).Controls.Clear()
+        clearTabPage(Me.TabControl1.TabPages.Item(0))
         ' Indices 0 to 6 need at least seven tab pages; with fewer, this raises an out-of-range
         ' exception.
-        Me.TabControl1.TabPages.Item(1).Controls.Clear()
-        Me.TabControl1.TabPages.Item(2).Controls.Clear()
-        Me.TabControl1.TabPages.Item(3).Controls.Clear()
-        Me.TabControl1.TabPages.Item(4).Controls.Clear()
-        Me.TabControl1.TabPages.Item(5).Controls.Clear()
-        Me.TabControl1.TabPages.Item(6).Controls.Clear()
+        clearTabPage(Me.TabControl1.TabPages.Item(1))
+        clearTabPage(Me.TabControl1.TabPages.Item(2))
+        clearTabPage(Me.TabControl1.TabPages.Item(3))
+        clearTabPage(Me.TabControl1.TabPages.Item(4))
+        clearTabPage(Me.TabControl1.TabPages.Item(5))
+        clearTabPage(Me.TabControl1.TabPages.Item(6))
         Me.TabControl1.SelectedTab = TabControl1.TabPages.Item(0)
 
 
@@ -120,7 +120,7 @@ Partial Public Class frmParameters319
         showWeeklySchedule = False
 
         mainForm.downloadSta = 0
-        downloaded = True
+        downloaded = False
         mainForm.message_sent = False
         mainForm.ProgressBar1.Value = 0
         mainForm.cntSerialportwarn = 0
