@@ -237,8 +237,8 @@ Partial Public Class frmParameters327
                     opmode2_6 = formatDataValueReverse(oldName.Text, programTypes(adetSayxing))
                     ' OPMODE_2 joins seven parts but eight digits, because cevrilen2Opmode2_23
                     ' supplies two. opmode2_1 is read only on tab 5, so this rebuild and the one
-                    ' at index 59 use its earlier value until the final rebuild.
-                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString + opmode2_6.ToString + opmode2_5.ToString + opmode2_4.ToString + cevrilen2Opmode2_23.ToString + opmode2_1.ToString + opmode2_0.ToString, 2)
+                    ' at index 59 use the low bit of its earlier value until the final rebuild.
+                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString + opmode2_6.ToString + opmode2_5.ToString + opmode2_4.ToString + cevrilen2Opmode2_23.ToString + (opmode2_1 Mod 2).ToString + opmode2_0.ToString, 2)
                     adetSayxing = adetSayxing + 1
                 ElseIf adetSayxing = 57 Then
                     MOD_ADDRESS = formatDataValueReverse(oldName.Text, programTypes(adetSayxing))
@@ -248,7 +248,7 @@ Partial Public Class frmParameters327
                     adetSayxing = adetSayxing + 1
                 ElseIf adetSayxing = 59 Then
                     opmode2_7 = formatDataValueReverse(oldName.Text, programTypes(adetSayxing))
-                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString + opmode2_6.ToString + opmode2_5.ToString + opmode2_4.ToString + cevrilen2Opmode2_23.ToString + opmode2_1.ToString + opmode2_0.ToString, 2)
+                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString + opmode2_6.ToString + opmode2_5.ToString + opmode2_4.ToString + cevrilen2Opmode2_23.ToString + (opmode2_1 Mod 2).ToString + opmode2_0.ToString, 2)
                     adetSayxing = adetSayxing + 1
                 ElseIf adetSayxing = 60 Then
                     GAS_TIM = formatDataValueReverse(oldName.Text, programTypes(adetSayxing))
@@ -302,12 +302,14 @@ Partial Public Class frmParameters327
         For Each newName In Me.TabControl1.TabPages(2).Controls
             If newName.GetType().ToString() = "System.Windows.Forms.ComboBox" Then
                 combo = CType(newName, ComboBox)
-                stDayText = ""
-                stHoursText = ""
-                stMinutesText = ""
-                stopdayText = ""
-                stopHoursText = ""
-                stopMinutesText = ""
+                If adetSayxing Mod 6 = 0 Then
+                    stDayText = ""
+                    stHoursText = ""
+                    stMinutesText = ""
+                    stopdayText = ""
+                    stopHoursText = ""
+                    stopMinutesText = ""
+                End If
                 If adetSayxing < 48 Then
                     Select Case (adetSayxing Mod 6)
                         Case 0
@@ -341,12 +343,13 @@ Partial Public Class frmParameters327
         adetSayxing = 131
         For Each newName In Me.TabControl1.TabPages(3).Controls
             If newName.GetType().ToString() = "System.Windows.Forms.TextBox" Then
-                ' Only the last five characters are kept, then the value is clamped to 0..65535
-                ' and written back so the screen shows what is stored. "1234567" becomes "34567",
-                ' "99999" becomes "65535" and "-5" becomes "0". CInt throws an
-                ' InvalidCastException on empty or non-numeric text.
+                ' The value is clamped to 0..65535 and written back so the screen shows what is
+                ' stored. "1234567" and "99999" become "65535" and "-5" becomes "0". Empty or
+                ' non-numeric text counts as 0.
+                Dim tblValue As Double = 0
+                If Not Double.TryParse(newName.Text, tblValue) Then : newName.Text = "0" : End If
                 If newName.Text.Length > 5 Then
-                    newName.Text = newName.Text.Substring(newName.Text.Length - 5, 5)
+                    newName.Text = Math.Min(Math.Max(CDbl(newName.Text), 0.0), 65535.0).ToString
                 End If
                 If Convert.ToInt64(CInt(newName.Text)) > 65535 Then
                     newName.Text = "65535"
@@ -389,7 +392,7 @@ Partial Public Class frmParameters327
                     opmode2_1 = formatDataValueReverse(newName.Text, programTypesOnlyPC(adetSayxing))
                     cevrilen1Opmode2_1 = LongToBinary((opmode2_1), True)
                     cevrilen2Opmode2_1 = cevrilen1Opmode2_1.Substring(cevrilen1Opmode2_1.Length - 1, 1)
-                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString + opmode2_6.ToString + opmode2_5.ToString + opmode2_4.ToString + cevrilen2Opmode2_23.ToString + opmode2_1.ToString + opmode2_0.ToString, 2)
+                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString + opmode2_6.ToString + opmode2_5.ToString + opmode2_4.ToString + cevrilen2Opmode2_23.ToString + cevrilen2Opmode2_1.ToString + opmode2_0.ToString, 2)
                     adetSayxing = adetSayxing + 1
                 ElseIf adetSayxing = 3 Then
                     opmode3_01 = formatDataValueReverse(newName.Text, programTypesOnlyPC(adetSayxing))
@@ -481,17 +484,10 @@ Partial Public Class frmParameters327
                     ' this stores 255 in HOURS_Byte40 and 0 in HOURS_Byte41.
                     HOURS_Byte40 = Convert.ToInt16(prehFrValueBin.Substring(0, 8), 2)
                     HOURS_Byte41 = Convert.ToInt16(prehFrValueBin.Substring(8, 8), 2)
-                    ' The three higher parts are written only when nonzero, so a zero part leaves
-                    ' its byte holding the earlier value.
-                    If ikiliHex > 0 Then
-                        HOURS_Byte42 = ikiliHex
-                    End If
-                    If ucluHex > 0 Then
-                        HOURS_Byte43 = ucluHex
-                    End If
-                    If dortluHex > 0 Then
-                        HOURS_Byte44 = dortluHex
-                    End If
+                    ' The three higher parts are always written, so a zero part clears its byte.
+                    HOURS_Byte42 = ikiliHex
+                    HOURS_Byte43 = ucluHex
+                    HOURS_Byte44 = dortluHex
                     adetSayxing = adetSayxing + 1
 
                     ' All three operating-mode bytes are rebuilt here once every part has been
@@ -499,7 +495,7 @@ Partial Public Class frmParameters327
                     ' control, since it sits inside the index 4 branch. OPMODE_3 takes its two
                     ' lowest digits from cevrilen2Opmode3_01.
                     OPMODE_1 = Convert.ToInt16(opmode1_7.ToString + opmode1_6.ToString + opmode1_5.ToString + opmode1_4.ToString + opmode1_3.ToString + opmode1_2.ToString + opmode1_1.ToString + opmode1_0.ToString, 2)
-                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString + opmode2_6.ToString + opmode2_5.ToString + opmode2_4.ToString + cevrilen2Opmode2_23.ToString + opmode2_1.ToString + opmode2_0.ToString, 2)
+                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString + opmode2_6.ToString + opmode2_5.ToString + opmode2_4.ToString + cevrilen2Opmode2_23.ToString + cevrilen2Opmode2_1.ToString + opmode2_0.ToString, 2)
                     OPMODE_3 = Convert.ToInt16(opmode3_7.ToString + opmode3_6.ToString + opmode3_5.ToString + opmode3_4.ToString + opmode3_3.ToString + opmode3_2.ToString + cevrilen2Opmode3_01.ToString, 2)
                 ElseIf adetSayxing = 5 And chooseDevice = "307m" Then
                     SerialLetter = newName.Text
