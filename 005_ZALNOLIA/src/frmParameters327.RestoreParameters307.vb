@@ -264,10 +264,12 @@ Partial Public Class frmParameters327
 
             Dim tipi As String = ctrl.GetType().ToString()
             If (tipi = "System.Windows.Forms.TextBox") Then
-                ' Keeps the last five characters, then clamps to 0..65535 and writes the result
-                ' back into the box. Text that is not numeric makes CInt raise an exception.
+                ' Text that is not numeric counts as 0. The value is clamped to 0..65535 and the
+                ' result is written back into the box.
+                Dim tblValue As Double = 0
+                If Not Double.TryParse(ctrl.Text, tblValue) Then : ctrl.Text = "0" : End If
                 If ctrl.Text.Length > 5 Then
-                    ctrl.Text = ctrl.Text.Substring(ctrl.Text.Length - 5, 5)
+                    ctrl.Text = Math.Min(Math.Max(CDbl(ctrl.Text), 0.0), 65535.0).ToString
                 End If
 
                 If Convert.ToInt64(CInt(ctrl.Text)) > 65535 Then
@@ -330,7 +332,7 @@ Partial Public Class frmParameters327
                     ' The bit fields are joined from bit 7 down to bit 0, with the two digits from
                     ' cevrilen2Opmode2_23 in the middle. Each single-bit field must print as "0"
                     ' or "1", or Convert.ToInt16 with base 2 fails.
-                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString + opmode2_6.ToString + opmode2_5.ToString + opmode2_4.ToString + cevrilen2Opmode2_23.ToString + opmode2_1.ToString + opmode2_0.ToString, 2)
+                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString + opmode2_6.ToString + opmode2_5.ToString + opmode2_4.ToString + cevrilen2Opmode2_23.ToString + cevrilen2Opmode2_1.ToString + opmode2_0.ToString, 2)
 
                     Count += 1
 
@@ -353,26 +355,26 @@ Partial Public Class frmParameters327
 
 
                     If xH >= 1048576 Then
-                        hourBitToplamByte4 = CInt(xH / 1048576)
+                        hourBitToplamByte4 = CInt(xH \ 1048576)
                         hourBit = xH Mod 1048576
 
-                        hourBitToplamByte3 = CInt((xH - hourBitToplamByte4 * 1048576) / 4096)
+                        hourBitToplamByte3 = CInt((xH - hourBitToplamByte4 * 1048576) \ 4096)
                         hourBit = (xH - hourBitToplamByte4 * 1048576) Mod 4096
 
 
-                        hourBitToplamByte2 = CInt((xH - hourBitToplamByte4 * 1048576 - hourBitToplamByte3 * 4096) / 16)
+                        hourBitToplamByte2 = CInt((xH - hourBitToplamByte4 * 1048576 - hourBitToplamByte3 * 4096) \ 16)
                         hourBit = (xH - hourBitToplamByte4 * 1048576 - hourBitToplamByte3 * 4096) Mod 16
 
                     ElseIf (xH >= 4096 And xH < 1048576) Then
-                        hourBitToplamByte3 = CInt(xH / 4096)
+                        hourBitToplamByte3 = CInt(xH \ 4096)
                         hourBit = xH Mod 4096
 
-                        hourBitToplamByte2 = CInt((xH - hourBitToplamByte3 * 4096) / 16)
+                        hourBitToplamByte2 = CInt((xH - hourBitToplamByte3 * 4096) \ 16)
                         hourBit = (xH - hourBitToplamByte3 * 4096) Mod 16
 
 
                     ElseIf xH < 4096 Then
-                        hourBitToplamByte2 = CInt(xH / 16)
+                        hourBitToplamByte2 = CInt(xH \ 16)
                         hourBit = xH Mod 16
 
                     End If
@@ -419,15 +421,15 @@ Partial Public Class frmParameters327
                     End Select
 
                     ' Byte 40 takes digits 0 to 7 and byte 41 takes the eight digits starting at
-                    ' index 7. Example: remainder 4 gives "1111111111110000", so byte 40 is 255
-                    ' and byte 41 is "11111000", which is 248.
+                    ' index 8. Example: remainder 4 gives "1111111111110000", so byte 40 is 255
+                    ' and byte 41 is "11110000", which is 240.
                     HOURS_Byte40 = Convert.ToInt16(HOURS_Nible.Substring(0, 8), 2)
-                    HOURS_Byte41 = Convert.ToInt16(HOURS_Nible.Substring(7, 8), 2)
+                    HOURS_Byte41 = Convert.ToInt16(HOURS_Nible.Substring(8, 8), 2)
 
-                    ' Bytes 42 to 44 are written only when their count is positive, so a zero
-                    ' count leaves the earlier value in place. Convert.ToByte raises an
+                    ' Bytes 42 to 44 are written whenever their count is not negative, so a zero
+                    ' count clears the earlier value. Convert.ToByte raises an
                     ' OverflowException above 255.
-                    If hourBitToplamByte2 > 0 Then
+                    If hourBitToplamByte2 >= 0 Then
 
 
                         HOURS_Byte42 = Convert.ToByte(hourBitToplamByte2)
@@ -435,14 +437,14 @@ Partial Public Class frmParameters327
                     End If
 
 
-                    If hourBitToplamByte3 > 0 Then
+                    If hourBitToplamByte3 >= 0 Then
 
 
                         HOURS_Byte43 = Convert.ToByte(hourBitToplamByte3)
 
                     End If
 
-                    If hourBitToplamByte4 > 0 Then
+                    If hourBitToplamByte4 >= 0 Then
 
 
                         HOURS_Byte44 = Convert.ToByte(hourBitToplamByte4)
@@ -458,7 +460,7 @@ Partial Public Class frmParameters327
                     ' value read so far. The last two digits of OPMODE_3 come from
                     ' cevrilen2Opmode3_01.
                     OPMODE_1 = Convert.ToInt16(opmode1_7.ToString + opmode1_6.ToString + opmode1_5.ToString + opmode1_4.ToString + opmode1_3.ToString + opmode1_2.ToString + opmode1_1.ToString + opmode1_0.ToString, 2)
-                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString + opmode2_6.ToString + opmode2_5.ToString + opmode2_4.ToString + cevrilen2Opmode2_23.ToString + opmode2_1.ToString + opmode2_0.ToString, 2)
+                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString + opmode2_6.ToString + opmode2_5.ToString + opmode2_4.ToString + cevrilen2Opmode2_23.ToString + cevrilen2Opmode2_1.ToString + opmode2_0.ToString, 2)
                     OPMODE_3 = Convert.ToInt16(opmode3_7.ToString + opmode3_6.ToString + opmode3_5.ToString + opmode3_4.ToString + opmode3_3.ToString + opmode3_2.ToString + cevrilen2Opmode3_01.ToString, 2)
 
                 ElseIf Count = 5 And (chooseDevice = "307m") Then
