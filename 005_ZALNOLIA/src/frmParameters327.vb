@@ -25,8 +25,8 @@ Partial Public Class frmParameters327
         '------------------------------------------
         Dim strparam327(200) As String
         Dim strParamOnlyPC(200) As String
-        ' Any failure ends the loading silently. Lists not yet reached keep only the single empty
-        ' slot from the ReDim above.
+        ' Any failure ends the loading and shows a message. Lists not yet reached keep only the
+        ' single empty slot from the ReDim above.
         Try
 
             ReDim programs(0)
@@ -133,7 +133,7 @@ Partial Public Class frmParameters327
             Next i
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
     End Sub
@@ -550,7 +550,7 @@ Partial Public Class frmParameters327
     ''' </summary>
     Private Sub initComponents()
         For j As Integer = 0 To 5
-            TabControl1.TabPages(j).Controls.Clear()
+            clearTabPage(TabControl1.TabPages(j))
         Next
         getParameters()
         Dim i As Integer
