@@ -546,14 +546,20 @@ Partial Public Class frmParameters329
                         ' 2,684,355 hours on, and Convert.ToByte then throws OverflowException.
                         If a5 > 0 Then
                             HOURS_Byte42 = System.Convert.ToByte(a5)
+                        Else
+                            HOURS_Byte42 = 0
                         End If
 
                         If a3 > 0 Then
                             HOURS_Byte43 = System.Convert.ToByte(a3)
+                        Else
+                            HOURS_Byte43 = 0
                         End If
 
                         If a1 > 0 Then
                             HOURS_Byte44 = System.Convert.ToByte(a1)
+                        Else
+                            HOURS_Byte44 = 0
                         End If
                         counter = counter + 1
 
@@ -567,7 +573,7 @@ Partial Public Class frmParameters329
                                                    & opmode1_3.ToString & opmode1_2.ToString & opmode1_1.ToString & opmode1_0.ToString, 2)
                         ' Bits 3 and 2 of OPMODE_2 are always 0.
                         OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString _
-                                                   & "00" & opmode2_1.ToString & opmode2_0.ToString, 2)
+                                                   & "00" & cevrilen2Opmode2_1 & opmode2_0.ToString, 2)
 
                         ' Six single bits and the two-digit field read from the first tab make up
                         ' the eight bits.
