@@ -20,14 +20,14 @@ Partial Public Class frmParameters329
         Try
             TabControl1.SelectedTab = TabControl1.TabPages(0)
             MenuItem2.Enabled = False
-            ' Pages 0 to 5 must all exist. A missing page throws into the Catch, which still marks
-            ' the read as done.
-            TabControl1.TabPages(0).Controls.Clear()
-            TabControl1.TabPages(1).Controls.Clear()
-            TabControl1.TabPages(2).Controls.Clear()
-            TabControl1.TabPages(3).Controls.Clear()
-            TabControl1.TabPages(4).Controls.Clear()
-            TabControl1.TabPages(5).Controls.Clear()
+            ' Pages 0 to 5 must all exist. A missing page throws into the Catch, which marks the
+            ' read as not done.
+            clearTabPage(TabControl1.TabPages(0))
+            clearTabPage(TabControl1.TabPages(1))
+            clearTabPage(TabControl1.TabPages(2))
+            clearTabPage(TabControl1.TabPages(3))
+            clearTabPage(TabControl1.TabPages(4))
+            clearTabPage(TabControl1.TabPages(5))
             TabControl1.SelectedTab = TabControl1.TabPages(0)
             picProgress = New PictureBox
             picProgress.Top = 319
@@ -56,21 +56,27 @@ Partial Public Class frmParameters329
 
                     initComponents()
                     miSavingToDevice.Enabled = True
+                Else
+                    MenuItem2.Enabled = True
+                    MenuItem5.Enabled = False
                 End If
             Else
                 MenuItem2.Enabled = False
                 MsgBox(LangBufferHash.Item("errNotConnected"), MsgBoxStyle.Exclamation)
                 Me.Close()
             End If
-            ' Both the normal path and the Catch set downloaded to True, so writing to the device
-            ' is allowed even after a failed read.
+            ' downloaded is True only when the read did not report a failure, so writing to the
+            ' device is not allowed after a failed read.
             isDownloadingParameters = False
-            downloaded = True
+            downloaded = Not downloadFlag
             picProgress.Visible = False
         Catch ex As Exception
             isDownloadingParameters = False
-            downloaded = True
+            downloaded = False
+            MenuItem5.Enabled = False
+            MenuItem2.Enabled = True
             picProgress.Visible = False
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
