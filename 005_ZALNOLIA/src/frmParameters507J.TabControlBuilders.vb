@@ -131,7 +131,7 @@ Partial Public Class frmParameters507J
                 ReDim Preserve programUnitsOnlyPC(UBound(programUnitsOnlyPC) + 1)
             Next
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -407,7 +407,7 @@ Partial Public Class frmParameters507J
             .Width = 125
             .Items.Add(LangBufferHash("createTabControlInDef_cmb1_0"))
             .Items.Add(LangBufferHash("createTabControlInDef_cmb1_1"))
-            .Items.Add(LangBufferHash("createTabControlInDef_cmb1_1"))
+            .Items.Add(LangBufferHash("createTabControlInDef_cmb1_2"))
             .Items.Add(LangBufferHash("createTabControlInDef_cmb1_3"))
             .DropDownStyle = ComboBoxStyle.DropDownList
             ' Bits 3 and 2 select from the four items. For indef 6, "01" gives index 1.
@@ -494,7 +494,7 @@ Partial Public Class frmParameters507J
 
     Private Sub initComponents()
         For j As Integer = 0 To 5
-            TabControl1.TabPages(j).Controls.Clear()
+            clearTabPage(TabControl1.TabPages(j))
         Next
 
         Call getParameters()
