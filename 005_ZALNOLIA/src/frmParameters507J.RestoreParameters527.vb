@@ -374,11 +374,10 @@ Partial Class frmParameters507J
         'For scanning textbox Oil&Thermister tables on tabControl1
         For Each programControl In TabControl1.TabPages(3).Controls
             If programControl.GetType.ToString = "System.Windows.Forms.TextBox" Then
-                ' The text is cut to its last five characters before the range checks. "123456"
-                ' becomes "23456", and "-123456" becomes "23456", so the minus sign is lost. Five
-                ' digits always fit CInt.
+                ' Longer text is clamped to 0..65535 before the range checks. "123456" becomes
+                ' "65535", and "-123456" becomes "0", so the result always fits CInt.
                 If programControl.Text.Length > 5 Then                                  'This block control textbox maxlimit
-                    programControl.Text = programControl.Text.Substring(programControl.Text.Length - 5, 5)
+                    programControl.Text = Math.Min(Math.Max(CDbl(programControl.Text), 0.0), 65535.0).ToString
                 End If
                 ' The clamped value is written back into the box, so the operator sees the number
                 ' that was stored.
@@ -423,9 +422,10 @@ Partial Class frmParameters507J
                 ElseIf programCouner = 2 Then      'If yes than it will run periodically
                     opmode2_1 = formatDataValueReverse(CDbl(programControl.Text), programTypesOnlyPC(programCouner))
                     cevrilen1Opmode2_1 = LongToBinary(opmode2_1, True)
-                    ' Only the last binary character is kept, but OPMODE_2 below is built from
-                    ' opmode2_1 itself.
+                    ' Only the last binary character is kept, and opmode2_1 is set to it for
+                    ' OPMODE_2 below.
                     cevrilen2Opmode2_1 = cevrilen1Opmode2_1.Substring(cevrilen1Opmode2_1.Length - 1, 1)
+                    opmode2_1 = CByte(cevrilen2Opmode2_1)
                     OPMODE_2 = Convert.ToInt16(opmode2_7.ToString + opmode2_6.ToString +
                                                 opmode2_5.ToString + opmode2_4.ToString + cevrilen2Opmode2_23.ToString +
                                                 opmode2_1.ToString + opmode2_0.ToString, 2)
@@ -513,20 +513,20 @@ Partial Class frmParameters507J
                     End If
                     ' byte8m is the remainder of 16, so it is always 0..15, and the pattern ends
                     ' in that many zeros. For a remainder of 4 the pattern is "1111111111110000",
-                    ' which gives 255 here and 248 in the next line. A negative entry leaves
+                    ' which gives 255 here and 240 in the next line. A negative entry leaves
                     ' byte32 empty, and Substring then throws.
                     HOURS_Byte40 = Convert.ToInt16(byte32.Substring(0, 8), 2)
-                    HOURS_Byte41 = Convert.ToInt16(byte32.Substring(7, 8), 2)
-                    ' Each of these bytes is written only when its part is above zero. A zero part
-                    ' leaves the byte's earlier value in place. Convert.ToByte throws once byte24
+                    HOURS_Byte41 = Convert.ToInt16(byte32.Substring(8, 8), 2)
+                    ' Each of these bytes is written from its part, so a zero part clears the
+                    ' byte. Convert.ToByte throws once byte24
                     ' passes 255, which happens for entries of 2684355 or more.
-                    If byte8 > 0 Then
+                    If byte8 >= 0 Then
                         HOURS_Byte42 = Convert.ToByte(byte8)
                     End If
-                    If byte16 > 0 Then
+                    If byte16 >= 0 Then
                         HOURS_Byte43 = Convert.ToByte(byte16)
                     End If
-                    If byte24 > 0 Then
+                    If byte24 >= 0 Then
                         HOURS_Byte44 = Convert.ToByte(byte24)
                     End If
 
