@@ -287,11 +287,11 @@ Partial Public Class frmParameters507J
         ctr = 131
         For Each ctl1 As System.Windows.Forms.Control In Me.TabControl1.TabPages(3).Controls
             If (ctl1.GetType.ToString = "System.Windows.Forms.TextBox") Then
-                ' Longer text keeps only its last five characters, and the value is clamped to
+                ' The value is clamped to
                 ' 0..65535. The corrected text is written back into the box. CInt throws on text
                 ' that is not numeric.
                 If (ctl1.Text.Length > 5) Then
-                    ctl1.Text = ctl1.Text.Substring(ctl1.Text.Length - 5, 5)
+                    ctl1.Text = Math.Min(Math.Max(CDbl(ctl1.Text), 0.0), 65535.0).ToString
                 End If
                 If Convert.ToInt64(CInt(ctl1.Text)) > 65535 Then
                     ctl1.Text = "65535"
@@ -347,6 +347,7 @@ Partial Public Class frmParameters507J
                     opmode2_1 = formatDataValueReverse(ctl1.Text, programTypesOnlyPC(ctr))
                     cevrilen1Opmode2_1 = LongToBinary(opmode2_1, True)
                     cevrilen2Opmode2_1 = cevrilen1Opmode2_1.Substring(cevrilen1Opmode2_1.Length - 1, 1)
+                    opmode2_1 = CByte(cevrilen2Opmode2_1)
                     ' OPMODE_2 is rebuilt here because opmode2_1 has just changed.
                     OPMODE_2 = Convert.ToInt16(opmode2_7.ToString + opmode2_6.ToString + opmode2_5.ToString + opmode2_4.ToString + cevrilen2Opmode2_23.ToString + opmode2_1.ToString + opmode2_0.ToString, 2)
                     ctr = ctr + 1
@@ -357,24 +358,24 @@ Partial Public Class frmParameters507J
                     ctr = ctr + 1
                 ElseIf ctr = 4 Then
                     ' The entered value is multiplied by 100 and then split with divisors 1048576,
-                    ' 4096 and 16. "/" is floating division, and assigning the result to an
-                    ' Integer rounds to nearest rather than truncating. Example: "41" gives 4100,
+                    ' 4096 and 16. "\" is integer division, so each quotient is truncated.
+                    ' Example: "41" gives 4100,
                     ' so days = 1, hours = 0 and just_hours = 4.
                     minutes = Convert.ToInt64(ctl1.Text) * 100
                     If minutes >= 1048576 Then
-                        months = minutes / 1048576
+                        months = minutes \ 1048576
                         just_months = minutes Mod 1048576
-                        days = (minutes - (months * 1048576)) / 4096
+                        days = (minutes - (months * 1048576)) \ 4096
                         just_days = (minutes - (months * 1048576)) Mod 4096
-                        hours = (minutes - (months * 1048576) - (days * 4096)) / 16
+                        hours = (minutes - (months * 1048576) - (days * 4096)) \ 16
                         just_hours = (minutes - (months * 1048576) - (days * 4096)) Mod 16
                     ElseIf minutes >= 4096 And minutes < 1048576 Then
-                        days = minutes / 4096
+                        days = minutes \ 4096
                         just_days = minutes Mod 4096
-                        hours = (minutes - (days * 4096)) / 16
+                        hours = (minutes - (days * 4096)) \ 16
                         just_hours = (minutes - (days * 4096)) Mod 16
                     ElseIf minutes < 4096 Then
-                        hours = minutes / 16
+                        hours = minutes \ 16
                         just_hours = minutes Mod 16
                     End If
                     calistimBase2 = ""
@@ -401,11 +402,11 @@ Partial Public Class frmParameters507J
 
                     HOURS_Byte40 = Convert.ToInt16(calistimBase2.Substring(0, 8), 2)
                     HOURS_Byte41 = Convert.ToInt16(calistimBase2.Substring(8, 8), 2)
-                    ' A zero count leaves the earlier byte unchanged. Convert.ToByte throws when a
+                    ' A zero count clears its byte. Convert.ToByte throws when a
                     ' count exceeds 255.
-                    If hours > 0 Then : HOURS_Byte42 = Convert.ToByte(hours) : End If
-                    If days > 0 Then : HOURS_Byte43 = Convert.ToByte(days) : End If
-                    If months > 0 Then : HOURS_Byte44 = Convert.ToByte(months) : End If
+                    If hours >= 0 Then : HOURS_Byte42 = Convert.ToByte(hours) : End If
+                    If days >= 0 Then : HOURS_Byte43 = Convert.ToByte(days) : End If
+                    If months >= 0 Then : HOURS_Byte44 = Convert.ToByte(months) : End If
                     ctr = ctr + 1
                     ' All three mode bytes are rebuilt after the hour meter, so they reflect every
                     ' field read up to this point.
