@@ -14,18 +14,21 @@ Partial Public Class frmParameters507J
     Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
         Try
             parameterHoursModified = False
+            Dim prevDownloaded As Boolean = downloaded
             downloaded = False
             Dim vFile As String = ""
             ' The write-to-device item stays disabled until the new file has loaded and the
             ' connection state is known.
+            Dim prevMenu2Enabled As Boolean = MenuItem2.Enabled
             MenuItem2.Enabled = False
             dlgOpen.Filter = "PRM " & LangBufferHash("strFiles") & "(*.prm)|*.prm"
             dlgOpen.FileName = ""
             dlgOpen.ShowDialog()
             vFile = dlgOpen.FileName
-            ' An empty name means the dialog was cancelled, so nothing is reset beyond the flags
-            ' above.
+            ' An empty name means the dialog was cancelled, so the flags above are put back.
             If vFile = "" Then
+                downloaded = prevDownloaded
+                MenuItem2.Enabled = prevMenu2Enabled
                 Exit Sub
             Else
 
@@ -104,12 +107,12 @@ Partial Public Class frmParameters507J
 
         TabControl1.SelectedTab = TabControl1.TabPages.Item(0)
         ' Tab pages 0 to 5 are cleared, so the control must hold at least six pages.
-        TabControl1.TabPages.Item(0).Controls.Clear()
-        TabControl1.TabPages.Item(1).Controls.Clear()
-        TabControl1.TabPages.Item(2).Controls.Clear()
-        TabControl1.TabPages.Item(3).Controls.Clear()
-        TabControl1.TabPages.Item(4).Controls.Clear()
-        TabControl1.TabPages.Item(5).Controls.Clear()
+        clearTabPage(TabControl1.TabPages.Item(0))
+        clearTabPage(TabControl1.TabPages.Item(1))
+        clearTabPage(TabControl1.TabPages.Item(2))
+        clearTabPage(TabControl1.TabPages.Item(3))
+        clearTabPage(TabControl1.TabPages.Item(4))
+        clearTabPage(TabControl1.TabPages.Item(5))
 
 
         TabControl1.SelectedTab = TabControl1.TabPages.Item(0)
@@ -162,8 +165,8 @@ Partial Public Class frmParameters507J
     End Sub
     Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
         Try
-            ' Only 527, 537 and 547 take the 527 restore path here.
-            If chooseDevice = 527 Or chooseDevice = 537 Or chooseDevice = 547 Then
+            ' Only 527, 537, 547, 557 and 543k take the 527 restore path here.
+            If chooseDevice = "527" Or chooseDevice = "537" Or chooseDevice = "547" Or chooseDevice = "557" Or chooseDevice = "543k" Then
                 restoreParameters527()
             Else
 
@@ -185,7 +188,7 @@ Partial Public Class frmParameters507J
 
     Private Sub MenuItem14_Click(sender As Object, e As EventArgs)
         Try
-            If chooseDevice = 527 Or chooseDevice = 537 Or chooseDevice = 547 Then
+            If chooseDevice = "527" Or chooseDevice = "537" Or chooseDevice = "547" Or chooseDevice = "557" Or chooseDevice = "543k" Then
                 restoreParameters527()
             Else
 
