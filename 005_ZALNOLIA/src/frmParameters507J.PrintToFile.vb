@@ -10,14 +10,14 @@ Partial Public Class frmParameters507J
   Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
 
   Private Sub printToFile()
-    ' The file is written relative to the current directory, but Notepad is opened on
-    ' Application.StartupPath, so both must point to the same folder. Deleting first makes the
-    ' file start empty.
-    If File.Exists("parameters.txt") Then
-      System.IO.File.Delete("parameters.txt")
+    ' The file is written in the current directory, and Notepad is given its full path.
+    ' Deleting first makes the file start empty.
+    Dim reportPath As String = Path.GetFullPath("parameters.txt")
+    If File.Exists(reportPath) Then
+      System.IO.File.Delete(reportPath)
     End If
 
-    Dim fs As FileStream = System.IO.File.Create("parameters.txt")
+    Dim fs As FileStream = System.IO.File.Create(reportPath)
 
     Dim streamWr As New StreamWriter(fs)
 
@@ -198,8 +198,8 @@ Partial Public Class frmParameters507J
 
     MsgBox(LangBufferHash("strParamFileCreated"))
 
-    If File.Exists("parameters.txt") Then
-      Shell("notepad.exe " + Application.StartupPath + "\parameters.txt", AppWinStyle.NormalFocus)
+    If File.Exists(reportPath) Then
+      Shell("notepad.exe """ + reportPath + """", AppWinStyle.NormalFocus)
     End If
   End Sub
 
