@@ -13,15 +13,15 @@ Partial Public Class frmParameters509
         'the VS designer
 
         'To reload all the controls everytime
-        TabControl1.TabPages(0).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
         ' Pages 0 to 6 are indexed directly, so TabControl1 must have at least seven tab pages or
         ' this throws ArgumentOutOfRangeException.
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
-        TabControl1.TabPages(5).Controls.Clear()
-        TabControl1.TabPages(6).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
+        clearTabPage(TabControl1.TabPages(5))
+        clearTabPage(TabControl1.TabPages(6))
 
         'Get the parameters from th device
         getParameters()
@@ -424,7 +424,7 @@ Partial Public Class frmParameters509
 
         'fuel level sensor table
         createTabControlSensor2("FUEL_LEV_TBL_", LangBufferHash("strFuelLevel"), LangBufferHash("lblResValue"), "0", str_ohms, 4, 400, num, FUEL_LEV_SND_TBL(0).Resistor, "")
-        createTabControlSensor2("FUEL_LEV_TBL_", "", LangBufferHash("lblFuelLevel"), "0", "%", 4, 490, num, FUEL_LEV_SND_TBL(0).Value, "")
+        createTabControlSensor2("FUEL_LEV_TBL_2", "", LangBufferHash("lblFuelLevel"), "0", "%", 4, 490, num, FUEL_LEV_SND_TBL(0).Value, "")
         num = num + 1
 
         createTabControlSensor2("FUEL_LEV_TBL_", "", "", "0", str_ohms, 4, 400, num, FUEL_LEV_SND_TBL(1).Resistor, "")
