@@ -146,10 +146,11 @@ Partial Public Class frmParameters509
                     counter2 = counter2 + 1
                 ElseIf counter2 = 4 Then
                     opmode2_1 = Math.Round(formatDataValueReverse(contrl.Text, "1"))
-                    ' Only the last binary character goes into cevrilen2Opmode2_1; OPMODE_2 itself
-                    ' is built from opmode2_1.
+                    ' Only the last binary character goes into cevrilen2Opmode2_1, and opmode2_1
+                    ' is set to it for OPMODE_2.
                     cevrilen1Opmode2_1 = LongToBinary(opmode2_1, True)
                     cevrilen2Opmode2_1 = cevrilen1Opmode2_1.Substring(cevrilen1Opmode2_1.Length - 1, 1)
+                    opmode2_1 = CByte(cevrilen2Opmode2_1)
                     counter2 = counter2 + 1
                 ElseIf counter2 = 5 Then
                     opmode4_0 = Math.Round(formatDataValueReverse(contrl.Text, "1"))
@@ -551,7 +552,7 @@ Partial Public Class frmParameters509
             If contrl.GetType().ToString() = "System.Windows.Forms.TextBox" Then
                 contrl.Text = Math.Round(Convert.ToDouble(contrl.Text))
                 If contrl.Text.Length > 5 Then
-                    contrl.Text = contrl.Text.Substring(contrl.Text.Length - 5, 5)
+                    contrl.Text = If(contrl.Text.StartsWith("-"), "0", "65535")
                 End If
                 If Convert.ToInt64(CInt(contrl.Text)) > 65535 Then
                     contrl.Text = "65535"
@@ -653,10 +654,10 @@ Partial Public Class frmParameters509
                 If counter = 0 Then
                     Dim a As String
                     a = contrl.Text
-                    ' A dot is turned into a comma before Convert.ToDecimal, which parses with the
-                    ' current culture.
+                    ' A dot is turned into the current culture's decimal separator before
+                    ' Convert.ToDecimal, which parses with the current culture.
                     If a.Contains(".") Then
-                        a = a.Replace(".", ",")
+                        a = a.Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
                     End If
                     Dim total As Decimal
                     Dim alltotal As Int64
