@@ -21,13 +21,13 @@ Partial Public Class frmParameters509
         MenuItem2.Enabled = False
 
         ' Clears pages 0 to 6, so the tab control must have at least seven pages.
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
-        TabControl1.TabPages(5).Controls.Clear()
-        TabControl1.TabPages(6).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
+        clearTabPage(TabControl1.TabPages(5))
+        clearTabPage(TabControl1.TabPages(6))
         TabControl1.SelectedTab = TabControl1.TabPages(0)
 
         picProgress = New PictureBox
@@ -77,6 +77,7 @@ Partial Public Class frmParameters509
         Try
 
 
+            Dim prevSaving As Boolean = miSavingToDevice.Enabled, prev5 As Boolean = MenuItem5.Enabled, prevDownloaded As Boolean = downloaded
             miSavingToDevice.Enabled = False
             MenuItem5.Enabled = False
             parameterHoursModified = False
@@ -90,9 +91,12 @@ Partial Public Class frmParameters509
 
             prmFileName = dlgOpen.FileName
 
-            ' A cancelled dialog leaves FileName empty. The handler then stops with downloaded
-            ' still False, so a later write reports nothing to download.
-            If (prmFileName = "") Then Exit Sub
+            ' A cancelled dialog leaves FileName empty. The handler then puts the flags above
+            ' back and stops.
+            If (prmFileName = "") Then
+                miSavingToDevice.Enabled = prevSaving : MenuItem5.Enabled = prev5 : downloaded = prevDownloaded
+                Exit Sub
+            End If
 
             ' The file must be at least as long as the target buffer. A shorter file throws while
             ' copying, and the Catch below reports it as a read failure.
@@ -147,7 +151,7 @@ Partial Public Class frmParameters509
             MenuItem6.Enabled = True
             getParameters()
             initComponents()
-            miSavingToDevice.Enabled = True
+            miSavingToDevice.Enabled = isDeviceConnected
             downloaded = True
 
 
@@ -204,11 +208,12 @@ Partial Public Class frmParameters509
         mainForm.lngSta = 1
 
         ' This busy-waits in 100 ms steps until the serial port is free, then claims it. The flag
-        ' is cleared only at the end of this method, so a failure in between leaves it set.
+        ' is cleared in the Finally block at the end of this method.
         Do While mainForm.serialLocked = True
             Thread.Sleep(100)
         Loop
         mainForm.serialLocked = True
+        Try
 
         Dim liI As Integer
         Dim liJ As Integer
@@ -230,7 +235,9 @@ Partial Public Class frmParameters509
 
             mainForm.SendMessageLng(mainForm.lngSta)
         Next liJ
-        mainForm.serialLocked = False
+        Finally
+            mainForm.serialLocked = False
+        End Try
     End Sub
 
     Private Sub miEventLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miEventLog.Click
