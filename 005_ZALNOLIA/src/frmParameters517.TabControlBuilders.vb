@@ -16,8 +16,8 @@ Partial Public Class frmParameters517
         ' retrieve parameters from language array
         Dim tempArray(200) As String
         ' Fills the program, limit, unit, counter and relay lists from comma-separated entries in
-        ' LangBufferHash. Any exception is swallowed, so a failure leaves the later lists still
-        ' holding only their single empty slot.
+        ' LangBufferHash. Any exception is shown to the user, and a failure leaves the later lists
+        ' still holding only their single empty slot.
         Dim tempArrayDef(200) As String ' parameters limits default values (factory)
         Try
             ' Each list starts with one empty slot. The loops fill that slot and then grow the
@@ -121,7 +121,7 @@ Partial Public Class frmParameters517
                 ReDim Preserve programUnitsOnlyPC(UBound(programUnitsOnlyPC) + 1)
             Next
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -401,7 +401,7 @@ Partial Public Class frmParameters517
             .Width = 125
             .Items.Add(LangBufferHash.Item("createTabControlInDef_cmb1_0"))
             .Items.Add(LangBufferHash.Item("createTabControlInDef_cmb1_1"))
-            .Items.Add(LangBufferHash.Item("createTabControlInDef_cmb1_1"))
+            .Items.Add(LangBufferHash.Item("createTabControlInDef_cmb1_2"))
             .Items.Add(LangBufferHash.Item("createTabControlInDef_cmb1_3"))
             .DropDownStyle = ComboBoxStyle.DropDownList
             ' Bits 3 and 2 give a value from 0 to 3. With the example byte above, "11" selects
