@@ -20,7 +20,7 @@ Partial Public Class frmParameters517
             sender.Text = "0"
             responseValue = CInt(sender.Text)
         Else
-            responseValue = CInt(sender.Text)
+            Integer.TryParse(sender.Text, responseValue)
 
         End If
         Try
