@@ -287,10 +287,10 @@ Partial Public Class frmParameters517
         temp = 131
         For Each ctrl In TabControl1.TabPages(2).Controls
             If ctrl.GetType.ToString = "System.Windows.Forms.TextBox" Then
-                ' The text is cut to its last five characters and kept within 0 to 65535. It is
+                ' The text is clamped to 0 to 65535. It is
                 ' written back to the box, so the box shows what is stored. Empty or non-numeric
                 ' text makes CInt throw.
-                If ctrl.Text.Length > 5 Then ctrl.Text = ctrl.Text.Substring(ctrl.Text.Length - 5, 5)
+                If ctrl.Text.Length > 5 Then ctrl.Text = Math.Min(Math.Max(CDbl(ctrl.Text), 0.0), 65535.0).ToString
                 If Convert.ToInt64(CInt(ctrl.Text)) > 65535L Then ctrl.Text = "65535"
                 If Convert.ToInt64(CInt(ctrl.Text)) < 0 Then ctrl.Text = "0"
                 If temp >= 131 And temp <= 142 Then
@@ -329,6 +329,7 @@ Partial Public Class frmParameters517
                     opmode2_1 = formatDataValueReverse(ctrl.Text, programTypesOnlyPC(temp))
                     cevrilen1Opmode2_1 = LongToBinary(opmode2_1, True)
                     cevrilen2Opmode2_1 = cevrilen1Opmode2_1.Substring(cevrilen1Opmode2_1.Length - 1, 1)
+                    opmode2_1 = CByte(cevrilen2Opmode2_1)
                     OPMODE_2 = Convert.ToInt16(opmode2_7.ToString + opmode2_6.ToString + opmode2_5.ToString + opmode2_4.ToString + cevrilen2Opmode2_23.ToString + opmode2_1.ToString + opmode2_0.ToString, 2)
                     temp = temp + 1
                 ElseIf temp = 3 Then
@@ -351,22 +352,22 @@ Partial Public Class frmParameters517
                     Dim lowLbitx As Double
 
                     If runhours >= 2 ^ 20 Then
-                        Hbit = runhours / (2 ^ 20)
+                        Hbit = runhours \ (2 ^ 20)
                         Hbitx = runhours Mod (2 ^ 20)
-                        lowHbit = (runhours - (Hbit * (2 ^ 20))) / 2 ^ 12
+                        lowHbit = (runhours - (Hbit * (2 ^ 20))) \ 2 ^ 12
                         lowHbitx = (runhours - (Hbit * (2 ^ 20))) Mod 2 ^ 12
-                        lowLbit = (runhours - (Hbit * (2 ^ 20)) - (lowHbit * (2 ^ 12))) / (2 ^ 4)
+                        lowLbit = (runhours - (Hbit * (2 ^ 20)) - (lowHbit * (2 ^ 12))) \ (2 ^ 4)
                         lowLbitx = (runhours - (Hbit * (2 ^ 20)) - (lowHbit * (2 ^ 12))) Mod (2 ^ 4)
 
                     ElseIf runhours >= 2 ^ 12 And runhours < 2 ^ 20 Then
 
-                        lowHbit = runhours / (2 ^ 12)
+                        lowHbit = runhours \ (2 ^ 12)
                         lowHbitx = runhours Mod 2 ^ 12
-                        lowLbit = (runhours - (lowHbit * (2 ^ 12))) / (2 ^ 4)
+                        lowLbit = (runhours - (lowHbit * (2 ^ 12))) \ (2 ^ 4)
                         lowLbitx = (runhours - (lowHbit * (2 ^ 12))) Mod (2 ^ 4)
                     ElseIf runhours < 2 ^ 12 Then
 
-                        lowLbit = runhours / 2 ^ 4
+                        lowLbit = runhours \ 2 ^ 4
                         lowLbitx = runhours Mod 2 ^ 4
 
                     End If
@@ -374,7 +375,7 @@ Partial Public Class frmParameters517
                     asd = ""
                     ' The remainder clears that many low bits from a run of sixteen ones. A
                     ' remainder of 4 gives "1111111111110000", which yields Byte40 = 255 and
-                    ' Byte41 = "11111000" = 248.
+                    ' Byte41 = "11110000" = 240.
                     If lowLbitx = 0 Then asd = "1111111111111111"
                     If lowLbitx = 1 Then asd = "1111111111111110"
                     If lowLbitx = 2 Then asd = "1111111111111100"
@@ -394,12 +395,12 @@ Partial Public Class frmParameters517
                     If lowLbitx = 16 Then asd = "0000000000000000"
 
                     HOURS_Byte40 = Convert.ToInt16(asd.Substring(0, 8), 2)
-                    HOURS_Byte41 = Convert.ToInt16(asd.Substring(7, 8), 2)
-                    ' A part that works out to zero leaves its byte as it was, so earlier contents
-                    ' stay in place. Convert.ToByte throws for any part above 255.
-                    If lowLbit > 0 Then HOURS_Byte42 = Convert.ToByte(lowLbit)
-                    If lowHbit > 0 Then HOURS_Byte43 = Convert.ToByte(lowHbit)
-                    If Hbit > 0 Then HOURS_Byte44 = Convert.ToByte(Hbit)
+                    HOURS_Byte41 = Convert.ToInt16(asd.Substring(8, 8), 2)
+                    ' Every part is written, so a part that works out to zero clears its byte.
+                    ' Convert.ToByte throws for any part above 255.
+                    If lowLbit >= 0 Then HOURS_Byte42 = Convert.ToByte(lowLbit)
+                    If lowHbit >= 0 Then HOURS_Byte43 = Convert.ToByte(lowHbit)
+                    If Hbit >= 0 Then HOURS_Byte44 = Convert.ToByte(Hbit)
                     temp = temp + 1
 
                     ' All three operating mode bytes are joined again after the run hours, so
