@@ -26,9 +26,11 @@ Partial Public Class frmParameters517
 
             ' Cleared first and set again only after the tabs are rebuilt, so any exception on the
             ' way leaves it False.
+            Dim prevDownloaded As Boolean = downloaded
             downloaded = False
 
             Dim pathStr As String = ""
+            Dim prevMenu2Enabled As Boolean = MenuItem2.Enabled
             MenuItem2.Enabled = False
             dlgOpen.Filter = "PRM " & LangBufferHash("strFiles") & "(*.prm)|*.prm"
             dlgOpen.FileName = ""
@@ -36,6 +38,8 @@ Partial Public Class frmParameters517
             pathStr = dlgOpen.FileName
 
             If pathStr = "" Then
+                downloaded = prevDownloaded
+                MenuItem2.Enabled = prevMenu2Enabled
                 Return
             End If
 
@@ -108,11 +112,11 @@ Partial Public Class frmParameters517
         Me.TabControl1.SelectedTab = TabControl1.TabPages(0)
         ' All five tab pages are emptied before the read, so the progress picture and label are
         ' the only controls left while downloadParam runs.
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
         Me.TabControl1.SelectedTab = TabControl1.TabPages(0)
 
         picProgress = New PictureBox()
@@ -158,7 +162,7 @@ Partial Public Class frmParameters517
     ''' </summary>
     Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
         Try
-            If (chooseDevice = 527 Or chooseDevice = 537 Or chooseDevice = 547) Then
+            If (chooseDevice = "527" Or chooseDevice = "537" Or chooseDevice = "547" Or chooseDevice = "557" Or chooseDevice = "543k") Then
                 restoreParameters527()
             Else
                 restoreParameters307()
@@ -182,7 +186,7 @@ Partial Public Class frmParameters517
     ''' </summary>
     Private Sub MenuItem14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            If (chooseDevice = 527 Or chooseDevice = 537 Or chooseDevice = 547) Then
+            If (chooseDevice = "527" Or chooseDevice = "537" Or chooseDevice = "547" Or chooseDevice = "557" Or chooseDevice = "543k") Then
                 restoreParameters527()
             Else
                 restoreParameters307()
@@ -508,7 +512,7 @@ Partial Public Class frmParameters517
         MsgBox(LangBufferHash("strParamFileCreated"))
         If (System.IO.File.Exists("parameters.txt")) Then
 
-            Shell("notepad.exe " & Application.StartupPath() & "\parameters.txt", AppWinStyle.NormalFocus)
+            Shell("notepad.exe """ & Path.GetFullPath("parameters.txt") & """", AppWinStyle.NormalFocus)
         End If
 
     End Sub
