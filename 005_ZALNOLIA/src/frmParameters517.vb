@@ -9,11 +9,11 @@ Partial Public Class frmParameters517
 
         ' Clearing the five pages first keeps repeated calls from stacking a second set of
         ' controls on top of the old ones.
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
 
         ' Values must be loaded before any field is created, because every create call below
         ' copies the current value into its control.
