@@ -29,8 +29,8 @@ Partial Public Class frmParameters517J
         Dim i As Integer
         Dim Found() As String = New String(200) {}
         Dim Value() As String = New String(200) {}
-        ' Any exception stops the loading silently, so later arrays keep only their single empty
-        ' slot.
+        ' Any exception stops the loading and is shown to the user, and later arrays keep only
+        ' their single empty slot.
         Try
 
             ReDim programs(0)
@@ -57,12 +57,12 @@ Partial Public Class frmParameters517J
                 ReDim Preserve programTypes(UBound(programTypes) + 1)
             Next i
 
-            ' Devices "527" and "537" read their own limit, relay and unit keys; every other
-            ' device reads the 307 keys.
+            ' Devices "527" and "537" read their own relay and unit keys; every other device
+            ' reads the 307 keys. There is no 307 limits key, so all read programlimitsStr527_517j.
             If chooseDevice = "527" Or chooseDevice = "537" Then
                 Found = Split(LangBufferHash("programlimitsStr527_517j"), ",")
             Else
-                Found = Split(LangBufferHash("units_307_517j"), ",")
+                Found = Split(LangBufferHash("programlimitsStr527_517j"), ",")
             End If
 
 
@@ -131,7 +131,7 @@ Partial Public Class frmParameters517J
                 ReDim Preserve programUnitsOnlyPC(UBound(programUnitsOnlyPC) + 1)
             Next i
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -405,7 +405,7 @@ Partial Public Class frmParameters517J
             .Width = 125
             .Items.Add(LangBufferHash("createTabControlInDef_cmb1_0"))
             .Items.Add(LangBufferHash("createTabControlInDef_cmb1_1"))
-            .Items.Add(LangBufferHash("createTabControlInDef_cmb1_1"))
+            .Items.Add(LangBufferHash("createTabControlInDef_cmb1_2"))
             .Items.Add(LangBufferHash("createTabControlInDef_cmb1_3"))
             .DropDownStyle = ComboBoxStyle.DropDownList
             .SelectedIndex = Convert.ToInt16(conv(3) & conv(2), 2)
