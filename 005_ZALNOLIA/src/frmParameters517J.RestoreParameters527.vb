@@ -282,9 +282,9 @@ Partial Public Class frmParameters517J
         For Each ctrl In TabControl1.TabPages(2).Controls
             If ctrl.GetType.ToString = "System.Windows.Forms.TextBox" Then
 
-                ' Only the last 5 characters are kept, so CInt below stays within Integer range.
+                ' Longer text is clamped to 0..65535, so CInt below stays within Integer range.
                 If ctrl.Text.Length > 5 Then
-                    ctrl.Text = ctrl.Text.Substring(ctrl.Text.Length - 5, 5)
+                    ctrl.Text = Math.Min(Math.Max(CDbl(ctrl.Text), 0.0), 65535.0).ToString
                 End If
 
                 ' CInt throws on empty or non-numeric text. In-range text is clamped to 0..65535
@@ -333,6 +333,7 @@ Partial Public Class frmParameters517J
                     ' The last binary digit gives bit 1 of OPMODE_2. OPMODE_2 is then rebuilt
                     ' because tab 0 was read earlier.
                     cevrilen2Opmode2_1 = cevrilen1Opmode2_1.Substring(cevrilen1Opmode2_1.Length - 1, 1)
+                    opmode2_1 = CByte(cevrilen2Opmode2_1)
                     OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & cevrilen2Opmode2_23.ToString & opmode2_1.ToString & opmode2_0.ToString, 2)
                     counter += 1
 
@@ -352,19 +353,19 @@ Partial Public Class frmParameters517J
                     ' Convert.ToInt64 throws if the running-hours box is empty or not an integer.
                     Dim totalValue As Long = Convert.ToInt64(ctrl.Text) * 100
                     If totalValue >= 1048576 Then
-                        hours44 = CInt(totalValue / 1048576)
+                        hours44 = CInt(totalValue \ 1048576)
                         devamHOURS_Byte41 = totalValue Mod 1048576
-                        hours43 = CInt((totalValue - (hours44 * 1048576)) / 4096)
+                        hours43 = CInt((totalValue - (hours44 * 1048576)) \ 4096)
                         devamHOURS_Byte43 = ((totalValue - (hours44 * 1048576)) Mod 4096)
-                        hours42 = CInt((totalValue - (hours44 * 1048576) - (hours43 * 4096)) / 16)
+                        hours42 = CInt((totalValue - (hours44 * 1048576) - (hours43 * 4096)) \ 16)
                         hours40 = (totalValue - (hours44 * 1048576) - (hours43 * 4096)) Mod 16
                     ElseIf totalValue >= 4096 And totalValue < 1048576 Then
-                        hours43 = CInt(totalValue / 4096)
+                        hours43 = CInt(totalValue \ 4096)
                         devamHOURS_Byte43 = totalValue Mod 4096
-                        hours42 = CInt((totalValue - (hours43 * 4096)) / 16)
+                        hours42 = CInt((totalValue - (hours43 * 4096)) \ 16)
                         hours40 = (totalValue - (hours43 * 4096)) Mod 16
                     ElseIf totalValue < 4096 Then
-                        hours42 = CInt(totalValue / 16)
+                        hours42 = CInt(totalValue \ 16)
                         hours40 = totalValue Mod 16
                     End If
                     ' hours40 is stored as a run of cleared low bits in a 16-bit pattern, one
@@ -390,12 +391,12 @@ Partial Public Class frmParameters517J
                     If hours40 = 16 Then HOURS_Byte40AndByte41 = "0000000000000000"
                     HOURS_Byte40 = Convert.ToInt16(HOURS_Byte40AndByte41.Substring(0, 8), 2)
                     HOURS_Byte41 = Convert.ToInt16(HOURS_Byte40AndByte41.Substring(8, 8), 2)
-                    ' HOURS_Byte42..44 are only written when their piece is above zero, so a zero
-                    ' piece leaves the value already held. Convert.ToByte throws for a piece above
+                    ' HOURS_Byte42..44 are always written, so a zero piece clears the value already
+                    ' held. Convert.ToByte throws for a piece above
                     ' 255.
-                    If hours42 > 0 Then HOURS_Byte42 = Convert.ToByte(hours42)
-                    If hours43 > 0 Then HOURS_Byte43 = Convert.ToByte(hours43)
-                    If hours44 > 0 Then HOURS_Byte44 = Convert.ToByte(hours44)
+                    HOURS_Byte42 = Convert.ToByte(hours42)
+                    HOURS_Byte43 = Convert.ToByte(hours43)
+                    HOURS_Byte44 = Convert.ToByte(hours44)
                     counter += 1
                     ' All three mode bytes are rebuilt here because by this point the bits from
                     ' both tab 0 and tab 4 have been read.
