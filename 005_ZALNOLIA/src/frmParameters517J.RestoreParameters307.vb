@@ -308,11 +308,10 @@ Partial Public Class frmParameters517J
         cntr = 131
         For Each ctrl As Control In Me.TabControl1.TabPages(3).Controls
             If ctrl.GetType.ToString = "System.Windows.Forms.TextBox" Then
-                ' The text is cut to its last five characters and clamped to 0..65535 so it fits
-                ' 16 bits. The clamped text is written back to the box. CInt throws on non-numeric
-                ' text.
+                ' The text is clamped to 0..65535 so it fits 16 bits. The clamped text is written
+                ' back to the box. CInt throws on non-numeric text.
                 If ctrl.Text.Length > 5 Then
-                    ctrl.Text = ctrl.Text.Substring(ctrl.Text.Length - 5, 5)
+                    ctrl.Text = Math.Min(Math.Max(CDbl(ctrl.Text), 0.0), 65535.0).ToString
                 End If
                 If Convert.ToInt64(CInt(ctrl.Text)) > 65535 Then
                     ctrl.Text = "65535"
@@ -361,6 +360,7 @@ Partial Public Class frmParameters517J
                     opmode2_1 = formatDataValueReverse(CDbl(ctrl.Text), programTypesOnlyPC(cntr))
                     cevrilen1Opmode2_1 = LongToBinary(opmode2_1, True)
                     cevrilen2Opmode2_1 = cevrilen1Opmode2_1.Substring(cevrilen1Opmode2_1.Length - 1)
+                    opmode2_1 = CByte(cevrilen2Opmode2_1)
                     OPMODE_2 = CByte(Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & _
                                       opmode2_4.ToString & cevrilen2Opmode2_23.ToString & _
                                       opmode2_1.ToString & opmode2_0.ToString, 2))
@@ -380,22 +380,22 @@ Partial Public Class frmParameters517J
                     tmpLastMachHoursMillis = Convert.ToInt64(ctrl.Text) * 100
 
                     If tmpLastMachHoursMillis >= 1048576 Then
-                        ' "/" is floating-point division here. Assigning the result to an Integer
-                        ' rounds to the nearest value rather than truncating.
-                        tmpLastCompMachHoursYear = tmpLastMachHoursMillis / 1048576
+                        ' "\" is integer division here, so each field is truncated rather than
+                        ' rounded.
+                        tmpLastCompMachHoursYear = tmpLastMachHoursMillis \ 1048576
                         tmpLastCompMachHours = tmpLastMachHoursMillis Mod 1048576
-                        tmpLastCompMachHoursMonth = (tmpLastMachHoursMillis - tmpLastCompMachHoursYear * 1048576) / 4096
+                        tmpLastCompMachHoursMonth = (tmpLastMachHoursMillis - tmpLastCompMachHoursYear * 1048576) \ 4096
                         tmpLastCompMachHours0paired = (tmpLastMachHoursMillis - tmpLastCompMachHoursYear * 1048576) Mod 4096
-                        tmpLastCompMachHoursDay = (tmpLastMachHoursMillis - tmpLastCompMachHoursYear * 1048576 - tmpLastCompMachHoursMonth * 4096) / 16
+                        tmpLastCompMachHoursDay = (tmpLastMachHoursMillis - tmpLastCompMachHoursYear * 1048576 - tmpLastCompMachHoursMonth * 4096) \ 16
                         tmpLastCompMachHoursHour = (tmpLastMachHoursMillis - tmpLastCompMachHoursYear * 1048576 - tmpLastCompMachHoursMonth * 4096) Mod 16
 
                     ElseIf tmpLastMachHoursMillis >= 4096 And tmpLastMachHoursMillis < 1048576 Then
-                        tmpLastCompMachHoursMonth = tmpLastMachHoursMillis / 4096
+                        tmpLastCompMachHoursMonth = tmpLastMachHoursMillis \ 4096
                         tmpLastCompMachHours0paired = tmpLastMachHoursMillis Mod 4096
-                        tmpLastCompMachHoursDay = (tmpLastMachHoursMillis - tmpLastCompMachHoursMonth * 4096) / 16
+                        tmpLastCompMachHoursDay = (tmpLastMachHoursMillis - tmpLastCompMachHoursMonth * 4096) \ 16
                         tmpLastCompMachHoursHour = (tmpLastMachHoursMillis - tmpLastCompMachHoursMonth * 4096) Mod 16
                     ElseIf tmpLastMachHoursMillis < 4096 Then
-                        tmpLastCompMachHoursDay = tmpLastMachHoursMillis / 16
+                        tmpLastCompMachHoursDay = tmpLastMachHoursMillis \ 16
                         tmpLastCompMachHoursHour = tmpLastMachHoursMillis Mod 16
                     End If
                     Tmpx7E = ""
@@ -474,16 +474,16 @@ Partial Public Class frmParameters517J
                     HOURS_Byte41 = Convert.ToInt16(Tmpx7E.Substring(8, 8), 2)
 
 
-                    ' The day, month and year bytes are written only when the field is nonzero. A
-                    ' zero field leaves the previous byte value in place. Convert.ToByte throws
+                    ' The day, month and year bytes are always written, so a zero field gives a
+                    ' zero byte. Convert.ToByte throws
                     ' for values above 255.
-                    If tmpLastCompMachHoursDay > 0 Then
+                    If tmpLastCompMachHoursDay >= 0 Then
                         HOURS_Byte42 = Convert.ToByte(tmpLastCompMachHoursDay)
                     End If
-                    If tmpLastCompMachHoursMonth > 0 Then
+                    If tmpLastCompMachHoursMonth >= 0 Then
                         HOURS_Byte43 = Convert.ToByte(tmpLastCompMachHoursMonth)
                     End If
-                    If tmpLastCompMachHoursYear > 0 Then
+                    If tmpLastCompMachHoursYear >= 0 Then
                         HOURS_Byte44 = Convert.ToByte(tmpLastCompMachHoursYear)
                     End If
                     cntr += 1
