@@ -23,9 +23,11 @@ Partial Public Class frmParameters517J
 			 ' downloaded stays False until the image is loaded and the tabs are built. If any
 			 ' step fails, it never becomes True.
 			 parameterHoursModified = False
+            Dim prevDownloaded As Boolean = downloaded
             downloaded = False
             tab = ""
 
+            Dim prevMenu2Enabled As Boolean = MenuItem2.Enabled
             MenuItem2.Enabled = False
             dlgOpen.Filter = "PRM " & LangugaeManagment.LangBufferHash("strFiles") & "(*.prm)|*.prm"
             dlgOpen.FileName = ""
@@ -33,8 +35,11 @@ Partial Public Class frmParameters517J
             dlgOpen.ShowDialog()
             tab = dlgOpen.FileName
 
-            ' The dialog leaves FileName empty when cancelled, so nothing is read.
+            ' The dialog leaves FileName empty when cancelled, so nothing is read and the
+            ' flags above are put back.
             If tab = "" Then
+                downloaded = prevDownloaded
+                MenuItem2.Enabled = prevMenu2Enabled
                 Exit Sub
             End If
             byteArray = My.Computer.FileSystem.ReadAllBytes(tab)
@@ -96,11 +101,11 @@ Partial Public Class frmParameters517J
 		' Removes the old controls from all five tabs before the device is read, so initComponents
 		' builds onto empty pages. TabPages(4) must exist.
 		TabControl1.SelectedTab = TabControl1.TabPages(0)
-		TabControl1.TabPages(0).Controls.Clear()
-		TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-		TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
+		clearTabPage(TabControl1.TabPages(0))
+		clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+		clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
 
 		TabControl1.SelectedTab = TabControl1.TabPages(0)
 		' The progress picture and percentage label sit on the first tab, which is selected so
@@ -144,7 +149,7 @@ Partial Public Class frmParameters517J
 
 	Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
 		Try
-			If chooseDevice = 527 Or chooseDevice = 537 Or chooseDevice = 547 Then
+			If chooseDevice = "527" Or chooseDevice = "537" Or chooseDevice = "547" Or chooseDevice = "557" Or chooseDevice = "543k" Then
 				Call restoreParameters527()
 			Else
 				Call restoreParameters307()
@@ -164,7 +169,7 @@ Partial Public Class frmParameters517J
 
 	Private Sub MenuItem14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 		Try
-			If chooseDevice = 527 Or chooseDevice = 537 Or chooseDevice = 547 Then
+			If chooseDevice = "527" Or chooseDevice = "537" Or chooseDevice = "547" Or chooseDevice = "557" Or chooseDevice = "543k" Then
 				Call restoreParameters527()
 			Else
 				Call restoreParameters307()
@@ -341,7 +346,7 @@ Partial Public Class frmParameters517J
         Dim PrintDialog1 As New PrintDialog
         PrintDialog1.PrinterSettings = New System.Drawing.Printing.PrinterSettings
 
-        If PrintDialog1.ShowDialog(Me) Then
+        If PrintDialog1.ShowDialog(Me) = DialogResult.OK Then
             RawPrinterHelper.SendStringToPrinter(PrintDialog1.PrinterSettings.PrinterName, toPrint)
         End If
     End Sub
@@ -466,7 +471,7 @@ Partial Public Class frmParameters517J
         MsgBox(LangugaeManagment.LangBufferHash("strParamFileCreated"))
         If System.IO.File.Exists("parameters.txt") = True Then
             ' Notepad is started without waiting, so this form stays responsive.
-            Shell("notepad.exe " & Application.StartupPath & "\parameters.txt", AppWinStyle.NormalFocus, False)
+            Shell("notepad.exe """ & System.IO.Path.GetFullPath("parameters.txt") & """", AppWinStyle.NormalFocus, False)
         End If
     End Sub
 
