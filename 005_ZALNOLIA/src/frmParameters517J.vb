@@ -9,10 +9,10 @@ Partial Public Class frmParameters517J
         ' exception in between leaves it disabled.
         MenuItem10.Enabled = False
 
-        ' Pages 0 to 4 are emptied so a repeated call does not stack a second set of controls on
+        ' Pages 0 to 5 are emptied so a repeated call does not stack a second set of controls on
         ' them.
-        For j As Integer = 0 To 4
-            TabControl1.TabPages(j).Controls.Clear()
+        For j As Integer = 0 To 5
+            clearTabPage(TabControl1.TabPages(j))
         Next
 
         ' Runs before any control below is built from the parameter fields.
