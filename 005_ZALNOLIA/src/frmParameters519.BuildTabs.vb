@@ -19,13 +19,13 @@ Partial Public Class frmParameters519
 
         ' Pages 0 to 6 are addressed by index throughout, so the tab control must have at least
         ' seven pages. A missing page makes the indexer throw before anything is built.
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
-        TabControl1.TabPages(5).Controls.Clear()
-        TabControl1.TabPages(6).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
+        clearTabPage(TabControl1.TabPages(5))
+        clearTabPage(TabControl1.TabPages(6))
 
         ' Every row below reads its value from the fields filled here. So this must run after the
         ' clearing and before the first create call, or the rows show values from before the read.
@@ -583,7 +583,7 @@ Partial Public Class frmParameters519
 
         'FUEL_LEV_SND_TBL,FUEL_LEV_SND_TBL_2
         Me.createTabControlSensor2("FUEL_LEV_TBL_", LangBufferHash("strFuelLevel"), LangBufferHash("lblResValue"), "0", lblTemp, 4, 400, j, CStr(FUEL_LEV_SND_TBL(0).Resistor))
-        Me.createTabControlSensor2("FUEL_LEV_TBL_", "", LangBufferHash("lblFuelLevel"), "0", "%", 4, 490, j, CStr(FUEL_LEV_SND_TBL(0).Value))
+        Me.createTabControlSensor2("FUEL_LEV_TBL_2", "", LangBufferHash("lblFuelLevel"), "0", "%", 4, 490, j, CStr(FUEL_LEV_SND_TBL(0).Value))
         j = j + 1
         Me.createTabControlSensor2("FUEL_LEV_TBL_", "", "", "0", lblTemp, 4, 400, j, CStr(FUEL_LEV_SND_TBL(1).Resistor))
         Me.createTabControlSensor2("FUEL_LEV_TBL_2", "", "", "0", "%", 4, 490, j, CStr(FUEL_LEV_SND_TBL(1).Value))
