@@ -126,7 +126,7 @@ Partial Public Class frmParameters519
             .Width = 115
             .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb1_0"))
             .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb1_1"))
-            .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb1_1"))
+            .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb1_2"))
             .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb1_3"))
 
             .DropDownStyle = ComboBoxStyle.DropDownList
@@ -488,7 +488,7 @@ Partial Public Class frmParameters519
         ElseIf InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
             limitsByName.Item(key) = programLimits(index) & "_" & dataType
         ElseIf controlName = "pass" Then
-            limitsByName.Item(key) = 255 & "_" & dataType
+            limitsByName.Item(key) = "0x" & Hex(255) & "_" & dataType
         ElseIf controlName = "INDEF" Then
         ElseIf controlName = "RELDEF" Then
         End If
@@ -502,7 +502,7 @@ Partial Public Class frmParameters519
         ElseIf InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
             limitsByNameOnlyPC.Item(key) = programLimitsOnlyPC(index) & "_" & dataType
         ElseIf controlName = "pass" Then
-            limitsByNameOnlyPC.Item(key) = 255 & "_" & dataType
+            limitsByNameOnlyPC.Item(key) = "0x" & Hex(255) & "_" & dataType
         ElseIf controlName = "INDEF" Then
         ElseIf controlName = "RELDEF" Then
         End If
