@@ -525,11 +525,14 @@ Partial Public Class frmParameters519
         For Each ctl In Me.TabControl1.TabPages(4).Controls
             If ctl.GetType.ToString = "System.Windows.Forms.TextBox" Then
                 ctl.Text = CStr(Math.Round(Convert.ToDouble(ctl.Text)))
-                ' Keeps the last five characters, so an entry such as 123456 becomes 23456 before
-                ' the range checks. The 65535 ceiling below only acts on five-digit values from
-                ' 65536 to 99999.
+                ' Entries longer than five characters are set to the nearest limit, 0 when negative
+                ' and 65535 otherwise, before the range checks below.
                 If ctl.Text.Length > 5 Then
-                    ctl.Text = ctl.Text.Substring(ctl.Text.Length - 5, 5)
+                    If ctl.Text.StartsWith("-") Then
+                        ctl.Text = "0"
+                    Else
+                        ctl.Text = "65535"
+                    End If
                 End If
                 If Convert.ToInt64(CInt(ctl.Text)) > 65535 Then
                     ctl.Text = "65535"
@@ -628,16 +631,15 @@ Partial Public Class frmParameters519
             If ctl.GetType.ToString = "System.Windows.Forms.TextBox" Then
                 If index = 0 Then
                     Dim virguledenYaz1 As String = ctl.Text
-                    ' Convert.ToDecimal follows the current culture. Turning "." into "," only
-                    ' gives a fractional value where the comma is the decimal separator; elsewhere
-                    ' the comma is read as a group separator and "12.5" becomes 125.
-                    If virguledenYaz1.Contains(".") = True Then
-                        virguledenYaz1 = virguledenYaz1.Replace(".", ",")
+                    ' Any "," is turned into "." and the text is read with the invariant culture,
+                    ' so either mark gives a fractional value whatever the machine's culture.
+                    If virguledenYaz1.Contains(",") = True Then
+                        virguledenYaz1 = virguledenYaz1.Replace(",", ".")
                     End If
                     Dim convertedVal As Decimal
                     Dim convertedVal2 As Long
                     Try
-                        convertedVal = Convert.ToDecimal(virguledenYaz1)
+                        convertedVal = Convert.ToDecimal(virguledenYaz1, System.Globalization.CultureInfo.InvariantCulture)
                         If convertedVal < 0.0 Then
                             convertedVal = 0.0
                         ElseIf convertedVal > 999999.9 Then
@@ -737,32 +739,28 @@ Partial Public Class frmParameters519
                     End If
                     index = index + 1
 
-                    ' These overwrite what tabs 0 and 2 stored in opmode1_0, opmode1_4 and
-                    ' opmode1_5. Those positions of OPMODE_1 are therefore always 0 when it is
-                    ' assembled below.
-                    opmode1_0 = "0"
+                    ' These set opmode1_3 and opmode1_6, which no text box fills. Those positions
+                    ' of OPMODE_1 are therefore always 0 when it is assembled below.
                     opmode1_3 = "0"
-                    opmode1_4 = "0"
-                    opmode1_5 = "0"
                     opmode1_6 = "0"
 
                     Try
 
                         ' Each Convert.ToInt16 call parses its string as base 2, so every piece
                         ' must print as "0" or "1". A field holding 2 or more throws a
-                        ' FormatException. The empty Catch swallows it, and this register and
-                        ' every one after it in the block keep their previous values.
+                        ' FormatException. The Catch passes it on, so the method ends before the
+                        ' program message is rebuilt.
                         FUEL_TIM_OR_OPMODE_5 = Convert.ToInt16(opmode5_7.ToString & opmode5_6.ToString & opmode5_5.ToString & opmode5_4.ToString & opmode5_3.ToString & opmode5_2.ToString & opmode5_1.ToString & opmode5_0.ToString, 2)
                         OPMODE_1 = Convert.ToInt16(opmode1_7.ToString & opmode1_6.ToString & opmode1_5.ToString & opmode1_4.ToString & opmode1_3.ToString & opmode1_2.ToString & opmode1_1.ToString & opmode1_0.ToString, 2)
                         ' Positions 3 and 2 of OPMODE_2, and positions 1 and 0 of OPMODE_3, are
                         ' always written as 0.
-                        OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & "00" & opmode2_1.ToString & opmode2_0.ToString, 2)
+                        OPMODE_2 = Convert.ToInt16(opmode2_7.ToString & opmode2_6.ToString & opmode2_5.ToString & opmode2_4.ToString & "00" & cevrilen2Opmode2_1.ToString & opmode2_0.ToString, 2)
                         OPMODE_3 = Convert.ToInt16(opmode3_7.ToString & opmode3_6.ToString & opmode3_5.ToString & opmode3_4.ToString & opmode3_3.ToString & opmode3_2.ToString & "00", 2)
                         OPMODE_4 = Convert.ToInt16(cevrilen2Opmode4_67 & opmode4_5.ToString & opmode4_4.ToString & opmode4_3.ToString & opmode4_2.ToString & opmode4_1.ToString & opmode4_0.ToString, 2)
 
 
                     Catch ex As Exception
-
+                        Throw
                     End Try
 
                 ElseIf index = 1 Then
