@@ -39,14 +39,14 @@ Partial Public Class frmParameters519
         MenuItem2.Enabled = False
         ' Indexes 0 to 6 are cleared, so the control needs at least seven tab pages or this
         ' throws.
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
-        TabControl1.TabPages(5).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
+        clearTabPage(TabControl1.TabPages(5))
         TabControl1.SelectedTab = TabControl1.TabPages(0)
-        TabControl1.TabPages(6).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(6))
 
         ' A new picture box is added after clearing, so it is the only control on the first tab
         ' while the download runs.
@@ -102,7 +102,7 @@ Partial Public Class frmParameters519
         showInputRelayParam = false
         showWeeklySchedule = false
         mainForm.downloadSta = 0
-        downloaded = True
+        downloaded = False
         mainForm.message_sent = False
         mainForm.ProgressBar1.Value = 0
         mainForm.cntSerialportwarn = 0
