@@ -21,13 +21,13 @@ Partial Public Class frmParameters543
 
         ' Tab pages 0 to 6 must all exist. Without these clears, a second call would add a second
         ' set of controls on top of the first.
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
-        TabControl1.TabPages(5).Controls.Clear()
-        TabControl1.TabPages(6).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
+        clearTabPage(TabControl1.TabPages(5))
+        clearTabPage(TabControl1.TabPages(6))
 
         ' The parameter fields are read below when each editor is created, so they must be loaded
         ' before the first create call. Otherwise every editor would show whatever the fields held
@@ -168,7 +168,7 @@ Partial Public Class frmParameters543
         Call createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_CrankStopwithOilPr"), "", "1", 2, 459, TabIndex, CStr(getNthBit(FUEL_TIM_OR_OPMODE_5, 1)), 0, 0) : TabIndex += 1
         Call createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_CrankStopwithCharge"), "", "1", 2, 459, TabIndex, CStr(getNthBit(FUEL_TIM_OR_OPMODE_5, 0)), 0, 0) : TabIndex += 1
         Call createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_Low_Rpm_Shutdown"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_rpm"), "1", 2, 459, TabIndex, CStr(Low_Rpm_Shutdown), 0, 0) : TabIndex += 1
-        Call createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_Low_Rpm_Shutdown"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_rpm"), "1", 2, 459, TabIndex, CStr(Low_Rpm_Warning), 0, 0) : TabIndex += 1
+        Call createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_Low_Rpm_Warning"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_rpm"), "1", 2, 459, TabIndex, CStr(Low_Rpm_Warning), 0, 0) : TabIndex += 1
         Call createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_High_Rpm_Warning"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_rpm"), "1", 2, 459, TabIndex, CStr(High_Rpm_Warning), 0, 0) : TabIndex += 1
         Call createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_High_Rpm_Shutdown"), LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_rpm"), "1", 2, 459, TabIndex, CStr(High_Rpm_Shutdown), 0, 0) : TabIndex += 1
         Call createTabControl("pgm2", LangugaeManagment.LangBufferHash("Prm_Fan_Temp_On"), "°C", "1", 2, 459, TabIndex, CStr(Fan_Temp_On), 0, 0) : TabIndex += 1
