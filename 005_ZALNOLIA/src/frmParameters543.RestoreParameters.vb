@@ -122,10 +122,9 @@ Partial Public Class frmParameters543
                 ' last box on the page.
                 Sender_Fail0 = Convert.ToInt16(temp + tempFuelLevSndFault + tempSndFault_ + index0_5_, 2)
 
-                ' On devices other than "543", the counter stops at 28 once it gets there. Every
-                ' later text box on this page then matches no branch, so opmode5_4, opmode5_5 and
-                ' opmode5_6 keep their earlier values.
-                If count < 28 Or count > 30 Or OSChooseDevice = "543" Then count = count + 1
+                ' The counter moves on after every text box on every device. On devices other
+                ' than "543", boxes 28 to 30 are counted but not read.
+                count = count + 1
             End If
         Next
 
@@ -280,10 +279,10 @@ Partial Public Class frmParameters543
                 ' text throws.
                 ctrl.Text = Math.Round(Convert.ToDouble(ctrl.Text))
 
-                ' Only the last five characters are kept, so "123456" becomes "23456". The next
-                ' two lines clamp the result to 0 to 65535.
+                ' Text longer than five characters is clamped, so "123456" becomes "65535" and
+                ' "-12345" becomes "0". The next two lines clamp the result to 0 to 65535.
                 If (ctrl.Text.Length > 5) Then
-                    ctrl.Text = ctrl.Text.Substring(ctrl.Text.Length - 5, 5)
+                    ctrl.Text = If(ctrl.Text.StartsWith("-"), "0", "65535")
                 End If
                 If (Convert.ToInt64(ctrl.Text) > 65535) Then ctrl.Text = "65535"
                 If (Convert.ToInt64(ctrl.Text) < 0) Then ctrl.Text = "0"
@@ -378,7 +377,7 @@ Partial Public Class frmParameters543
                     Dim tempString As String = ""
                     ' For example, 1234 gives 123400, which splits into 0, 30, 32 and 8.
                     ' tempNumber5 = 8 selects a string with eight trailing zeros, so Byte40 is 255
-                    ' and Byte41, read from characters 7 to 14, is 128.
+                    ' and Byte41, read from characters 8 to 15, is 0.
                     If (tempNumber5 = 0) Then tempString = "1111111111111111"
                     If (tempNumber5 = 1) Then tempString = "1111111111111110"
                     If (tempNumber5 = 2) Then tempString = "1111111111111100"
@@ -398,13 +397,13 @@ Partial Public Class frmParameters543
                     If (tempNumber5 = 16) Then tempString = "0000000000000000"
 
                     HOURS_Byte40 = Convert.ToInt16(tempString.Substring(0, 8), 2)
-                    HOURS_Byte41 = Convert.ToInt16((tempString.Substring(7, 8)), 2)
-                    ' Each byte is written only when its part is nonzero, so a zero part leaves
-                    ' the byte's earlier value in place. Convert.ToByte throws if a part exceeds
+                    HOURS_Byte41 = Convert.ToInt16((tempString.Substring(8, 8)), 2)
+                    ' Each byte is always written from its part, so a zero part clears the
+                    ' byte. Convert.ToByte throws if a part exceeds
                     ' 255.
-                    If (tempNumber4 > 0) Then HOURS_Byte42 = Convert.ToByte(tempNumber4)
-                    If (tempNumber2 > 0) Then HOURS_Byte43 = Convert.ToByte(tempNumber2)
-                    If (tempNumber__ > 0) Then HOURS_Byte44 = Convert.ToByte(tempNumber__)
+                    HOURS_Byte42 = Convert.ToByte(tempNumber4)
+                    HOURS_Byte43 = Convert.ToByte(tempNumber2)
+                    HOURS_Byte44 = Convert.ToByte(tempNumber__)
 
                     ' The OPMODE bytes are packed here, after tabs 0 to 5 have been read, because
                     ' they use values set on those tabs. Each opmode part must convert to a single
@@ -415,7 +414,7 @@ Partial Public Class frmParameters543
                     'next byte
                     OPMODE_1 = Convert.ToInt16(opmode1_7.ToString() + opmode1_6.ToString() + opmode1_5.ToString() + opmode1_4.ToString() + opmode1_3.ToString() + opmode1_2.ToString() + opmode1_1.ToString() + opmode1_0.ToString(), 2)
                     'next byte
-                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString() + opmode2_6.ToString() + opmode2_5.ToString() + opmode2_4.ToString() + "00" + opmode2_1.ToString() + opmode2_0.ToString(), 2)
+                    OPMODE_2 = Convert.ToInt16(opmode2_7.ToString() + opmode2_6.ToString() + opmode2_5.ToString() + opmode2_4.ToString() + "00" + cevrilen2Opmode2_1.ToString() + opmode2_0.ToString(), 2)
                     'next byte
                     OPMODE_3 = Convert.ToInt16(opmode3_7.ToString() + opmode3_6.ToString() + opmode3_5.ToString() + opmode3_4.ToString() + opmode3_3.ToString() + opmode3_2.ToString() + cevrilen2Opmode3_01.ToString(), 2)
                     'next byte
