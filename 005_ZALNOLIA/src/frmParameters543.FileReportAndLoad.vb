@@ -180,7 +180,7 @@ Partial Public Class frmParameters543
         fs.Close()
         MsgBox(LangBufferHash.Item("strParamFileCreated"))
         If System.IO.File.Exists("parameters.txt") Then
-            Shell("notepad.exe " & Application.StartupPath & "\parameters.txt", AppWinStyle.NormalFocus)
+            Shell("notepad.exe """ & System.IO.Path.GetFullPath("parameters.txt") & """", AppWinStyle.NormalFocus)
         End If
 
     End Sub
@@ -258,7 +258,7 @@ Partial Public Class frmParameters543
         ' Clears the main form's download state and zeroes its progress bar and serial-port
         ' warning count.
         mainForm.downloadSta = 0
-        downloaded = True
+        downloaded = False
         downloadFlag = False
         mainForm.message_sent = False
 
@@ -282,7 +282,7 @@ Partial Public Class frmParameters543
         showWeeklySchedule = False
 
         mainForm.downloadSta = 0
-        downloaded = True
+        downloaded = False
         downloadFlag = False
         mainForm.message_sent = False
 
