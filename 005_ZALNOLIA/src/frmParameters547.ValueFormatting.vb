@@ -82,7 +82,7 @@ Partial Public Class frmParameters547
                 theTxtBx.Text = FormatNumber(theTxtBx.Text.Replace(".", ""), 0)
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
