@@ -485,9 +485,9 @@ Partial Public Class frmParameters547
                 ' rounds halves to even, so 2.5 becomes 2. Empty or non-numeric text throws.
                 mycontrol.Text = Math.Round(Convert.ToDouble(mycontrol.Text))
                 Dim uzunlukuz As Integer = mycontrol.Text.Length
-                ' Text longer than five characters keeps only its last five, and this happens
-                ' before the range clamp. So 123456 becomes 23456, and -12345 becomes 12345.
-                If uzunlukuz > 5 Then mycontrol.Text = mycontrol.Text.Substring(uzunlukuz - 5, 5)
+                ' Text longer than five characters is set to the nearest range limit before the
+                ' range clamp. So 123456 becomes 65535, and -12345 becomes 0.
+                If uzunlukuz > 5 Then mycontrol.Text = If(mycontrol.Text.StartsWith("-"), "0", "65535")
                 If Convert.ToInt64(CInt(mycontrol.Text)) > 65535 Then mycontrol.Text = "65535"
                 If Convert.ToInt64(CInt(mycontrol.Text)) < 0 Then mycontrol.Text = "0"
                 If count_060 >= 131 And count_060 <= 142 Then
@@ -606,16 +606,16 @@ Partial Public Class frmParameters547
                     If lo1 = 14 Then word1 = "1100000000000000"
                     If lo1 = 15 Then word1 = "1000000000000000"
                     If lo1 = 16 Then word1 = "0000000000000000"
-                    ' Byte40 takes characters 0-7 of word1 and Byte41 takes characters 7-14. For
-                    ' lo1 = 8 these give 255 and 128.
+                    ' Byte40 takes characters 0-7 of word1 and Byte41 takes characters 8-15. For
+                    ' lo1 = 8 these give 255 and 0.
                     HOURS_Byte40 = CInt(Convert.ToInt16(word1.Substring(0, 8), 2))
-                    HOURS_Byte41 = CInt(Convert.ToInt16(word1.Substring(7, 8), 2))
+                    HOURS_Byte41 = CInt(Convert.ToInt16(word1.Substring(8, 8), 2))
                     ' hi1 and hi are always 0 to 255. hi2 passes 255 once hours × 100 reaches
-                    ' &H10000000, and Convert.ToByte then throws. A part that is zero leaves its
-                    ' HOURS_Byte field as it was before.
-                    If hi1 > 0 Then HOURS_Byte42 = Convert.ToByte(hi1)
-                    If hi > 0 Then HOURS_Byte43 = Convert.ToByte(hi)
-                    If hi2 > 0 Then HOURS_Byte44 = Convert.ToByte(hi2)
+                    ' &H10000000, and Convert.ToByte then throws. A part that is zero writes zero
+                    ' to its HOURS_Byte field.
+                    HOURS_Byte42 = Convert.ToByte(hi1)
+                    HOURS_Byte43 = Convert.ToByte(hi)
+                    HOURS_Byte44 = Convert.ToByte(hi2)
                     count_060 = count_060 + 1
                     ' The mode bytes are packed only here, after tabs 0 to 5 have filled the bit
                     ' fields, and only if the hours tab has at least one text box. Every field
@@ -624,7 +624,7 @@ Partial Public Class frmParameters547
                     ' as they already stand.
                     OPMODE_1 = CInt(Convert.ToInt16(CStr(opmode1_7) & CStr(opmode1_6) & CStr(opmode1_5) & CStr(opmode1_4) & CStr(opmode1_3) & CStr(opmode1_2) & CStr(opmode1_1) & CStr(opmode1_0), 2))
                     ' Bits 3 and 2 of OPMODE_2 are always written as zero.
-                    OPMODE_2 = CInt(Convert.ToInt16(CStr(opmode2_7) & CStr(opmode2_6) & CStr(opmode2_5) & CStr(opmode2_4) & "00" & CStr(opmode2_1) & CStr(opmode2_0), 2))
+                    OPMODE_2 = CInt(Convert.ToInt16(CStr(opmode2_7) & CStr(opmode2_6) & CStr(opmode2_5) & CStr(opmode2_4) & "00" & CStr(cevrilen2Opmode2_1) & CStr(opmode2_0), 2))
                     ' Bits 1-0 of OPMODE_3 come from the 2-character field taken on tab 0, slot
                     ' 12.
                     OPMODE_3 = CInt(Convert.ToInt16(CStr(opmode3_7) & CStr(opmode3_6) & CStr(opmode3_5) & CStr(opmode3_4) & CStr(opmode3_3) & CStr(opmode3_2) & CStr(cevrilen2Opmode3_01), 2))
