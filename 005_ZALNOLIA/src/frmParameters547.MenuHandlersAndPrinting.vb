@@ -123,13 +123,13 @@ Partial Public Class frmParameters547
         MenuItem2.Enabled = False
         ' The seven tab pages, indexes 0–6, must exist, or Item throws. They are emptied so that
         ' the progress controls are the only content while the download runs.
-        TabControl1.TabPages.Item(0).Controls.Clear()
-        TabControl1.TabPages.Item(1).Controls.Clear()
-        TabControl1.TabPages.Item(2).Controls.Clear()
-        TabControl1.TabPages.Item(3).Controls.Clear()
-        TabControl1.TabPages.Item(4).Controls.Clear()
-        TabControl1.TabPages.Item(5).Controls.Clear()
-        TabControl1.TabPages.Item(6).Controls.Clear()
+        clearTabPage(TabControl1.TabPages.Item(0))
+        clearTabPage(TabControl1.TabPages.Item(1))
+        clearTabPage(TabControl1.TabPages.Item(2))
+        clearTabPage(TabControl1.TabPages.Item(3))
+        clearTabPage(TabControl1.TabPages.Item(4))
+        clearTabPage(TabControl1.TabPages.Item(5))
+        clearTabPage(TabControl1.TabPages.Item(6))
         TabControl1.SelectedTab = TabControl1.TabPages.Item(0)
 
         ' The progress picture and label are added after the clear so that they stay visible
@@ -177,7 +177,7 @@ Partial Public Class frmParameters547
             Me.Close()
         End If
 
-        downloaded = True
+        downloaded = (isDeviceConnected = True AndAlso downloadFlag = False AndAlso DownloadFail = False)
 
         Me.picProgress.Visible = False
 
