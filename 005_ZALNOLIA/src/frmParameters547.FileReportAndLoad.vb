@@ -20,9 +20,8 @@ Partial Public Class frmParameters547
         If File.Exists("parameters.txt") Then
             File.Delete("parameters.txt")
         End If
-        ' The file is written to the current directory, but Notepad opens it under
-        ' Application.StartupPath. Both refer to the same file only when the working directory is
-        ' the startup folder.
+        ' The file is written to the current directory, and Notepad opens it there by its full
+        ' path.
         Dim fs As FileStream = File.Create("parameters.txt")
         Dim DateInfo As StreamWriter = New StreamWriter(fs)
 
@@ -209,7 +208,7 @@ Partial Public Class frmParameters547
         MsgBox(LangBufferHash("strParamFileCreated"))
 
         If File.Exists("parameters.txt") Then
-            Shell("notepad.exe " & Application.StartupPath & "\parameters.txt", AppWinStyle.NormalFocus)
+            Shell("notepad.exe """ & Path.GetFullPath("parameters.txt") & """", AppWinStyle.NormalFocus)
         End If
 
 
@@ -271,7 +270,7 @@ Partial Public Class frmParameters547
 
         ' This resets the main form's download state and progress bar when this window closes.
         mainForm.downloadSta = 0
-        downloaded = True
+        downloaded = False
         mainForm.message_sent = False
         mainForm.ProgressBar1.Value = 0
         mainForm.cntSerialportwarn = 0
