@@ -18,15 +18,15 @@ Partial Public Class frmParameters547
         Dim G As GroupBox
 
         ' Clearing first stops repeated calls from stacking a second set of controls on each page.
-        ' Controls.Clear removes the controls from the page without disposing them. TabControl1
+        ' The controls removed from each page are disposed as well. TabControl1
         ' needs at least seven pages, or Item(6) throws.
-        TabControl1.TabPages.Item(0).Controls.Clear()
-        TabControl1.TabPages.Item(1).Controls.Clear()
-        TabControl1.TabPages.Item(2).Controls.Clear()
-        TabControl1.TabPages.Item(3).Controls.Clear()
-        TabControl1.TabPages.Item(4).Controls.Clear()
-        TabControl1.TabPages.Item(5).Controls.Clear()
-        TabControl1.TabPages.Item(6).Controls.Clear()
+        clearTabPage(TabControl1.TabPages.Item(0))
+        clearTabPage(TabControl1.TabPages.Item(1))
+        clearTabPage(TabControl1.TabPages.Item(2))
+        clearTabPage(TabControl1.TabPages.Item(3))
+        clearTabPage(TabControl1.TabPages.Item(4))
+        clearTabPage(TabControl1.TabPages.Item(5))
+        clearTabPage(TabControl1.TabPages.Item(6))
 
 
         ' This must run after the clear and before any row is created. Each argument below is read
@@ -646,10 +646,10 @@ Partial Public Class frmParameters547
             With l
                 .AutoSize = True
                 .Visible = True
-                .Top = 15
+                .Top = 250
                 .BringToFront()
-                .Text = arrParamIndef_1(j)
-                .Left = xPosParamIndef(j)
+                .Text = arrRD(j)
+                .Left = xPosRelDef(j)
             End With
             TabControl1.TabPages.Item(5).Controls.Add(l)
         Next
