@@ -9,13 +9,13 @@ Partial Class frmParameters553
         ' All seven pages are emptied first so the method can run again without stacking a second
         ' set of fields, labels and group boxes over the first. TabControl1 must have at least
         ' seven pages, or TabPages(6) throws.
-        Me.TabControl1.TabPages(0).Controls.Clear()
-        Me.TabControl1.TabPages(1).Controls.Clear()
-        Me.TabControl1.TabPages(2).Controls.Clear()
-        Me.TabControl1.TabPages(3).Controls.Clear()
-        Me.TabControl1.TabPages(4).Controls.Clear()
-        Me.TabControl1.TabPages(5).Controls.Clear()
-        Me.TabControl1.TabPages(6).Controls.Clear()
+        clearTabPage(Me.TabControl1.TabPages(0))
+        clearTabPage(Me.TabControl1.TabPages(1))
+        clearTabPage(Me.TabControl1.TabPages(2))
+        clearTabPage(Me.TabControl1.TabPages(3))
+        clearTabPage(Me.TabControl1.TabPages(4))
+        clearTabPage(Me.TabControl1.TabPages(5))
+        clearTabPage(Me.TabControl1.TabPages(6))
         ' getParameters runs after the pages are emptied and before any field is created. Every
         ' field below takes its starting value from the parameter variables as they stand at that
         ' moment.
@@ -747,7 +747,7 @@ Partial Class frmParameters553
                      Low_Rpm_Shutdown, 0, 0)
         y += 1
         createTabControl("pgm2",
-               LangugaeManagment.LangBufferHash("Prm_Low_Rpm_Shutdown"),
+               LangugaeManagment.LangBufferHash("Prm_Low_Rpm_Warning"),
                LangugaeManagment.LangBufferHash("Prm_UnitOfMeasurment_rpm"),
                "1",
                2, 458, y,
