@@ -61,30 +61,30 @@ Partial Public Class frmParameters553
                     Case 1
                         txtbox = CType(GetControl(Me, "txtpgm0"), TextBox)
                         txtbox.Text = CType(txtbox.Text.Replace(",", ""), Double)
-                        ' The comma goes after the first digit, so 1234 becomes 1,234.
-                        txtbox.Text = CType(txtbox.Text.Insert(1, ","), Double)
+                        ' The value is divided by 10 for one decimal place, so 1234 becomes 123,4.
+                        txtbox.Text = CType(txtbox.Text, Double) / 10
 
                         txtbox = CType(GetControl(Me, "txtpgm2"), TextBox)
                         txtbox.Text = CType(txtbox.Text.Replace(",", ""), Double)
-                        txtbox.Text = CType(txtbox.Text.Insert(1, ","), Double)
+                        txtbox.Text = CType(txtbox.Text, Double) / 10
 
                         txtbox = CType(GetControl(Me, "txtpgm3"), TextBox)
                         txtbox.Text = CType(txtbox.Text.Replace(",", ""), Double)
-                        txtbox.Text = CType(txtbox.Text.Insert(1, ","), Double)
+                        txtbox.Text = CType(txtbox.Text, Double) / 10
 
                     Case 2
                         txtbox = CType(GetControl(Me, "txtpgm0"), TextBox)
                         txtbox.Text = CType(txtbox.Text.Replace(",", ""), Double)
-                        ' The comma goes after the second digit, so 1234 becomes 12,34.
-                        txtbox.Text = CType(txtbox.Text.Insert(2, ","), Double)
+                        ' The value is divided by 100 for two decimal places, so 1234 becomes 12,34.
+                        txtbox.Text = CType(txtbox.Text, Double) / 100
 
                         txtbox = CType(GetControl(Me, "txtpgm2"), TextBox)
                         txtbox.Text = CType(txtbox.Text.Replace(",", ""), Double)
-                        txtbox.Text = CType(txtbox.Text.Insert(2, ","), Double)
+                        txtbox.Text = CType(txtbox.Text, Double) / 100
 
                         txtbox = CType(GetControl(Me, "txtpgm3"), TextBox)
                         txtbox.Text = CType(txtbox.Text.Replace(",", ""), Double)
-                        txtbox.Text = CType(txtbox.Text.Insert(2, ","), Double)
+                        txtbox.Text = CType(txtbox.Text, Double) / 100
 
                 End Select
 
