@@ -114,22 +114,6 @@ Partial Public Class frmParameters553
                     fuel_pump_high_lim = formatDataValueReverse(Convert.ToDouble(konu.Text), "1")
                     bitsay = bitsay + 1
                 ElseIf bitsay = 27 Then
-                    OilPressSndFault = formatDataValueReverse(Convert.ToDouble(konu.Text), "1")
-
-                    ' The values 0 and 1 are written out as "00" and "01". Other values keep their
-                    ' two lowest bits, so 2 becomes "10" and 5 becomes "01".
-                    If OilPressSndFault = &H0 Or OilPressSndFault = &H1 Then
-                        OPMODE_0_Str = "0" & OilPressSndFault
-
-                    Else
-                        OPMODE_0_Str = LongToBinary(OilPressSndFault, True)
-                        OPMODE_0_Str = OPMODE_0_Str.Substring(OPMODE_0_Str.Length - 2, 2)
-
-                    End If
-
-                    bitsay = bitsay + 1
-
-                ElseIf bitsay = 28 Then
 
                     TempSndFault = formatDataValueReverse(Convert.ToDouble(konu.Text), "1")
 
@@ -140,7 +124,7 @@ Partial Public Class frmParameters553
                         OPMODE_63_Str = OPMODE_63_Str.Substring(OPMODE_63_Str.Length - 2, 2)
                     End If
                     bitsay = bitsay + 1
-                ElseIf bitsay = 29 Then
+                ElseIf bitsay = 28 Then
                     FuelLevSndFault = formatDataValueReverse(Convert.ToDouble(konu.Text), "1")
                     If FuelLevSndFault = &H0 Or FuelLevSndFault = &H1 Then
                         PWR_CON_OPMODE_Str = "0" & FuelLevSndFault
@@ -153,25 +137,23 @@ Partial Public Class frmParameters553
 
 
 
-                ElseIf bitsay = 30 Then
+                ElseIf bitsay = 29 Then
                     opmode5_5 = formatDataValueReverse(Convert.ToDouble(konu.Text), "1")
                     bitsay = bitsay + 1
 
-                ElseIf bitsay = 32 Then
+                ElseIf bitsay = 30 Then
                     opmode5_6 = formatDataValueReverse(Convert.ToDouble(konu.Text), "1")
                     bitsay = bitsay + 1
-                ElseIf bitsay = 33 Then
+                ElseIf bitsay = 31 Then
 
                     opmode5_4 = formatDataValueReverse(Convert.ToDouble(konu.Text), "1")
                     bitsay = bitsay + 1
 
 
-                    ' Four 2-bit sensor-fault fields are packed into one byte, most significant
-                    ' first. The oil-pressure pair fills both the top two and the bottom two bits.
-                    ' Oil 1, fuel 2 and temperature 3 give "01101101", which is 109. This runs
-                    ' only when the box at position 33 is reached. Otherwise Sender_Fail0 keeps
-                    ' its previous value.
-                    Sender_Fail0 = Convert.ToInt16(OPMODE_0_Str & PWR_CON_OPMODE_Str & OPMODE_63_Str & OPMODE_0_Str, 2)
+                    ' The fuel-level pair (bits 5-4) and the temperature pair (bits 3-2) come from
+                    ' their boxes; this tab has no oil boxes, so bits 7-6 and 1-0 keep the values
+                    ' read from the device. Fuel 2 and temperature 3 give "101100" in bits 5-2.
+                    Sender_Fail0 = (Sender_Fail0 And &HC3) Or Convert.ToInt16(PWR_CON_OPMODE_Str & OPMODE_63_Str & "00", 2)
 
                 End If
 
@@ -508,10 +490,10 @@ Partial Public Class frmParameters553
                 ' Math.Round rounds halves to even, so 2.5 becomes 2.
                 konu.Text = Math.Round(Convert.ToDouble(konu.Text))
 
-                ' Longer text keeps only its last five characters, so "123456" becomes "23456"
-                ' before the range checks.
+                ' Longer text is set to the nearest range limit, so "123456" becomes "65535" and
+                ' "-12345" becomes "0" before the range checks.
                 If konu.Text.Length > 5 Then
-                    konu.Text = konu.Text.Substring(konu.Text.Length - 5, 5)
+                    konu.Text = If(konu.Text.StartsWith("-"), "0", "65535")
                 End If
                 ' Values are clamped to the unsigned 16-bit range, so 99999 is stored as 65535 and
                 ' -12 as 0.
@@ -704,13 +686,13 @@ Partial Public Class frmParameters553
                     HOURS_Byte40 = Convert.ToInt16(remainer.Substring(0, 8), 2)
                     HOURS_Byte41 = Convert.ToInt16(remainer.Substring(8, 8), 2)
 
-                    ' Each part is written only when it is above zero, so a zero part leaves that
-                    ' byte's previous value in place. Convert.ToByte throws OverflowException when
+                    ' Each part is always written, so a zero part clears that byte's previous
+                    ' value. Convert.ToByte throws OverflowException when
                     ' a part exceeds 255. Only leftHoursTen can reach that, at 268,435,456 scaled
                     ' units or more.
-                    If leftHoursTho > 0 Then HOURS_Byte42 = Convert.ToByte(leftHoursTho)
-                    If leftHoursHun > 0 Then HOURS_Byte43 = Convert.ToByte(leftHoursHun)
-                    If leftHoursTen > 0 Then HOURS_Byte44 = Convert.ToByte(leftHoursTen)
+                    HOURS_Byte42 = Convert.ToByte(leftHoursTho)
+                    HOURS_Byte43 = Convert.ToByte(leftHoursHun)
+                    HOURS_Byte44 = Convert.ToByte(leftHoursTen)
 
                     bitsay = bitsay + 1
 
@@ -732,7 +714,7 @@ Partial Public Class frmParameters553
                         opmode2_5.ToString &
                         opmode2_4.ToString &
                         "00" &
-                        opmode2_1.ToString &
+                        cevrilen2Opmode2_1.ToString &
                         opmode2_0.ToString, 2)
 
                     ' The two low bits of OPMODE_3 come from the 2-bit string cut at position 12
