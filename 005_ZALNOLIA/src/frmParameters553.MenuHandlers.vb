@@ -19,14 +19,14 @@ Partial Public Class frmParameters553
         MenuItem2.Enabled = False
         ' All seven pages are emptied so the progress picture and label are the only controls
         ' shown during the read.
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
-        TabControl1.TabPages(5).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
+        clearTabPage(TabControl1.TabPages(5))
         TabControl1.SelectedTab = TabControl1.TabPages(0)
-        TabControl1.TabPages(6).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(6))
         picProgress = New PictureBox
         picProgress.Top = 319
         picProgress.Left = 221
@@ -67,7 +67,8 @@ Partial Public Class frmParameters553
         End If
 
 
-        downloaded = True
+        downloaded = (isDeviceConnected = True AndAlso downloadFlag = False AndAlso DownloadFail = False)
+        MenuItem5.Enabled = downloaded
     End Sub
 
     Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click, MenuItem14.Click
