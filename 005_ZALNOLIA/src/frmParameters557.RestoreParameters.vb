@@ -482,8 +482,8 @@ Partial Public Class frmParameters557
             If pControl.GetType().ToString = "System.Windows.Forms.TextBox" Then
                 pControl.Text = CStr(Math.Round(Convert.ToDouble(pControl.Text)))
                 If pControl.Text.Length > 5 Then
-                    ' Only the last five digits are kept, so 123456 becomes 23456.
-                    pControl.Text = pControl.Text.Substring(pControl.Text.Length - 5, 5)
+                    ' Longer text is set to the nearest range limit, so 123456 becomes 65535.
+                    pControl.Text = If(pControl.Text.StartsWith("-"), "0", "65535")
                 End If
                 ' These checks write back to the text box, so the form shows the value that will
                 ' be stored, limited to 0 to 65535.
@@ -653,20 +653,26 @@ Partial Public Class frmParameters557
                     End If
 
                     HOURS_Byte40 = Convert.ToInt16(bin.Substring(0, 8), 2)
-                    HOURS_Byte41 = Convert.ToInt16(bin.Substring(7, 8), 2)
+                    HOURS_Byte41 = Convert.ToInt16(bin.Substring(8, 8), 2)
 
-                    ' Each of these bytes is written only when its field is above zero; a zero
-                    ' leaves the byte's earlier value in place.
+                    ' Each of these bytes takes its field's value when it is above zero; a zero
+                    ' field sets the byte to zero.
                     If minutes > 0 Then
                         HOURS_Byte42 = Convert.ToByte(minutes)
+                    Else
+                        HOURS_Byte42 = 0
                     End If
                     If minTemp > 0 Then
                         HOURS_Byte43 = Convert.ToByte(minTemp)
+                    Else
+                        HOURS_Byte43 = 0
                     End If
                     ' Convert.ToByte throws OverflowException above 255, which days reaches once
                     ' the product is 268435456 or more.
                     If days > 0 Then
                         HOURS_Byte44 = Convert.ToByte(days)
+                    Else
+                        HOURS_Byte44 = 0
                     End If
                     counter += 1
                     ' The option registers are assembled here, after the earlier tabs have set
@@ -677,7 +683,7 @@ Partial Public Class frmParameters557
                     OPMODE_1 = Convert.ToInt16(CStr(opmode1_7) + CStr(opmode1_6) + CStr(opmode1_5) + CStr(opmode1_4) + CStr(opmode1_3) + CStr(opmode1_2) + CStr(opmode1_1) + CStr(opmode1_0), 2)
                     ' Bits 3 and 2 of OPMODE_2 are always written as 0, and opmode2_4 is not set
                     ' in this method.
-                    OPMODE_2 = Convert.ToInt16(CStr(opmode2_7) + CStr(opmode2_6) + CStr(opmode2_5) + CStr(opmode2_4) + "00" + CStr(opmode2_1) + CStr(opmode2_0), 2)
+                    OPMODE_2 = Convert.ToInt16(CStr(opmode2_7) + CStr(opmode2_6) + CStr(opmode2_5) + CStr(opmode2_4) + "00" + CStr(cevrilen2Opmode2_1) + CStr(opmode2_0), 2)
                     ' cevrilen2Opmode4_67 supplies bits 7 and 6, and the six single-bit fields
                     ' complete the byte.
                     OPMODE_4 = Convert.ToInt16(CStr(cevrilen2Opmode4_67) + CStr(opmode4_5) + CStr(opmode4_4) + CStr(opmode4_3) + CStr(opmode4_2) + CStr(opmode4_1) + CStr(opmode4_0), 2)
