@@ -42,7 +42,12 @@ Public Class frmSettings
 #End Region
 
     Private Sub frmSettings_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-
+        If Not sLog Is Nothing Then
+            sLog.Close()
+            sLog = Nothing
+            fsLog = Nothing
+            OpenLog = False
+        End If
     End Sub
 
     Private Sub frmSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -229,9 +234,8 @@ Public Class frmSettings
     End Function
 
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
-        ' This is set before any validation, so it stays True even when the save is abandoned
-        ' below. frmSettings_Load reads it to lock the language list.
-        isSettingOK = True
+        ' isSettingOK is set only once a valid device is accepted below. frmSettings_Load reads it
+        ' to lock the language list.
         If Not (Me.tvDeviceList.SelectedNode Is Nothing) Then
             setDevice(Me.tvDeviceList.SelectedNode.Text)
             OSChooseDevice = Me.tvDeviceList.SelectedNode.Text
@@ -243,6 +247,7 @@ Public Class frmSettings
             MessageBox.Show(LangBufferHash("lgStr_isValidDevice_OSChooseDevice"), "RAINBOW", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
             Exit Sub
         Else
+            isSettingOK = True
             saveContinue = True
         End If
 
