@@ -342,11 +342,11 @@ Public Class frmShowGauges
                     End If
                 Next
             Else : System.Threading.Thread.Sleep(100) : End If
-            ' Errors end placement with no message; controls placed so far stay on the form.
+            ' Errors end placement with a message; controls placed so far stay on the form.
             ws.Clear()
             ws = Nothing
         Catch ex As Exception
-
+            MsgBox("XML Error")
         End Try
     End Sub
 
@@ -421,9 +421,9 @@ Public Class frmShowGauges
     ''' </summary>
     Private Sub saveGaugePosition()
         Dim gauges As New DataSet
-        ' This first check uses the current working directory, not the startup path.
-        If File.Exists("J33Y01A.xml") Then
-            gauges.ReadXml("J33Y01A.xml")
+        ' This first check uses the saved layout under the startup path.
+        If File.Exists(Application.StartupPath + "\J33Y01A.xml") Then
+            gauges.ReadXml(Application.StartupPath + "\J33Y01A.xml")
         ElseIf File.Exists(Application.StartupPath + "\J12Y01A.xml") Then
             Dim i As Integer
             For i = 0 To 5
@@ -599,16 +599,20 @@ Public Class frmShowGauges
 
     ''' <summary>
     ''' Hiding is done by setting visible to False rather than removing the row, so positionControls
-    ''' skips the gauge on the next load. Reads one file and writes the other; nothing happens when
-    ''' the source file is missing.
+    ''' skips the gauge on the next load. Reads the saved layout, or the default file when none is
+    ''' saved, and writes the saved layout; nothing happens when neither file exists.
     ''' </summary>
     Private Sub deleteGauge()
         Dim gauges As New DataSet
-        If File.Exists(Application.StartupPath + "\J12Y01A.xml") Then
+        Dim sourceFile As String = Application.StartupPath + "\J33Y01A.xml"
+        If Not File.Exists(sourceFile) Then
+            sourceFile = Application.StartupPath + "\J12Y01A.xml"
+        End If
+        If File.Exists(sourceFile) Then
             Dim i As Integer
             For i = 0 To 5
-                gauges.ReadXml(Application.StartupPath + "\J12Y01A.xml")
-                If File.Exists(Application.StartupPath + "\J12Y01A.xml") Then
+                gauges.ReadXml(sourceFile)
+                If File.Exists(sourceFile) Then
                     Exit For
                 Else
                     System.Threading.Thread.Sleep(100)
@@ -846,6 +850,8 @@ Public Class frmShowGauges
         ' set.
         activeGauge.Dispose()
         deleteGauge()
+        activeGauge = Nothing
+        activeGaugeName = ""
     End Sub
 
     ''' <summary>
@@ -1066,6 +1072,7 @@ Public Class frmShowGauges
             End If
             Dim myFile As FileStream = File.Create(Path)
             Dim writeValues As New StreamWriter(myFile)
+            Try
             'write values to excel file....
 
             ReDim GaugeValueitems(200)
@@ -1079,11 +1086,14 @@ Public Class frmShowGauges
                 GaugeValueitems = Split(GaugeVariables_En, ",")
             End If
             Dim x As Integer
-            ' gaugeVars must have at least as many slots as GaugeValueitems; with en that is 30,
+            ' No more names are copied than gaugeVars has slots (none while it is unallocated,
+            ' as only 545 allocates it); GaugeValueitems has 30 with en,
             ' otherwise it keeps the 201 empty slots from the ReDim above.
-            For x = 0 To UBound(GaugeValueitems)
-                gaugeVars(x) = GaugeValueitems(x)
-            Next
+            If Not gaugeVars Is Nothing Then
+                For x = 0 To Min(UBound(GaugeValueitems), UBound(gaugeVars))
+                    gaugeVars(x) = GaugeValueitems(x)
+                Next
+            End If
             ' Rows are tab-separated text; the xls extension only lets a spreadsheet program open
             ' it.
             writeValues.WriteLine("--GAUGE VALUES REPORT--" & vbTab)
@@ -1104,10 +1114,10 @@ Public Class frmShowGauges
             writeValues.WriteLine("Load Current Y" & vbTab & generatorCurrentPhaseV.ToString() & vbTab & "A")
             writeValues.WriteLine("Load Current B" & vbTab & generatorCurrentPhaseW.ToString() & vbTab & "A")
             writeValues.WriteLine("Genset frequency" & vbTab & generatorFrequency.ToString() & vbTab & "Hz")
-            ' Keeps the first four characters of the text. Example: 123.456 becomes 123. and
-            ' 12.3456 becomes 12.3.
+            ' Keeps the first four characters of the text, or the whole integer part when longer.
+            ' Example: 123.456 becomes 123. and 12.3456 becomes 12.3.
             If generatorKW.ToString().Length >= 4 Then
-                writeValues.WriteLine("Genset KW" & vbTab & generatorKW.ToString().Substring(0, 4) & vbTab & "kW")
+                writeValues.WriteLine("Genset KW" & vbTab & generatorKW.ToString().Substring(0, Max(4, Fix(generatorKW).ToString().Length)) & vbTab & "kW")
             Else
                 writeValues.WriteLine("Genset KW" & vbTab & generatorKW.ToString() & vbTab & "kW")
             End If
@@ -1131,8 +1141,10 @@ Public Class frmShowGauges
             ' The writer is flushed before the stream under it, then both are closed.
             writeValues.Flush()
             myFile.Flush()
+            Finally
             writeValues.Close()
             myFile.Close()
+            End Try
             If Path <> "" Then
                 MessageBox.Show("Reported To:" & Path, "RAINBOW", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
             Else
