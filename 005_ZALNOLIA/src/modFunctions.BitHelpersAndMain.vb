@@ -115,11 +115,11 @@ Err_Handle:
 
         'If they want to shift to the left, then perform that shift
         If lDirectionToShift Then
-            dcSolution = loByte(lValue * (2 ^ lNumberOfBitsToShift))
+            dcSolution = CLng(lValue * (2 ^ lNumberOfBitsToShift)) And &HFFFF
 
             'Otherwise they want to shift right, which can only be shown in the equation as dividing by 2
         Else
-            dcSolution = loByte(CLng(lValue) \ (2 ^ lNumberOfBitsToShift))
+            dcSolution = (CLng(lValue) \ (2 ^ lNumberOfBitsToShift)) And &HFFFF
         End If
 
 
