@@ -83,6 +83,7 @@ Partial Module modFunctions
         Dim conn As New ADODB.Connection
         Dim rs As ADODB.Recordset
 
+        Try
         With conn
             .Open("Driver={Microsoft Access Driver (*.mdb)};Dbq=reports\report.txt;")
             .CursorLocation = ADODB.CursorLocationEnum.adUseClient
@@ -104,7 +105,9 @@ Partial Module modFunctions
         End If
 
         rs.ActiveConnection = Nothing
-        conn.Close()
+        Finally
+            conn.Close()
+        End Try
 
         Return rs
 
@@ -136,6 +139,7 @@ Partial Module modFunctions
         Dim conn As New ADODB.Connection
         Dim rs As ADODB.Recordset
 
+        Try
         With conn
             .Open("Driver={Microsoft Text Driver (*.txt; *.csv)};Dbq=reports; Extensions=asc,csv,tab,txt")
             .CursorLocation = ADODB.CursorLocationEnum.adUseClient
@@ -152,7 +156,9 @@ Partial Module modFunctions
         rs = cmd.Execute()
 
         rs.ActiveConnection = Nothing
-        conn.Close()
+        Finally
+            conn.Close()
+        End Try
 
         Return rs
 
@@ -356,7 +362,7 @@ Partial Module modFunctions
 
         Msg = ""
 
-        If ((OSChooseDevice <> "109") Or (OSChooseDevice <> "109-J") Or (OSChooseDevice <> "119")) Then
+        If ((OSChooseDevice <> "109") And (OSChooseDevice <> "109-J") And (OSChooseDevice <> "119")) Then
             splitProgramParamArray(WORKOUT, 116, 6, 2)
         End If
 
