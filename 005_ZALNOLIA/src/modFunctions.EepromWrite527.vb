@@ -21,7 +21,7 @@ Partial Module modFunctions
         DeviceChoice = OSChooseDevice
         overWriteMessage = ""
 
-        If OSChooseDevice <> "109" Or OSChooseDevice <> "109-J" Or OSChooseDevice <> "119" Then
+        If OSChooseDevice <> "109" And OSChooseDevice <> "109-J" And OSChooseDevice <> "119" Then
             splitProgramParamArray(WORKOUT, 116, 6, 2)
         End If
         ' Each table goes through sortMyArray before splitProgramSensorArray copies it into the
@@ -425,9 +425,13 @@ Partial Module modFunctions
             eepromBuf527(671) = sec_genset_high_freq_warn
 
             eepromBuf527(676) = loByte(SC_RPM_LOW_SHUT)
-            eepromBuf527(677) = hiByte(SC_RPM_lOW_WARN)
-            eepromBuf527(678) = loByte(SC_RPM_HIGH_WARN)
-            eepromBuf527(679) = hiByte(SC_RPM_HIGH_SHUT)
+            eepromBuf527(677) = hiByte(SC_RPM_LOW_SHUT)
+            eepromBuf527(678) = loByte(SC_RPM_lOW_WARN)
+            eepromBuf527(679) = hiByte(SC_RPM_lOW_WARN)
+            eepromBuf527(680) = loByte(SC_RPM_HIGH_WARN)
+            eepromBuf527(681) = hiByte(SC_RPM_HIGH_WARN)
+            eepromBuf527(682) = loByte(SC_RPM_HIGH_SHUT)
+            eepromBuf527(683) = hiByte(SC_RPM_HIGH_SHUT)
 
 
         Else
