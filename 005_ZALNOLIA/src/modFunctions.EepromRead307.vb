@@ -69,8 +69,8 @@ Partial Module modFunctions
         ' Only this branch sets ttt, so other devices report 0 total engine hours.
         If chooseDevice = "527" Or chooseDevice = "537" Or chooseDevice = "547" Or chooseDevice = "557" Or chooseDevice = "543k" Then
             ttt = readStat(40) / 100
-            ' Unscaled here, unlike formatCounters, which divides by 100.
-            TEMP_HOURS_RUN = readStat(40)
+            ' Divided by 100 here, as in formatCounters.
+            TEMP_HOURS_RUN = readStat(40) / 100
             TEMP_SERV_HOURS = ServiceBuffer(245)
             TEMP_SERV_PER = readStat(50)
             TEMP_CLK_ADJ = ServiceBuffer(247)
