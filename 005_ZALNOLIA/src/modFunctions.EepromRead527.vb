@@ -48,7 +48,7 @@ Partial Module modFunctions
         MOD_ADDRESS = eepromBuf527(715)
         IDLE_TIM = eepromBuf527(24)
         ENG_CRANK = readStat545(25)
-        CRANK_STOP_WITH_CHARGE = getNthBit(OPMODE_3, 4, 0)
+        CRANK_STOP_WITH_CHARGE = getNthBit(eepromBuf527(253), 4, 0)
 
         If OSChooseDevice = "545" Then
             GEN_RUN = readStat545(30)
