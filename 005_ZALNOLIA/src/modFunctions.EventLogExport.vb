@@ -228,12 +228,12 @@ Partial Friend Module modFunctions
     Private Function Extract(ByVal E As Integer, ByVal N As Integer, ByVal MASK As Byte, ByVal K As Integer) As String
         Dim value As Integer
         If Not chooseDevice = "527" And Not chooseDevice = "537" And Not chooseDevice = "547" And Not chooseDevice = "557" And Not chooseDevice = "543k" Then
-            value = CByte(eepromBuf(E) + LShift(eepromBuf(E + 1), 8))
+            value = CInt(eepromBuf(E)) + (CInt(eepromBuf(E + 1)) << 8)
         Else
-            value = CByte(eepromBuf527(E) + LShift(eepromBuf527(E + 1), 8))
+            value = CInt(eepromBuf527(E)) + (CInt(eepromBuf527(E + 1)) << 8)
         End If
         If N <> 0 Then
-            value = RShift(CByte(value), CByte(N))
+            value = value >> N
         End If
         value = (value And MASK) * K
         ' The value is padded with "00" and only the last two characters are kept, so 7 gives "07"
