@@ -705,8 +705,8 @@ Partial Module modFunctions
     Public downloaded As Boolean = False
 
 
-    Public Declare Sub CopyMemoryByte Lib "kernel32" Alias "RtlMoveMemory" (ByVal Destination As Byte, ByVal Source As Long, ByVal Length As Long)
-    Public Declare Sub CopyMemoryWord Lib "kernel32" Alias "RtlMoveMemory" (ByVal Destination As Integer, ByVal Source As Long, ByVal Length As Long)
+    Public Declare Sub CopyMemoryByte Lib "kernel32" Alias "RtlMoveMemory" (ByRef Destination As Byte, ByVal Source As IntPtr, ByVal Length As IntPtr)
+    Public Declare Sub CopyMemoryWord Lib "kernel32" Alias "RtlMoveMemory" (ByRef Destination As Integer, ByVal Source As IntPtr, ByVal Length As IntPtr)
 
     ''' <summary>
     ''' The reverse of DecToHex: the decimal digits of hexVal are read as hex, so 25 returns 37. A
