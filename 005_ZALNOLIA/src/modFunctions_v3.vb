@@ -623,9 +623,9 @@ Partial Module modFunctions
             bfFuVoltx = CInt(EventLog527(ptr + &H32) / 8)
             VbfFlSng = ""
             For i = 0 To 7
-                ' The last character of each value's text is dropped before "V-" is appended. For
-                ' example, 12.5 becomes "12." and 0 becomes an empty string.
-                VbfFlSng = VbfFlSng & tempData(i).ToString.Substring(0, tempData(i).ToString.Length - 1) & "V-"
+                ' Each value's full text is followed by "V-". For
+                ' example, 12.5 becomes "12.5V-" and 0 becomes "0V-".
+                VbfFlSng = VbfFlSng & tempData(i).ToString & "V-"
             Next
             ' Removes the trailing "-" left by the loop.
             VbfFlSng = VbfFlSng.Substring(0, VbfFlSng.Length - 1)
