@@ -386,25 +386,25 @@ Partial Public Class frmParameter215
                     hours = System.Convert.ToInt64(ctl.Text) * 100
 
                     ' The counter is split by powers of two: 1048576 units per Dayslt, 4096 per
-                    ' Hourslk, 16 per Minslk, and the remainder 0 to 15 goes to Secslk. CInt
-                    ' rounds rather than truncates. Example: 41 entered gives 4100, so Hourslk 1,
-                    ' Minslk CInt(0.25) = 0 and Secslk 4.
+                    ' Hourslk, 16 per Minslk, and the remainder 0 to 15 goes to Secslk. Integer
+                    ' division truncates. Example: 41 entered gives 4100, so Hourslk 1,
+                    ' Minslk 4 \ 16 = 0 and Secslk 4.
                     If (hours >= 1048576) Then
-                        Dayslt = CInt(hours / (1024 * 1024))
+                        Dayslt = CInt(hours \ (1024 * 1024))
                         HourslbTemp = (hours Mod (1024 * 1024))
 
-                        Hourslk = CInt((hours - (Dayslt * (1024 * 1024))) / (1024 * 4)) 'bu kod toplam gün sayısından arkasından geriye ne kadar saat kaldığını bulmak için
+                        Hourslk = CInt((hours - (Dayslt * (1024 * 1024))) \ (1024 * 4)) 'bu kod toplam gün sayısından arkasından geriye ne kadar saat kaldığını bulmak için
                         MinslbTemp = (hours - (Dayslt * (1024 * 1024))) Mod (1024 * 4)
-                        Minslk = CInt((hours - (Dayslt * (1024 * 1024)) - (Hourslk * (1024 * 4))) / 16)
+                        Minslk = CInt((hours - (Dayslt * (1024 * 1024)) - (Hourslk * (1024 * 4))) \ 16)
                         Secslk = (hours - (Dayslt * (1024 * 1024)) - (Hourslk * (1024 * 4))) Mod 16
                     ElseIf (hours >= (1024 * 4) And hours < (1024 * 1024)) Then
 
-                        Hourslk = CInt(hours / (1024 * 4)) 'bu kod toplam sayı sayısından arkasından geriye ne kadar saat kaldığını bulmak için
+                        Hourslk = CInt(hours \ (1024 * 4)) 'bu kod toplam sayı sayısından arkasından geriye ne kadar saat kaldığını bulmak için
                         MinslbTemp = (hours Mod (1024 * 4))
-                        Minslk = CInt((hours - (Hourslk * (1024 * 4))) / 16)
+                        Minslk = CInt((hours - (Hourslk * (1024 * 4))) \ 16)
                         Secslk = (hours - (Hourslk * (1024 * 4))) Mod 16
                     ElseIf (hours < 1024 * 4) Then
-                        Minslk = CInt(hours / 16)
+                        Minslk = CInt(hours \ 16)
                         Secslk = (hours Mod 16)
                     End If
                     Lablezamanı = ""
@@ -432,12 +432,11 @@ Partial Public Class frmParameter215
                     HOURS_Byte40 = CShort(Convert.ToInt16(Lablezamanı.Substring(0, 8), 2))
                     HOURS_Byte41 = CShort(Convert.ToInt16(Lablezamanı.Substring(8, 8), 2))
 
-                    ' These bytes are written only when their count is above zero, so a zero count
-                    ' leaves the previous value in place. Convert.ToByte throws OverflowException
-                    ' for counts above 255.
-                    If (Minslk > 0) Then HOURS_Byte42 = Convert.ToByte(Minslk)
-                    If (Hourslk > 0) Then HOURS_Byte43 = Convert.ToByte(Hourslk)
-                    If (Dayslt > 0) Then HOURS_Byte44 = Convert.ToByte(Dayslt)
+                    ' Every byte is written, including a zero count. Convert.ToByte throws
+                    ' OverflowException for counts above 255.
+                    HOURS_Byte42 = Convert.ToByte(Minslk)
+                    HOURS_Byte43 = Convert.ToByte(Hourslk)
+                    HOURS_Byte44 = Convert.ToByte(Dayslt)
 
                     index += 1
 

@@ -51,15 +51,15 @@ Partial Public Class frmParameter319J
         Dim data() As Byte
         Try
             parameterHoursModified = False
-            downloaded = False
             fn = ""
-            miSavingToDevice.Enabled = False
-            MenuItem5.Enabled = False
             dlgOpen.Filter = "PRM " & LangugaeManagment.LangBufferHash.Item("strFiles") & "(*.prm)|*.prm" '11-03-2015
             dlgOpen.FileName = ""
             dlgOpen.ShowDialog()
             fn = dlgOpen.FileName
             If fn = "" Then Exit Sub
+            downloaded = False
+            miSavingToDevice.Enabled = False
+            MenuItem5.Enabled = False
             data = My.Computer.FileSystem.ReadAllBytes(fn)
             If chooseDevice <> "527" And chooseDevice <> "537" And chooseDevice <> "547" And chooseDevice <> "557" And chooseDevice <> "543k" Then
                 For j = 0 To UBound(eepromBuf)

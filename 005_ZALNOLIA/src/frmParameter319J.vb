@@ -51,12 +51,12 @@ Partial Public Class frmParameter319J
         MenuItem2.Enabled = False
 
         Me.TabControl1.SelectedTab = TabControl1.TabPages(0)
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
-        TabControl1.TabPages(5).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
+        clearTabPage(TabControl1.TabPages(5))
         TabControl1.SelectedTab = TabControl1.TabPages(0)
 
         'Set up Progress Icon

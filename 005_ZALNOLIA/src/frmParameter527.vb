@@ -511,7 +511,7 @@ Partial Public Class frmParameter527
 
     Private Sub initComponents()
         For j As Integer = 0 To 5
-            TabControl1.TabPages(j).Controls.Clear()
+            clearTabPage(TabControl1.TabPages(j))
         Next
 
         Call getParameters()

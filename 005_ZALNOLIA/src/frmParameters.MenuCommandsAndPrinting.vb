@@ -18,16 +18,9 @@ Partial Public Class frmParameters
 
 
         Try
-            ' Both flags are cleared first. downloaded is set back to True only at the very end,
-            ' so a cancelled or failed load leaves it False.
             parameterHoursModified = False
-            downloaded = False
 
             defaultPathName = ""
-
-            ' Reading from the device stays disabled until the load has finished and the
-            ' connection has been checked.
-            MenuItem2.Enabled = False
 
             ' *** Begin get File dialog
 
@@ -41,11 +34,16 @@ Partial Public Class frmParameters
             'Get the path name and pre-process it
 
             defaultPathName = dlgOpen.FileName
-            ' An empty name means the dialog was cancelled. The method returns with MenuItem2
-            ' still disabled.
+            ' An empty name means the dialog was cancelled. The method returns with the earlier
+            ' data and menu state kept.
             If defaultPathName = "" Then
                 Exit Sub
             End If
+            ' downloaded is set back to True only at the very end, so a failed load leaves it
+            ' False. Reading from the device stays disabled until the load has finished and the
+            ' connection has been checked.
+            downloaded = False
+            MenuItem2.Enabled = False
 
             fileByteArray = My.Computer.FileSystem.ReadAllBytes(defaultPathName)
 
@@ -119,12 +117,12 @@ Partial Public Class frmParameters
 
         ' All six pages are cleared so that controls from an earlier load or read are removed
         ' before downloading. The tab control must have at least six pages.
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
-        TabControl1.TabPages(5).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
+        clearTabPage(TabControl1.TabPages(5))
 
         TabControl1.SelectedTab = TabControl1.TabPages(0)
 

@@ -19,18 +19,18 @@ Partial Public Class frmParameters109
         MenuItem2.Enabled = False
 
         ' Display Tab
-        TabControl1.TabPages(0).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
         ' Send Code
-        TabControl1.TabPages(1).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(1))
         ' Log Levels
-        TabControl1.TabPages(2).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(2))
         ' What Faults To Log
-        TabControl1.TabPages(3).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(3))
         ' Dialout Area
-        TabControl1.TabPages(4).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(4))
         ' This assumes the tab control has at least six pages; a missing page makes TabPages(5)
         ' throw.
-        TabControl1.TabPages(5).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(5))
 
         ' Clear The Screen
         TabControl1.SelectedTab = TabControl1.TabPages(0)

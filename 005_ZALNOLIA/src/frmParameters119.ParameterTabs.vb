@@ -10,14 +10,14 @@ Partial Public Class frmParameters119
         MenuItem10.Enabled = False
 
         'init componnets
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
 
-        TabControl1.TabPages(3).Controls.Clear() '3 - sensor/indef tabs
-        TabControl1.TabPages(4).Controls.Clear() '4 - relay Programming tab
+        clearTabPage(TabControl1.TabPages(3)) '3 - sensor/indef tabs
+        clearTabPage(TabControl1.TabPages(4)) '4 - relay Programming tab
 
-        TabControl1.TabPages(5).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(5))
 
         ' Must run before any row is created, because each create call below is handed the field's
         ' current value (lcd_contrast, OPMODE_1 and so on). Moving it later would build the rows
@@ -872,7 +872,7 @@ Partial Public Class frmParameters119
                 .Font = New System.Drawing.Font("Arial", 10, FontStyle.Regular, GraphicsUnit.Pixel)
                 .Width = 185
                 .DropDownStyle = ComboBoxStyle.DropDownList
-                For i = LBound(relayDefinitions) To UBound(relayDefinitions)
+                For i = LBound(relayDefinitions) To UBound(relayDefinitions) - 1
                     .Items.Add(("000" & CStr(j)).Substring(("000" & (CStr(j))).Length - 3, 3) & ":" & relayDefinitions(i))
                     j = j + 1
                 Next i
@@ -970,7 +970,7 @@ Partial Public Class frmParameters119
         ElseIf InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
             limitsByName.Item(key) = programLimits(index) & "_" & dataType
         ElseIf controlName = "pass" Then
-            limitsByName.Item(key) = 255 & "_" & dataType
+            limitsByName.Item(key) = "0x" & Hex(255) & "_" & dataType
         ElseIf controlName = "INDEF" Then
         ElseIf controlName = "RELDEF" Then
         End If
@@ -981,7 +981,7 @@ Partial Public Class frmParameters119
         ElseIf InStr(controlName, "OIL_TBL_") > 0 Or InStr(controlName, "TEMP_TBL_") > 0 Then
             limitsByNameOnlyPC.Item(key) = programLimitsOnlyPC(index) & "_" & dataType
         ElseIf controlName = "pass" Then
-            limitsByNameOnlyPC.Item(key) = 255 & "_" & dataType
+            limitsByNameOnlyPC.Item(key) = "0x" & Hex(255) & "_" & dataType
         ElseIf controlName = "INDEF" Then
         ElseIf controlName = "RELDEF" Then
         End If

@@ -209,10 +209,10 @@ Partial Public Class frmParameters217
         count = 131
         For Each oControl As Control In TabControl1.TabPages.Item(2).Controls
             If (oControl.GetType.ToString = "System.Windows.Forms.TextBox") Then
-                ' Only the last five characters are kept, so "1234567" becomes "34567". The result
+                ' Longer text is limited at once, so "1234567" becomes "65535". The result
                 ' is then clamped to 0 to 65535.
                 If oControl.Text.Length > 5 Then
-                    oControl.Text = oControl.Text.Substring(oControl.Text.Length - 5, 5)
+                    oControl.Text = Math.Min(Math.Max(CDbl(oControl.Text), 0.0), 65535.0).ToString
                 End If
 
                 ''textbox text should be between 0-65535
@@ -270,6 +270,7 @@ Partial Public Class frmParameters217
 
 
                     cevrilen2Opmode2_1 = cevrilen1Opmode2_1.Substring(cevrilen1Opmode2_1.Length - 1, 1)
+                    opmode2_1 = CByte(cevrilen2Opmode2_1)
 
                     ' OPMODE_2 is read as binary digits with the most significant digit first. The
                     ' two digits taken from opmode2_23 on the first tab sit between opmode2_4 and
@@ -339,15 +340,15 @@ Partial Public Class frmParameters217
                     HOURS_Byte40 = Convert.ToInt16(d33.Substring(0, 8), 2)
                     HOURS_Byte41 = Convert.ToInt16(d33.Substring(8, 8), 2)
 
-                    ' A zero part leaves its byte unchanged, so a smaller counter does not clear a
-                    ' byte that was set earlier.
-                    If hour_10 > 0 Then
+                    ' A zero part is written as well, so a smaller counter clears a byte that was
+                    ' set earlier.
+                    If hour_10 >= 0 Then
                         HOURS_Byte42 = Convert.ToByte(hour_10)
                     End If
-                    If hour_k > 0 Then
+                    If hour_k >= 0 Then
                         HOURS_Byte43 = Convert.ToByte(hour_k)
                     End If
-                    If hour_M > 0 Then
+                    If hour_M >= 0 Then
                         HOURS_Byte44 = Convert.ToByte(hour_M)
                     End If
 
@@ -400,13 +401,12 @@ Partial Public Class frmParameters217
         For Each oControl As Control In TabControl1.TabPages.Item(4).Controls
             If (oControl.GetType.ToString.Contains("TextBoxValidat")) Then
                 If count = 0 Then
-                    ' An empty serial box does not advance count, so the next matching control is
-                    ' again read as the serial letter.
+                    ' count advances for every box, so an empty serial box leaves SerialLetter as is.
                     If oControl.Text <> "" Then
                         ' Only the character code of the first character is stored.
                         SerialLetter = AscW(Convert.ToChar(oControl.Text))
-                        count += 1
                     End If
+                    count += 1
                 ElseIf count = 1 Then
 
                     ' count is not advanced after the password, so every further matching control

@@ -10,16 +10,16 @@ Partial Class frmParameters309
 
         ' Clearing first keeps a repeated call from stacking a second set of controls on each
         ' page.
-        TabControl1.TabPages.Item(0).Controls.Clear()
-        TabControl1.TabPages.Item(1).Controls.Clear()
-        TabControl1.TabPages.Item(2).Controls.Clear()
-        TabControl1.TabPages.Item(3).Controls.Clear()
-        TabControl1.TabPages.Item(4).Controls.Clear()
-        TabControl1.TabPages.Item(5).Controls.Clear()
+        clearTabPage(TabControl1.TabPages.Item(0))
+        clearTabPage(TabControl1.TabPages.Item(1))
+        clearTabPage(TabControl1.TabPages.Item(2))
+        clearTabPage(TabControl1.TabPages.Item(3))
+        clearTabPage(TabControl1.TabPages.Item(4))
+        clearTabPage(TabControl1.TabPages.Item(5))
         ' The 209 layout fills tabs 0 to 5 only. Every other model also puts the phone numbers on
         ' tab 6, so that page is cleared only for them.
         If OSChooseDevice <> "209" Then
-            TabControl1.TabPages.Item(6).Controls.Clear()
+            clearTabPage(TabControl1.TabPages.Item(6))
         End If
         ' The field values handed to the create calls below are read after this call. It must stay
         ' after the clears and before the first control is built.
@@ -771,7 +771,7 @@ Partial Class frmParameters309
 
             i = i + 1
             createTabControlSensor2("FUEL_LEV_TBL_", LangugaeManagment.LangBufferHash.Item("strFuelLevel"), LangugaeManagment.LangBufferHash.Item("lblResValue"), "0", unit, 3, 110, i, FUEL_LEV_SND_TBL(0).Resistor, "")
-            createTabControlSensor2("FUEL_LEV_TBL_", "", LangugaeManagment.LangBufferHash.Item("lblFuelLevel"), "0", "%", 3, 200, i, FUEL_LEV_SND_TBL(0).Value, "")
+            createTabControlSensor2("FUEL_LEV_TBL_2", "", LangugaeManagment.LangBufferHash.Item("lblFuelLevel"), "0", "%", 3, 200, i, FUEL_LEV_SND_TBL(0).Value, "")
             i = i + 1
             createTabControlSensor2("FUEL_LEV_TBL_", "", "", "0", unit, 3, 110, i, FUEL_LEV_SND_TBL(1).Resistor, "")
             createTabControlSensor2("FUEL_LEV_TBL_2", "", "", "0", "%", 3, 200, i, FUEL_LEV_SND_TBL(1).Value, "")
@@ -969,7 +969,7 @@ Partial Class frmParameters309
 
             i = i + 1
             createTabControlSensor2("FUEL_LEV_TBL_", LangugaeManagment.LangBufferHash.Item("strFuelLevel"), LangugaeManagment.LangBufferHash.Item("lblResValue"), "0", unit, 4, 400, i, FUEL_LEV_SND_TBL(0).Resistor, "")
-            createTabControlSensor2("FUEL_LEV_TBL_", "", LangugaeManagment.LangBufferHash.Item("lblFuelLevel"), "0", "%", 4, 490, i, FUEL_LEV_SND_TBL(0).Value, "")
+            createTabControlSensor2("FUEL_LEV_TBL_2", "", LangugaeManagment.LangBufferHash.Item("lblFuelLevel"), "0", "%", 4, 490, i, FUEL_LEV_SND_TBL(0).Value, "")
             i = i + 1
             createTabControlSensor2("FUEL_LEV_TBL_", "", "", "0", unit, 4, 400, i, FUEL_LEV_SND_TBL(1).Resistor, "")
             createTabControlSensor2("FUEL_LEV_TBL_2", "", "", "0", "%", 4, 490, i, FUEL_LEV_SND_TBL(1).Value, "")

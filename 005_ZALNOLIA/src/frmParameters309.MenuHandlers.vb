@@ -20,18 +20,18 @@ Partial Public Class frmParameters309
         TabControl1.SelectedTab = TabControl1.TabPages(0)
         MenuItem2.Enabled = False
 
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
-        TabControl1.TabPages(5).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
+        clearTabPage(TabControl1.TabPages(5))
         TabControl1.SelectedTab = TabControl1.TabPages(0)
 
 
         ' Page 6 is cleared only when OSChooseDevice is not 209.
         If OSChooseDevice <> "209" Then
-            TabControl1.TabPages(6).Controls.Clear()
+            clearTabPage(TabControl1.TabPages(6))
         End If
 
         ' The progress box is added after the pages are cleared, so the clear does not remove it.
@@ -58,6 +58,9 @@ Partial Public Class frmParameters309
                 MenuItem2.Enabled = True
                 initComponents()
 
+            Else
+                MenuItem2.Enabled = True
+                MenuItem5.Enabled = False
             End If
         Else
             ' Without a connection the form reports the error and closes.
@@ -65,7 +68,7 @@ Partial Public Class frmParameters309
             MsgBox(LocRM.GetString("errNotConnected"), MsgBoxStyle.Exclamation)
             Me.Close()
         End If
-        downloaded = True
+        downloaded = Not downloadFlag
     End Sub
 
     Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click, MenuItem14.Click

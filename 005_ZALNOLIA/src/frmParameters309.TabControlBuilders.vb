@@ -425,7 +425,7 @@ Partial Public Class frmParameters309
             ' value counts ten-minute steps. Hours are value \ 6 and the minute slot is value Mod
             ' 6. For example, 75 gives index 11 ("12") and slot 3 ("30"), which is 12:30. Values
             ' below 6 give index -1, which leaves the hour blank.
-            If ((value \ 6) - 1) <= 25 Then
+            If ((value \ 6) - 1) <= 23 Then
                 .SelectedIndex = (value \ 6) - 1
             End If
             .Visible = True

@@ -53,7 +53,7 @@ Partial Public Class frmParameters309
         ' The main window's transfer state is reset as one group so the next download starts from
         ' zero.
         mainForm.downloadSta = 0
-        downloaded = True
+        downloaded = False
         mainForm.message_sent = False
         ' Value must lie between the bar's Minimum and Maximum.
         mainForm.ProgressBar1.Value = 0

@@ -88,12 +88,12 @@ Partial Public Class frmParameters327
         ' Pages 0 to 5 are cleared by index, so the tab control must hold at least six pages or
         ' this throws.
         TabControl1.SelectedTab = TabControl1.TabPages(0)
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
-        TabControl1.TabPages(5).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
+        clearTabPage(TabControl1.TabPages(5))
 
         TabControl1.SelectedTab = TabControl1.TabPages(0)
 

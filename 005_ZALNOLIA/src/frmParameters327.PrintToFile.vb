@@ -309,7 +309,7 @@ Partial Public Class frmParameters327
         ' Resets the main form's download and serial-warning state so the next session starts from
         ' zero.
         mainForm.downloadSta = 0      'Make downloading status back to 0
-        downloaded = True
+        downloaded = False
         mainForm.message_sent = False
         mainForm.ProgressBar1.Value = 0
         mainForm.cntSerialportwarn = 0

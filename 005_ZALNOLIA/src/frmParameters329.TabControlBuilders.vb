@@ -5,12 +5,12 @@ Partial Public Class frmParameters329
     Private Sub initComponents()
         ' Six pages are cleared and rebuilt on every call, so calling this again does not stack a
         ' second set of controls. TabControl1 must have at least six pages, or TabPages(n) throws.
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
-        TabControl1.TabPages(5).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
+        clearTabPage(TabControl1.TabPages(5))
         ' The clear above also takes picProgress off the first page, so it is added back before
         ' the parameter rows are built.
         TabControl1.TabPages(0).Controls.Add(picProgress)
@@ -389,6 +389,7 @@ Partial Public Class frmParameters329
                 For i = 0 To UBound(arrValue) : programUnits2(i) = arrValue(i) : ReDim Preserve programUnits2(UBound(programUnits2) + 1) : Next
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
     Private Sub createTabControl(ByVal controlName As String, ByVal title As String, ByVal unit As String, ByVal typeData As String, ByVal ownerTabIndex As Integer, ByVal xPosition As Integer, ByVal Index As Integer, ByVal byteValue As String, Optional ByVal txtlength As Integer = 0, Optional ByVal paramLength As Integer = 0)
@@ -753,7 +754,7 @@ Partial Public Class frmParameters329
                 cmbCtrl.Items.Add(strHour.Substring(strHour.Length - 2))
             Next
             .DropDownStyle = ComboBoxStyle.DropDownList
-            If ((value \ 6) - 1) <= 25 Then
+            If ((value \ 6) - 1) <= 23 Then
                 .SelectedIndex = (value \ 6) - 1
             End If
             .Visible = True

@@ -489,7 +489,7 @@ Partial Public Class frmParameters509
             .Width = 115
             .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb1_0"))
             .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb1_1"))
-            .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb1_1"))
+            .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb1_2"))
             .Items.Add(LangugaeManagment.LangBufferHash("createTabControlInDef_cmb1_3"))
             .DropDownStyle = ComboBoxStyle.DropDownList
             Dim tempIndex As Integer

@@ -217,11 +217,11 @@ Partial Public Class frmParameters517
         index = 131
         For Each ctrl In TabControl1.TabPages(2).Controls
             If ctrl.GetType.ToString = "System.Windows.Forms.TextBox" Then
-                ' Clamps the box to its last five characters and to 0..65535, and writes the
-                ' result back so the screen shows what is sent. For example, "123456" becomes
-                ' "23456". Text that is not a number makes CInt raise an exception here.
+                ' Clamps the box to 0..65535, and writes the result back so the screen shows
+                ' what is sent. For example, "123456" becomes "65535". Text that is not a number
+                ' makes CDbl or CInt raise an exception here.
                 If ctrl.Text.Length > 5 Then
-                    ctrl.Text = ctrl.Text.Substring(ctrl.Text.Length - 5, 5)
+                    ctrl.Text = Math.Min(Math.Max(CDbl(ctrl.Text), 0.0), 65535.0).ToString
                 End If
                 If Convert.ToInt64(CInt(ctrl.Text)) > 65535 Then
                     ctrl.Text = "65535"
@@ -272,6 +272,7 @@ Partial Public Class frmParameters517
                     opmode2_1 = formatDataValueReverse(ctrl.Text, programTypesOnlyPC(index))
                     cevrilen1Opmode2_1 = LongToBinary(opmode2_1, True)
                     cevrilen2Opmode2_1 = cevrilen1Opmode2_1.Substring(cevrilen1Opmode2_1.Length - 1, 1)
+                    opmode2_1 = CByte(cevrilen2Opmode2_1)
 
                     ' Builds OPMODE_2 as an 8-character binary string, most significant bit first.
                     ' Every part must be a single 0 or 1, except the two-character pair, or

@@ -102,6 +102,7 @@ Partial Public Class frmParameters543
 
     Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
 
+        DownloadFail = False
         'change the current page to the General tab
         TabControl1.SelectedTab = TabControl1.TabPages(0)
 
@@ -111,14 +112,14 @@ Partial Public Class frmParameters543
         miSavingToDevice.Enabled = False
 
         'clear the controls on the tabs
-        TabControl1.TabPages(0).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
         ' Pages 0 to 6 are cleared, so TabControl1 must have at least seven pages.
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
-        TabControl1.TabPages(5).Controls.Clear()
-        TabControl1.TabPages(6).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
+        clearTabPage(TabControl1.TabPages(5))
+        clearTabPage(TabControl1.TabPages(6))
 
         TabControl1.SelectedTab = TabControl1.TabPages(0)
 
@@ -166,14 +167,14 @@ Partial Public Class frmParameters543
 
             MenuItem2.Enabled = False
             MsgBox(LangBufferHash.Item("errNotConnected"), MsgBoxStyle.Exclamation)
-            ' The lines after Close still run, so downloaded is set and the progress picture is
-            ' hidden even when there is no device.
+            ' The lines after Close still run, so downloaded is cleared and the progress picture
+            ' is hidden when there is no device.
             Me.Close()
 
         End If
 
 
-        downloaded = True
+        downloaded = (isDeviceConnected = True AndAlso downloadFlag = False AndAlso DownloadFail = False)
         picProgress.Visible = False
     End Sub
 

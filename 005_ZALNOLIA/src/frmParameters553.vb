@@ -39,8 +39,7 @@ Partial Public Class frmParameters553
         ' Returns the main window to idle: zero status, no message pending, an empty progress bar
         ' and a zeroed serial-port warning count.
         mainForm.downloadSta = 0
-        ' Set unconditionally, so a close during a transfer still counts as downloaded.
-        downloaded = True
+        downloaded = False
         mainForm.message_sent = False
         mainForm.ProgressBar1.Value = 0
         mainForm.cntSerialportwarn = 0

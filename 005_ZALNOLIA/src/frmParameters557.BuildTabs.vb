@@ -17,13 +17,13 @@ Partial Public Class frmParameters557
         ' Each page is emptied before it is refilled, so a second call does not stack a second set
         ' of controls on top of the first. The TabControl must have at least seven pages or these
         ' lines throw.
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
-        TabControl1.TabPages(5).Controls.Clear()
-        TabControl1.TabPages(6).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
+        clearTabPage(TabControl1.TabPages(5))
+        clearTabPage(TabControl1.TabPages(6))
 
 
         ' The values passed to every createTabControl call below are read after this call, so it

@@ -26,15 +26,15 @@ Partial Public Class frmParameters557
         MenuItem2.Enabled = False
         ' All seven tab pages are emptied so no controls from an earlier load remain. Tab 0 is
         ' selected and then holds the progress picture and label during downloadParam.
-        TabControl1.TabPages(0).Controls.Clear()
-        TabControl1.TabPages(1).Controls.Clear()
-        TabControl1.TabPages(2).Controls.Clear()
-        TabControl1.TabPages(3).Controls.Clear()
-        TabControl1.TabPages(4).Controls.Clear()
-        TabControl1.TabPages(5).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(0))
+        clearTabPage(TabControl1.TabPages(1))
+        clearTabPage(TabControl1.TabPages(2))
+        clearTabPage(TabControl1.TabPages(3))
+        clearTabPage(TabControl1.TabPages(4))
+        clearTabPage(TabControl1.TabPages(5))
 
         TabControl1.SelectedTab = TabControl1.TabPages.Item(0)
-        TabControl1.TabPages(6).Controls.Clear()
+        clearTabPage(TabControl1.TabPages(6))
         picProgress = New PictureBox()
         picProgress.Top = 319
         picProgress.Left = 221

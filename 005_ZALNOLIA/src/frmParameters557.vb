@@ -43,7 +43,7 @@ Partial Public Class frmParameters557
         Me.showInputRelayParam = False
         Me.showWeeklySchedule = False
         mainForm.downloadSta = 0
-        downloaded = True
+        downloaded = False
         mainForm.message_sent = False
         ' Zero must lie within the bar's Minimum and Maximum, or setting Value throws
         ' ArgumentOutOfRangeException.

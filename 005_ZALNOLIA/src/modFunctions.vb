@@ -31,6 +31,14 @@ Partial Module modFunctions
     Public picProgress As pictureBox
     Public lblPercentage As New Label
 
+    ''' <summary>Disposes the controls on a tab page, except the shared picProgress and lblPercentage, then empties it.</summary>
+    Public Sub clearTabPage(ByVal page As TabPage)
+        For i As Integer = page.Controls.Count - 1 To 0 Step -1
+            If page.Controls(i) IsNot picProgress AndAlso page.Controls(i) IsNot lblPercentage Then page.Controls(i).Dispose()
+        Next
+        page.Controls.Clear()
+    End Sub
+
     Public isSettingOK As Boolean
     Public GlbCOMPortSelected As Boolean = False
     Public isMainsOK As Boolean = True
