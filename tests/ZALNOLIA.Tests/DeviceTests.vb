@@ -66,6 +66,7 @@ Public Class DeviceTests
                    Ctl("force 57 01")
                    Dim main = Connect()
                    Assert.True(main.SerialPortOne.IsOpen)
+                   Assert.Equal(LangBufferHash("strConnected"), main.btnConnect.Text)
                    Assert.Equal(230, CInt(gaugeValues("networkVoltagePhaseR")))
                    Assert.Contains(CStr(LangBufferHash("AlarmsMLT547_0")).Split(","c)(0), main.TextBox1.Text)
                    main.chkMute.CheckState = CheckState.Checked
@@ -80,6 +81,7 @@ Public Class DeviceTests
                    Assert.False(main.SerialPortOne.IsOpen)
                    Assert.True(main.btnConnect.Enabled)
                    Done(main)
+                   Assert.Contains("First COM port : " & Tty & " is opened---", File.ReadAllText("J89W01.LOG"))
                End Sub)
     End Sub
 

@@ -92,9 +92,15 @@ Public Class ParameterWindows527Tests
                                     Item(w, "MenuItem2").PerformClick()
                                     Assert.Equal(Peek(208).ToString(), Box(w, holdOff).Text)
                                     Box(w, holdOff).Text = "12"
+                                    Dim hours = Box(w, "txtcalsaatpgm4")
+                                    hours.Text = "70"
+                                    GetType(Control).GetMethod("OnLeave", Hidden).Invoke(hours, {EventArgs.Empty})
                                     Item(w, "MenuItem5").PerformClick()
                                 End Sub)
                        Assert.Equal(12, Peek(208))
+                       ' 70 hours are 7000 hundredths: 8 zero bits in bytes 40-41, 7000 \ 16 Mod 256 = &HB5, 7000 \ 4096 = 1, 0.
+                       Assert.Equal({"00", "FF"}, Ctl("peek 40 2").Split(" "c).OrderBy(Function(x) x))
+                       Assert.Equal("B5 01 00", Ctl("peek 42 3"))
                        ' Read again and save to a .prm file; the file holds the device image.
                        d.Files.Enqueue(prm)
                        InWindow(Sub(w)

@@ -167,14 +167,17 @@ Public Class ParameterWindows547Tests
 
     ''' <summary>Read (MenuItem2): HOLDOFF (image 208) shown; changed and written with write: the stand-in holds it;
     ''' then the .prm round trip.</summary>
-    Private Shared Sub ReadsWritesAndRoundTrips(Of T As Form)(model As String, write As Func(Of T, MenuItem), save As Func(Of T, MenuItem), open As Func(Of T, MenuItem), Optional boxName As String = "txtpgm04")
+    Private Shared Sub ReadsWritesAndRoundTrips(Of T As Form)(model As String, write As Func(Of T, MenuItem), save As Func(Of T, MenuItem), open As Func(Of T, MenuItem), Optional boxName As String = "txtpgm04", Optional optionByte As String = Nothing)
         Connect(model)
+        If optionByte IsNot Nothing Then Ctl("poke 236 " & optionByte)
         InWindow(Of T)(Sub(f)
                            Read(f)
                            Assert.Equal(CInt("&H" & Ctl("peek 208 1")).ToString(), Box(f, boxName).Text)
                            Box(f, boxName).Text = "17"
                            write(f).PerformClick()
                            Assert.Equal("11", Ctl("peek 208 1"))
+                           ' The option bits of byte 236 shown on tab 0 are written back to their own bits.
+                           If optionByte IsNot Nothing Then Assert.Equal(optionByte, Ctl("peek 236 1"))
                        End Sub)
         PrmRoundTrip(save, open, boxName, 208, 768)
         Done()
@@ -232,7 +235,7 @@ Public Class ParameterWindows547Tests
 
     <Fact>
     Public Sub Window553ReadsWritesAndRoundTripsPrm()
-        Ui.Run(Sub() ReadsWritesAndRoundTrips(Of frmParameters553)("553", Function(f) f.miSavingToDevice, Function(f) f.MenuItem6, Function(f) f.MenuItem14))
+        Ui.Run(Sub() ReadsWritesAndRoundTrips(Of frmParameters553)("553", Function(f) f.miSavingToDevice, Function(f) f.MenuItem6, Function(f) f.MenuItem14, optionByte:="40"))
     End Sub
 
     <Fact>

@@ -129,6 +129,25 @@ Public Class ParameterWindows8Tests
         Connected(model, Sub() ReadWriteSaveOpen(genLow, 218, Function(v) FormatNumber(v * 2, 1), "360", 180))
     End Sub
 
+    ''' <summary>The run hours typed in the window's hours box are written as the device's hour counter (hundredths at
+    ''' 40-44: zero bits of 40-41, then 16s, 4096s, 1048576s); 2000 h are 200000 = 48 * 4096 + 212 * 16.</summary>
+    <Theory>
+    <InlineData("215")>
+    <InlineData("227")>
+    Public Sub WindowWritesTheRunHoursAsTheHourCounter(model As String)
+        Connected(model, Sub()
+                             InWindow(Sub(f) Click(f, "MenuItem2"),
+                                      Sub(f)
+                                          Dim hours = CType(Box(f, "TabControl1"), TabControl).TabPages.Cast(Of TabPage)().SelectMany(Function(p) p.Controls.Cast(Of Control)()).Single(Function(c) c.Name.StartsWith("txtcalsaat"))
+                                          hours.Text = "2000"
+                                          GetType(Control).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(hours, {EventArgs.Empty})
+                                          Click(f, "MenuItem5")
+                                      End Sub)
+                             Pump(500)
+                             Assert.Equal("FF FF D4 30 00", Ctl("peek 40 5"))
+                         End Sub)
+    End Sub
+
     <Fact>
     Public Sub Window217WritesAnInputDefinitionToTheDevice()
         Connected("217", Sub()
