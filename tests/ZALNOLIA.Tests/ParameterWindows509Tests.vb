@@ -43,12 +43,13 @@ Public Class ParameterWindows509Tests
 
     ''' <summary>Runs open, and the body inside the modal loop of the form it shows (name starts with prefix).</summary>
     Private Shared Sub Inside(prefix As String, open As Action, body As Action(Of Form))
-        Dim failure As Exception = Nothing, ran = False
+        Dim failure As Exception = Nothing, ran = False, shown As Form = Nothing
         Using tmr As New Timer With {.Interval = 100}
             AddHandler tmr.Tick, Sub()
                                      Dim w = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Name.StartsWith(prefix) AndAlso f.Visible)
                                      If w Is Nothing OrElse ran Then Return
                                      ran = True
+                                     shown = w
                                      tmr.Stop()
                                      Try
                                          body(w)
@@ -60,6 +61,9 @@ Public Class ParameterWindows509Tests
             tmr.Start()
             open()
         End Using
+        ' Mono keeps a shown window and all its controls until it is disposed (closing a modal one only hides it); left
+        ' so, they add up and slow each full collection that the main window's serial timer asks for.
+        shown?.Dispose()
         Assert.True(ran, prefix & " did not open")
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub

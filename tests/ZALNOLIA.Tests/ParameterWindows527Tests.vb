@@ -43,12 +43,13 @@ Public Class ParameterWindows527Tests
 
     ''' <summary>Opens the model's window with btnParamSettings2 and runs the body inside its modal loop.</summary>
     Private Shared Sub InWindow(body As Action(Of Form))
-        Dim failure As Exception = Nothing, ran = False
+        Dim failure As Exception = Nothing, ran = False, shown As Form = Nothing
         Using tmr As New Timer With {.Interval = 100}
             AddHandler tmr.Tick, Sub()
                                      Dim w = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Name.StartsWith("frmParameter"))
                                      If w Is Nothing OrElse ran Then Return
                                      ran = True
+                                     shown = w
                                      tmr.Stop()
                                      Try
                                          body(w)
@@ -60,6 +61,9 @@ Public Class ParameterWindows527Tests
             tmr.Start()
             mainForm.btnParamSettings2.PerformClick()
         End Using
+        ' Mono keeps a shown window and all its controls until it is disposed (closing a modal one only hides it); left
+        ' so, they add up and slow each full collection that the main window's serial timer asks for.
+        shown?.Dispose()
         Assert.True(ran, "no parameter window opened")
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub

@@ -52,12 +52,13 @@ Public Class ParameterWindows547Tests
 
     ''' <summary>Opens the model's parameter window (modal) with btnParamSettings2 and runs body inside it.</summary>
     Private Shared Sub InWindow(Of T As Form)(body As Action(Of T))
-        Dim failure As Exception = Nothing, ran = False
+        Dim failure As Exception = Nothing, ran = False, shown As T = Nothing
         Using tm As New Timer With {.Interval = 100}
             AddHandler tm.Tick, Sub()
                                     Dim f = Application.OpenForms.OfType(Of T).FirstOrDefault()
                                     If f Is Nothing OrElse Not f.Visible OrElse ran Then Return
                                     ran = True
+                                    shown = f
                                     tm.Stop()
                                     Try
                                         body(f)
@@ -69,6 +70,9 @@ Public Class ParameterWindows547Tests
             tm.Start()
             mainForm.btnParamSettings2.PerformClick()
         End Using
+        ' Mono keeps a shown window and all its controls until it is disposed (closing a modal one only hides it); left
+        ' so, they add up and slow each full collection that the main window's serial timer asks for.
+        shown?.Dispose()
         Assert.True(ran, "no parameter window opened")
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub

@@ -6,7 +6,7 @@ Public Class ParameterWindows8Tests
     ' While the modal windows run, one timer answers the dialogs (file dialogs get the next name of files, message
     ' boxes are noted in shown and closed, the print dialog is confirmed) and one runs the steps in the window.
     Private ReadOnly files As New Queue(Of String), shown As New List(Of String), steps As New Queue(Of Action(Of Form))
-    Private failure As Exception
+    Private failure As Exception, window As Form
     Private ReadOnly prm As String = Path.Combine(Path.GetTempPath(), "w8-" & Process.GetCurrentProcess().Id & ".prm")
 
     Private Shared Function Field(o As Object, name As String) As Object
@@ -36,6 +36,7 @@ Public Class ParameterWindows8Tests
     Private Sub NextStep(sender As Object, e As EventArgs)
         Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible)
         If f Is Nothing OrElse Not f.Name.StartsWith("frmParameter") OrElse steps.Count = 0 Then Return
+        window = f
         Try
             steps.Dequeue()(f)
         Catch ex As Exception
@@ -54,6 +55,9 @@ Public Class ParameterWindows8Tests
             mainForm.btnParamSettings2.PerformClick()
             Pump(300)
         End Using
+        ' Mono keeps a shown window and all its controls until it is disposed (closing a modal one only hides it); left
+        ' so, they add up and slow each full collection that the main window's serial timer asks for.
+        window?.Dispose()
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
         Assert.Empty(steps)
     End Sub
