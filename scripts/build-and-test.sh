@@ -13,7 +13,7 @@ done
 dotnet test tests/Rainbow.Tests 2>&1 | tee -a "$log" || rc=1
 # ZALNOLIA reads its files from the folder of the process's exe: its tests run in xunit's console runner
 # beside them, on a display, against the device stand-in over its pty (LD_PRELOAD: stubs/device/ptyshim.c);
-# each test class in a process of its own, stopped after 30 minutes (all of them after an hour). A class that hangs
+# each test class in a process of its own, stopped after 20 minutes (all of them after an hour). A class that hangs
 # prints its threads' stacks first (SIGQUIT), and its last started test and those stacks are repeated above the
 # summary. VB_TEST_CLASSES (class names, space-separated) runs fewer.
 VB_TEST_CLASSES=${VB_TEST_CLASSES-StartTests DeviceTests ParameterWindows8Tests ParameterWindows527Tests ParameterWindows547Tests
@@ -25,7 +25,7 @@ if dotnet build tests/ZALNOLIA.Tests -nologo -v q && bash stubs/device/start.sh 
   for i in $(seq 50); do xdpyinfo >/dev/null 2>&1 && break; sleep 0.2; done
   end=$((SECONDS + 3600)); out=$(mktemp); hangs=$(mktemp)
   for c in $VB_TEST_CLASSES; do
-    t=$((end - SECONDS)); [ $t -gt 1800 ] && t=1800; [ $t -lt 1 ] && t=1
+    t=$((end - SECONDS)); [ $t -gt 1200 ] && t=1200; [ $t -lt 1 ] && t=1
     ( cd tests/ZALNOLIA.Tests/bin/Debug/net48 && LD_PRELOAD=$PWD/../../../../../stubs/device/bin/ptyshim.so \
       timeout -s QUIT -k 10 $t mono xunit.console.exe ZALNOLIA.Tests.dll -noappdomain -verbose -class ZALNOLIA.Tests.$c \
       || { [ $? -lt 124 ] || echo "$c: stopped after $t s"; false; } ) 2>&1 | tee "$out" || rc=1
