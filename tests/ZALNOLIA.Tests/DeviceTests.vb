@@ -64,6 +64,8 @@ Public Class DeviceTests
         Ui.Run(Sub()
                    StartDevice("509-J")
                    Ctl("force 57 01")
+                   ' The log of earlier runs goes first, so that the port line read at the end is this connect's.
+                   File.Delete("J89W01.LOG")
                    Dim main = Connect()
                    Assert.True(main.SerialPortOne.IsOpen)
                    Assert.Equal(LangBufferHash("strConnected"), main.btnConnect.Text)
