@@ -169,7 +169,7 @@ Partial Public Class frmParameters
 
     Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
         Try
-            If chooseDevice = 527 Or chooseDevice = 537 Or chooseDevice = 547 Then
+            If chooseDevice = "527" Or chooseDevice = "537" Or chooseDevice = "547" Or chooseDevice = "557" Or chooseDevice = "543k" Then
                 restoreParameters527()
             Else
                 restoreParameters307()
@@ -192,7 +192,7 @@ Partial Public Class frmParameters
 
     Private Sub MenuItem14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            If chooseDevice = 527 Or chooseDevice = 537 Or chooseDevice = 547 Then
+            If chooseDevice = "527" Or chooseDevice = "537" Or chooseDevice = "547" Or chooseDevice = "557" Or chooseDevice = "543k" Then
                 restoreParameters527()
             Else
                 restoreParameters307()
