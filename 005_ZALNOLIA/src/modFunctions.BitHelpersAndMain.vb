@@ -44,7 +44,7 @@ Partial Module modFunctions
         CWord = BitConverter.ToInt16(temp, 0)
     End Function
 
-    Public Function CWordSync(ByVal lowByte As Byte, ByVal highByte As Byte) As Byte
+    Public Function CWordSync(ByVal lowByte As Byte, ByVal highByte As Byte) As Integer
         CWordSync = lowByte
         If highByte = 128 Then CWordSync *= -1
     End Function
