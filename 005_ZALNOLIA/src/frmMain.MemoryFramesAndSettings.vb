@@ -453,8 +453,8 @@ Error_SHR:
     End Sub
     ''' <summary>
     ''' Loads settings.ini into shared fields and form controls. The first missing or malformed
-    ''' value (CBool or CDbl of "" throws) ends the whole load silently, so every later key keeps
-    ''' its previous value.
+    ''' value (CBool or CDbl of "" throws) ends the whole load with a message, so every later key
+    ''' keeps its previous value.
     ''' </summary>
     Private Sub getProgramParameters()
 
@@ -630,6 +630,7 @@ Error_SHR:
 
 
         Catch ex As Exception
+            MsgBox(LangugaeManagment.LangBufferHash("lgStr_getProgramParameters_Try") & "   " & ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Sub
