@@ -53,6 +53,9 @@ Public Module Program
         Next
         If windows.Count > 0 Then mainForm = New frmMain()
         windows.Clear()
+        ' The hidden one has no handle, so its trend-log timer would tick on a pool thread, where its DoEvents can hang
+        ' Mono's message loop; the program holds one such window, each test here another, so its timer is stopped.
+        mainForm.tmrLogXML.Stop()
         mainSettings = New frmSettings()
         mainSettings.Show()
         Pump(200)
